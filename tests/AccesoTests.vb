@@ -1,0 +1,48 @@
+Imports Servicios
+
+<Collection("BaseDeDatos")>
+Public Class AccesoTests
+
+    Public Sub New(bd As BaseDeDatos)
+    End Sub
+
+    <Fact>
+    Public Sub ElUsuarioSembradoEntraYQuedaLaSesionConSuNivelYSucursal()
+        Principal.Entrar = 0
+        Sesion.Ingresar()
+        Assert.Equal(1, Principal.Entrar)
+        Assert.Equal(1, Principal.UsuNivel)
+        Assert.Equal("ADMIN", Principal.UsuDescripcion)
+        Assert.Equal(1L, Principal.SucCodigo)
+        Assert.Equal("dd/MM/yyyy", Principal.FORMATOFECHA)
+    End Sub
+
+    <Fact>
+    Public Sub UnaContraseñaErradaNoEntra()
+        Principal.Entrar = 0
+        Using acceso As New Acceso
+            Assert.False(acceso.Ingresar("ADMIN", "otra", 1))
+            Assert.False(acceso.Ingresar("NADIE", "admin", 1))
+        End Using
+        Assert.Equal(0, Principal.Entrar)
+    End Sub
+
+    <Fact>
+    Public Sub ElIngresoQuedaEnLaAuditoria()
+        Dim antes As Integer = ContarLogins()
+        Sesion.Ingresar()
+        Assert.Equal(antes + 1, ContarLogins())
+    End Sub
+
+    Private Shared Function ContarLogins() As Integer
+        Dim cnn As New SqlConnection
+        Dim ser As New BD.ABD
+        ser.Abrir(cnn)
+        Try
+            Return CInt(New SqlCommand("SELECT COUNT(*) FROM AUDITORIALOGIN", cnn).ExecuteScalar())
+        Finally
+            ser.Cerrar(cnn)
+        End Try
+    End Function
+
+End Class
