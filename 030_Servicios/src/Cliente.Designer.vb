@@ -211,7 +211,7 @@ Partial Class Cliente
         Me.TextBox2.Location = New System.Drawing.Point(152, 40)
         Me.TextBox2.MaxLength = 50
         Me.TextBox2.Name = "TextBox2"
-        Me.TextBox2.Size = New System.Drawing.Size(368, 20)
+        Me.TextBox2.Size = New System.Drawing.Size(250, 20)
         Me.TextBox2.TabIndex = 104
         Me.TextBox2.Text = "TEXTBOX2"
         '
@@ -233,7 +233,7 @@ Partial Class Cliente
         Me.TextBox3.Location = New System.Drawing.Point(152, 64)
         Me.TextBox3.MaxLength = 50
         Me.TextBox3.Name = "TextBox3"
-        Me.TextBox3.Size = New System.Drawing.Size(368, 20)
+        Me.TextBox3.Size = New System.Drawing.Size(250, 20)
         Me.TextBox3.TabIndex = 106
         Me.TextBox3.Text = "TEXTBOX3"
         '
@@ -363,7 +363,7 @@ Partial Class Cliente
         Me.TextBox7.Location = New System.Drawing.Point(152, 208)
         Me.TextBox7.MaxLength = 100
         Me.TextBox7.Name = "TextBox7"
-        Me.TextBox7.Size = New System.Drawing.Size(368, 20)
+        Me.TextBox7.Size = New System.Drawing.Size(250, 20)
         Me.TextBox7.TabIndex = 118
         Me.TextBox7.Text = "TEXTBOX7"
         '
@@ -385,7 +385,7 @@ Partial Class Cliente
         Me.TextBox8.Location = New System.Drawing.Point(152, 232)
         Me.TextBox8.MaxLength = 100
         Me.TextBox8.Name = "TextBox8"
-        Me.TextBox8.Size = New System.Drawing.Size(368, 20)
+        Me.TextBox8.Size = New System.Drawing.Size(250, 20)
         Me.TextBox8.TabIndex = 120
         Me.TextBox8.Text = "TEXTBOX8"
         '
@@ -473,7 +473,7 @@ Partial Class Cliente
         Me.TextBox12.Location = New System.Drawing.Point(152, 328)
         Me.TextBox12.MaxLength = 50
         Me.TextBox12.Name = "TextBox12"
-        Me.TextBox12.Size = New System.Drawing.Size(368, 20)
+        Me.TextBox12.Size = New System.Drawing.Size(250, 20)
         Me.TextBox12.TabIndex = 128
         Me.TextBox12.Text = "TEXTBOX12"
         '
@@ -495,7 +495,7 @@ Partial Class Cliente
         Me.TextBox13.Location = New System.Drawing.Point(152, 352)
         Me.TextBox13.MaxLength = 50
         Me.TextBox13.Name = "TextBox13"
-        Me.TextBox13.Size = New System.Drawing.Size(368, 20)
+        Me.TextBox13.Size = New System.Drawing.Size(250, 20)
         Me.TextBox13.TabIndex = 130
         Me.TextBox13.Text = "TEXTBOX13"
         '
@@ -503,7 +503,7 @@ Partial Class Cliente
         '
         Me.Label16.BackColor = System.Drawing.Color.Transparent
         Me.Label16.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.Label16.Location = New System.Drawing.Point(504, 16)
+        Me.Label16.Location = New System.Drawing.Point(404, 16)
         Me.Label16.Name = "Label16"
         Me.Label16.Size = New System.Drawing.Size(160, 20)
         Me.Label16.TabIndex = 131
@@ -514,7 +514,7 @@ Partial Class Cliente
         '
         Me.TextBox14.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.TextBox14.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
-        Me.TextBox14.Location = New System.Drawing.Point(672, 16)
+        Me.TextBox14.Location = New System.Drawing.Point(572, 16)
         Me.TextBox14.MaxLength = 5
         Me.TextBox14.Name = "TextBox14"
         Me.TextBox14.Size = New System.Drawing.Size(72, 20)
@@ -525,9 +525,9 @@ Partial Class Cliente
         '
         Me.Label30.BackColor = System.Drawing.Color.Transparent
         Me.Label30.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.Label30.Location = New System.Drawing.Point(752, 16)
+        Me.Label30.Location = New System.Drawing.Point(652, 16)
         Me.Label30.Name = "Label30"
-        Me.Label30.Size = New System.Drawing.Size(276, 20)
+        Me.Label30.Size = New System.Drawing.Size(180, 20)
         Me.Label30.TabIndex = 133
         Me.Label30.Text = "Label30"
         '
@@ -535,7 +535,7 @@ Partial Class Cliente
         '
         Me.Label17.BackColor = System.Drawing.Color.Transparent
         Me.Label17.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.Label17.Location = New System.Drawing.Point(504, 40)
+        Me.Label17.Location = New System.Drawing.Point(404, 40)
         Me.Label17.Name = "Label17"
         Me.Label17.Size = New System.Drawing.Size(160, 20)
         Me.Label17.TabIndex = 134
@@ -546,7 +546,7 @@ Partial Class Cliente
         '
         Me.TextBox15.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.TextBox15.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
-        Me.TextBox15.Location = New System.Drawing.Point(672, 40)
+        Me.TextBox15.Location = New System.Drawing.Point(572, 40)
         Me.TextBox15.MaxLength = 5
         Me.TextBox15.Name = "TextBox15"
         Me.TextBox15.Size = New System.Drawing.Size(72, 20)
@@ -557,9 +557,9 @@ Partial Class Cliente
         '
         Me.Label31.BackColor = System.Drawing.Color.Transparent
         Me.Label31.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.Label31.Location = New System.Drawing.Point(752, 40)
+        Me.Label31.Location = New System.Drawing.Point(652, 40)
         Me.Label31.Name = "Label31"
-        Me.Label31.Size = New System.Drawing.Size(276, 20)
+        Me.Label31.Size = New System.Drawing.Size(180, 20)
         Me.Label31.TabIndex = 136
         Me.Label31.Text = "Label31"
         '
@@ -567,7 +567,7 @@ Partial Class Cliente
         '
         Me.Label18.BackColor = System.Drawing.Color.Transparent
         Me.Label18.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.Label18.Location = New System.Drawing.Point(504, 64)
+        Me.Label18.Location = New System.Drawing.Point(404, 64)
         Me.Label18.Name = "Label18"
         Me.Label18.Size = New System.Drawing.Size(160, 20)
         Me.Label18.TabIndex = 137
@@ -578,7 +578,7 @@ Partial Class Cliente
         '
         Me.TextBox16.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.TextBox16.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
-        Me.TextBox16.Location = New System.Drawing.Point(672, 64)
+        Me.TextBox16.Location = New System.Drawing.Point(572, 64)
         Me.TextBox16.MaxLength = 5
         Me.TextBox16.Name = "TextBox16"
         Me.TextBox16.Size = New System.Drawing.Size(72, 20)
@@ -589,9 +589,9 @@ Partial Class Cliente
         '
         Me.Label32.BackColor = System.Drawing.Color.Transparent
         Me.Label32.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.Label32.Location = New System.Drawing.Point(752, 64)
+        Me.Label32.Location = New System.Drawing.Point(652, 64)
         Me.Label32.Name = "Label32"
-        Me.Label32.Size = New System.Drawing.Size(276, 20)
+        Me.Label32.Size = New System.Drawing.Size(180, 20)
         Me.Label32.TabIndex = 139
         Me.Label32.Text = "Label32"
         '
@@ -599,7 +599,7 @@ Partial Class Cliente
         '
         Me.Label19.BackColor = System.Drawing.Color.Transparent
         Me.Label19.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.Label19.Location = New System.Drawing.Point(504, 88)
+        Me.Label19.Location = New System.Drawing.Point(404, 88)
         Me.Label19.Name = "Label19"
         Me.Label19.Size = New System.Drawing.Size(160, 20)
         Me.Label19.TabIndex = 140
@@ -610,7 +610,7 @@ Partial Class Cliente
         '
         Me.TextBox17.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.TextBox17.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
-        Me.TextBox17.Location = New System.Drawing.Point(672, 88)
+        Me.TextBox17.Location = New System.Drawing.Point(572, 88)
         Me.TextBox17.MaxLength = 5
         Me.TextBox17.Name = "TextBox17"
         Me.TextBox17.Size = New System.Drawing.Size(72, 20)
@@ -621,9 +621,9 @@ Partial Class Cliente
         '
         Me.Label33.BackColor = System.Drawing.Color.Transparent
         Me.Label33.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.Label33.Location = New System.Drawing.Point(752, 88)
+        Me.Label33.Location = New System.Drawing.Point(652, 88)
         Me.Label33.Name = "Label33"
-        Me.Label33.Size = New System.Drawing.Size(276, 20)
+        Me.Label33.Size = New System.Drawing.Size(180, 20)
         Me.Label33.TabIndex = 142
         Me.Label33.Text = "Label33"
         '
@@ -631,7 +631,7 @@ Partial Class Cliente
         '
         Me.Label20.BackColor = System.Drawing.Color.Transparent
         Me.Label20.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.Label20.Location = New System.Drawing.Point(504, 112)
+        Me.Label20.Location = New System.Drawing.Point(404, 112)
         Me.Label20.Name = "Label20"
         Me.Label20.Size = New System.Drawing.Size(160, 20)
         Me.Label20.TabIndex = 143
@@ -642,7 +642,7 @@ Partial Class Cliente
         '
         Me.TextBox18.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.TextBox18.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
-        Me.TextBox18.Location = New System.Drawing.Point(672, 112)
+        Me.TextBox18.Location = New System.Drawing.Point(572, 112)
         Me.TextBox18.MaxLength = 5
         Me.TextBox18.Name = "TextBox18"
         Me.TextBox18.Size = New System.Drawing.Size(72, 20)
@@ -653,9 +653,9 @@ Partial Class Cliente
         '
         Me.Label34.BackColor = System.Drawing.Color.Transparent
         Me.Label34.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.Label34.Location = New System.Drawing.Point(752, 112)
+        Me.Label34.Location = New System.Drawing.Point(652, 112)
         Me.Label34.Name = "Label34"
-        Me.Label34.Size = New System.Drawing.Size(276, 20)
+        Me.Label34.Size = New System.Drawing.Size(180, 20)
         Me.Label34.TabIndex = 145
         Me.Label34.Text = "Label34"
         '
@@ -663,7 +663,7 @@ Partial Class Cliente
         '
         Me.Label21.BackColor = System.Drawing.Color.Transparent
         Me.Label21.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.Label21.Location = New System.Drawing.Point(504, 136)
+        Me.Label21.Location = New System.Drawing.Point(404, 136)
         Me.Label21.Name = "Label21"
         Me.Label21.Size = New System.Drawing.Size(160, 20)
         Me.Label21.TabIndex = 146
@@ -674,7 +674,7 @@ Partial Class Cliente
         '
         Me.TextBox19.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.TextBox19.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
-        Me.TextBox19.Location = New System.Drawing.Point(672, 136)
+        Me.TextBox19.Location = New System.Drawing.Point(572, 136)
         Me.TextBox19.MaxLength = 5
         Me.TextBox19.Name = "TextBox19"
         Me.TextBox19.Size = New System.Drawing.Size(72, 20)
@@ -685,9 +685,9 @@ Partial Class Cliente
         '
         Me.Label35.BackColor = System.Drawing.Color.Transparent
         Me.Label35.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.Label35.Location = New System.Drawing.Point(752, 136)
+        Me.Label35.Location = New System.Drawing.Point(652, 136)
         Me.Label35.Name = "Label35"
-        Me.Label35.Size = New System.Drawing.Size(276, 20)
+        Me.Label35.Size = New System.Drawing.Size(180, 20)
         Me.Label35.TabIndex = 148
         Me.Label35.Text = "Label35"
         '
@@ -695,7 +695,7 @@ Partial Class Cliente
         '
         Me.Label22.BackColor = System.Drawing.Color.Transparent
         Me.Label22.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.Label22.Location = New System.Drawing.Point(504, 160)
+        Me.Label22.Location = New System.Drawing.Point(404, 160)
         Me.Label22.Name = "Label22"
         Me.Label22.Size = New System.Drawing.Size(160, 20)
         Me.Label22.TabIndex = 149
@@ -706,7 +706,7 @@ Partial Class Cliente
         '
         Me.TextBox20.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.TextBox20.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
-        Me.TextBox20.Location = New System.Drawing.Point(672, 160)
+        Me.TextBox20.Location = New System.Drawing.Point(572, 160)
         Me.TextBox20.MaxLength = 30
         Me.TextBox20.Name = "TextBox20"
         Me.TextBox20.Size = New System.Drawing.Size(120, 20)
@@ -717,9 +717,9 @@ Partial Class Cliente
         '
         Me.Label36.BackColor = System.Drawing.Color.Transparent
         Me.Label36.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.Label36.Location = New System.Drawing.Point(800, 160)
+        Me.Label36.Location = New System.Drawing.Point(700, 160)
         Me.Label36.Name = "Label36"
-        Me.Label36.Size = New System.Drawing.Size(228, 20)
+        Me.Label36.Size = New System.Drawing.Size(132, 20)
         Me.Label36.TabIndex = 151
         Me.Label36.Text = "Label36"
         '
@@ -727,7 +727,7 @@ Partial Class Cliente
         '
         Me.Label23.BackColor = System.Drawing.Color.Transparent
         Me.Label23.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.Label23.Location = New System.Drawing.Point(504, 184)
+        Me.Label23.Location = New System.Drawing.Point(404, 184)
         Me.Label23.Name = "Label23"
         Me.Label23.Size = New System.Drawing.Size(160, 20)
         Me.Label23.TabIndex = 152
@@ -738,7 +738,7 @@ Partial Class Cliente
         '
         Me.TextBox21.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.TextBox21.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
-        Me.TextBox21.Location = New System.Drawing.Point(672, 184)
+        Me.TextBox21.Location = New System.Drawing.Point(572, 184)
         Me.TextBox21.MaxLength = 5
         Me.TextBox21.Name = "TextBox21"
         Me.TextBox21.Size = New System.Drawing.Size(72, 20)
@@ -749,7 +749,7 @@ Partial Class Cliente
         '
         Me.Label24.BackColor = System.Drawing.Color.Transparent
         Me.Label24.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.Label24.Location = New System.Drawing.Point(504, 208)
+        Me.Label24.Location = New System.Drawing.Point(404, 208)
         Me.Label24.Name = "Label24"
         Me.Label24.Size = New System.Drawing.Size(160, 20)
         Me.Label24.TabIndex = 154
@@ -759,7 +759,7 @@ Partial Class Cliente
         'TxtMoneda1
         '
         Me.TxtMoneda1.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
-        Me.TxtMoneda1.Location = New System.Drawing.Point(672, 208)
+        Me.TxtMoneda1.Location = New System.Drawing.Point(572, 208)
         Me.TxtMoneda1.MaxLength = 15
         Me.TxtMoneda1.Name = "TxtMoneda1"
         Me.TxtMoneda1.Size = New System.Drawing.Size(120, 20)
@@ -770,7 +770,7 @@ Partial Class Cliente
         '
         Me.Label25.BackColor = System.Drawing.Color.Transparent
         Me.Label25.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.Label25.Location = New System.Drawing.Point(504, 232)
+        Me.Label25.Location = New System.Drawing.Point(404, 232)
         Me.Label25.Name = "Label25"
         Me.Label25.Size = New System.Drawing.Size(160, 20)
         Me.Label25.TabIndex = 156
@@ -781,7 +781,7 @@ Partial Class Cliente
         '
         Me.TextBox22.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.TextBox22.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
-        Me.TextBox22.Location = New System.Drawing.Point(672, 232)
+        Me.TextBox22.Location = New System.Drawing.Point(572, 232)
         Me.TextBox22.MaxLength = 5
         Me.TextBox22.Name = "TextBox22"
         Me.TextBox22.Size = New System.Drawing.Size(72, 20)
@@ -792,7 +792,7 @@ Partial Class Cliente
         '
         Me.Label26.BackColor = System.Drawing.Color.Transparent
         Me.Label26.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.Label26.Location = New System.Drawing.Point(504, 256)
+        Me.Label26.Location = New System.Drawing.Point(404, 256)
         Me.Label26.Name = "Label26"
         Me.Label26.Size = New System.Drawing.Size(160, 20)
         Me.Label26.TabIndex = 158
@@ -802,7 +802,7 @@ Partial Class Cliente
         'TxtMoneda2
         '
         Me.TxtMoneda2.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
-        Me.TxtMoneda2.Location = New System.Drawing.Point(672, 256)
+        Me.TxtMoneda2.Location = New System.Drawing.Point(572, 256)
         Me.TxtMoneda2.MaxLength = 6
         Me.TxtMoneda2.Name = "TxtMoneda2"
         Me.TxtMoneda2.Size = New System.Drawing.Size(72, 20)
@@ -813,7 +813,7 @@ Partial Class Cliente
         '
         Me.Label27.BackColor = System.Drawing.Color.Transparent
         Me.Label27.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.Label27.Location = New System.Drawing.Point(504, 280)
+        Me.Label27.Location = New System.Drawing.Point(404, 280)
         Me.Label27.Name = "Label27"
         Me.Label27.Size = New System.Drawing.Size(160, 20)
         Me.Label27.TabIndex = 160
@@ -824,7 +824,7 @@ Partial Class Cliente
         '
         Me.TextBox23.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.TextBox23.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
-        Me.TextBox23.Location = New System.Drawing.Point(672, 280)
+        Me.TextBox23.Location = New System.Drawing.Point(572, 280)
         Me.TextBox23.MaxLength = 50
         Me.TextBox23.Name = "TextBox23"
         Me.TextBox23.Size = New System.Drawing.Size(200, 20)
@@ -835,7 +835,7 @@ Partial Class Cliente
         '
         Me.Label28.BackColor = System.Drawing.Color.Transparent
         Me.Label28.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.Label28.Location = New System.Drawing.Point(504, 304)
+        Me.Label28.Location = New System.Drawing.Point(404, 304)
         Me.Label28.Name = "Label28"
         Me.Label28.Size = New System.Drawing.Size(160, 20)
         Me.Label28.TabIndex = 162
@@ -846,17 +846,17 @@ Partial Class Cliente
         '
         Me.TextBox24.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.TextBox24.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
-        Me.TextBox24.Location = New System.Drawing.Point(672, 304)
+        Me.TextBox24.Location = New System.Drawing.Point(572, 304)
         Me.TextBox24.MaxLength = 500
         Me.TextBox24.Name = "TextBox24"
-        Me.TextBox24.Size = New System.Drawing.Size(368, 20)
+        Me.TextBox24.Size = New System.Drawing.Size(240, 20)
         Me.TextBox24.TabIndex = 163
         Me.TextBox24.Text = "TEXTBOX24"
         '
         'CheckBox1
         '
         Me.CheckBox1.BackColor = System.Drawing.Color.Transparent
-        Me.CheckBox1.Location = New System.Drawing.Point(672, 328)
+        Me.CheckBox1.Location = New System.Drawing.Point(572, 328)
         Me.CheckBox1.Name = "CheckBox1"
         Me.CheckBox1.Size = New System.Drawing.Size(200, 20)
         Me.CheckBox1.TabIndex = 164
@@ -864,11 +864,11 @@ Partial Class Cliente
         '
         'cmdNuevo
         '
-        Me.cmdNuevo.Anchor = (System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right)
+        Me.cmdNuevo.Anchor = (System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left)
         Me.cmdNuevo.BackColor = System.Drawing.Color.Transparent
         Me.cmdNuevo.FlatStyle = System.Windows.Forms.FlatStyle.Popup
         Me.cmdNuevo.ForeColor = System.Drawing.Color.SteelBlue
-        Me.cmdNuevo.Location = New System.Drawing.Point(1056, 16)
+        Me.cmdNuevo.Location = New System.Drawing.Point(16, 384)
         Me.cmdNuevo.Name = "cmdNuevo"
         Me.cmdNuevo.Size = New System.Drawing.Size(96, 23)
         Me.cmdNuevo.TabIndex = 165
@@ -876,11 +876,11 @@ Partial Class Cliente
         '
         'cmdModificar
         '
-        Me.cmdModificar.Anchor = (System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right)
+        Me.cmdModificar.Anchor = (System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left)
         Me.cmdModificar.BackColor = System.Drawing.Color.Transparent
         Me.cmdModificar.FlatStyle = System.Windows.Forms.FlatStyle.Popup
         Me.cmdModificar.ForeColor = System.Drawing.Color.SteelBlue
-        Me.cmdModificar.Location = New System.Drawing.Point(1056, 40)
+        Me.cmdModificar.Location = New System.Drawing.Point(112, 384)
         Me.cmdModificar.Name = "cmdModificar"
         Me.cmdModificar.Size = New System.Drawing.Size(96, 23)
         Me.cmdModificar.TabIndex = 166
@@ -888,11 +888,11 @@ Partial Class Cliente
         '
         'cmdGrabar
         '
-        Me.cmdGrabar.Anchor = (System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right)
+        Me.cmdGrabar.Anchor = (System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left)
         Me.cmdGrabar.BackColor = System.Drawing.Color.Transparent
         Me.cmdGrabar.FlatStyle = System.Windows.Forms.FlatStyle.Popup
         Me.cmdGrabar.ForeColor = System.Drawing.Color.SteelBlue
-        Me.cmdGrabar.Location = New System.Drawing.Point(1056, 64)
+        Me.cmdGrabar.Location = New System.Drawing.Point(208, 384)
         Me.cmdGrabar.Name = "cmdGrabar"
         Me.cmdGrabar.Size = New System.Drawing.Size(96, 23)
         Me.cmdGrabar.TabIndex = 167
@@ -900,11 +900,11 @@ Partial Class Cliente
         '
         'cmdCancelar
         '
-        Me.cmdCancelar.Anchor = (System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right)
+        Me.cmdCancelar.Anchor = (System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left)
         Me.cmdCancelar.BackColor = System.Drawing.Color.Transparent
         Me.cmdCancelar.FlatStyle = System.Windows.Forms.FlatStyle.Popup
         Me.cmdCancelar.ForeColor = System.Drawing.Color.SteelBlue
-        Me.cmdCancelar.Location = New System.Drawing.Point(1056, 88)
+        Me.cmdCancelar.Location = New System.Drawing.Point(304, 384)
         Me.cmdCancelar.Name = "cmdCancelar"
         Me.cmdCancelar.Size = New System.Drawing.Size(96, 23)
         Me.cmdCancelar.TabIndex = 168
@@ -912,11 +912,11 @@ Partial Class Cliente
         '
         'cmdEliminar
         '
-        Me.cmdEliminar.Anchor = (System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right)
+        Me.cmdEliminar.Anchor = (System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left)
         Me.cmdEliminar.BackColor = System.Drawing.Color.Transparent
         Me.cmdEliminar.FlatStyle = System.Windows.Forms.FlatStyle.Popup
         Me.cmdEliminar.ForeColor = System.Drawing.Color.SteelBlue
-        Me.cmdEliminar.Location = New System.Drawing.Point(1056, 112)
+        Me.cmdEliminar.Location = New System.Drawing.Point(400, 384)
         Me.cmdEliminar.Name = "cmdEliminar"
         Me.cmdEliminar.Size = New System.Drawing.Size(96, 23)
         Me.cmdEliminar.TabIndex = 169
@@ -924,11 +924,11 @@ Partial Class Cliente
         '
         'cmdPrimero
         '
-        Me.cmdPrimero.Anchor = (System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right)
+        Me.cmdPrimero.Anchor = (System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left)
         Me.cmdPrimero.BackColor = System.Drawing.Color.Transparent
         Me.cmdPrimero.FlatStyle = System.Windows.Forms.FlatStyle.Popup
         Me.cmdPrimero.ForeColor = System.Drawing.Color.SteelBlue
-        Me.cmdPrimero.Location = New System.Drawing.Point(1152, 16)
+        Me.cmdPrimero.Location = New System.Drawing.Point(496, 384)
         Me.cmdPrimero.Name = "cmdPrimero"
         Me.cmdPrimero.Size = New System.Drawing.Size(96, 23)
         Me.cmdPrimero.TabIndex = 170
@@ -936,11 +936,11 @@ Partial Class Cliente
         '
         'cmdAnterior
         '
-        Me.cmdAnterior.Anchor = (System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right)
+        Me.cmdAnterior.Anchor = (System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left)
         Me.cmdAnterior.BackColor = System.Drawing.Color.Transparent
         Me.cmdAnterior.FlatStyle = System.Windows.Forms.FlatStyle.Popup
         Me.cmdAnterior.ForeColor = System.Drawing.Color.SteelBlue
-        Me.cmdAnterior.Location = New System.Drawing.Point(1152, 40)
+        Me.cmdAnterior.Location = New System.Drawing.Point(592, 384)
         Me.cmdAnterior.Name = "cmdAnterior"
         Me.cmdAnterior.Size = New System.Drawing.Size(96, 23)
         Me.cmdAnterior.TabIndex = 171
@@ -948,11 +948,11 @@ Partial Class Cliente
         '
         'cmdSiguiente
         '
-        Me.cmdSiguiente.Anchor = (System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right)
+        Me.cmdSiguiente.Anchor = (System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left)
         Me.cmdSiguiente.BackColor = System.Drawing.Color.Transparent
         Me.cmdSiguiente.FlatStyle = System.Windows.Forms.FlatStyle.Popup
         Me.cmdSiguiente.ForeColor = System.Drawing.Color.SteelBlue
-        Me.cmdSiguiente.Location = New System.Drawing.Point(1152, 64)
+        Me.cmdSiguiente.Location = New System.Drawing.Point(688, 384)
         Me.cmdSiguiente.Name = "cmdSiguiente"
         Me.cmdSiguiente.Size = New System.Drawing.Size(96, 23)
         Me.cmdSiguiente.TabIndex = 172
@@ -960,11 +960,11 @@ Partial Class Cliente
         '
         'cmdUltimo
         '
-        Me.cmdUltimo.Anchor = (System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right)
+        Me.cmdUltimo.Anchor = (System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left)
         Me.cmdUltimo.BackColor = System.Drawing.Color.Transparent
         Me.cmdUltimo.FlatStyle = System.Windows.Forms.FlatStyle.Popup
         Me.cmdUltimo.ForeColor = System.Drawing.Color.SteelBlue
-        Me.cmdUltimo.Location = New System.Drawing.Point(1152, 88)
+        Me.cmdUltimo.Location = New System.Drawing.Point(784, 384)
         Me.cmdUltimo.Name = "cmdUltimo"
         Me.cmdUltimo.Size = New System.Drawing.Size(96, 23)
         Me.cmdUltimo.TabIndex = 173
@@ -972,11 +972,11 @@ Partial Class Cliente
         '
         'cmdBuscar
         '
-        Me.cmdBuscar.Anchor = (System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right)
+        Me.cmdBuscar.Anchor = (System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left)
         Me.cmdBuscar.BackColor = System.Drawing.Color.Transparent
         Me.cmdBuscar.FlatStyle = System.Windows.Forms.FlatStyle.Popup
         Me.cmdBuscar.ForeColor = System.Drawing.Color.SteelBlue
-        Me.cmdBuscar.Location = New System.Drawing.Point(1152, 112)
+        Me.cmdBuscar.Location = New System.Drawing.Point(880, 384)
         Me.cmdBuscar.Name = "cmdBuscar"
         Me.cmdBuscar.Size = New System.Drawing.Size(96, 23)
         Me.cmdBuscar.TabIndex = 174
@@ -985,7 +985,7 @@ Partial Class Cliente
         'Cliente
         '
         Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
-        Me.ClientSize = New System.Drawing.Size(1264, 400)
+        Me.ClientSize = New System.Drawing.Size(992, 432)
         Me.Controls.Add(Me.cmdBuscar)
         Me.Controls.Add(Me.cmdUltimo)
         Me.Controls.Add(Me.cmdSiguiente)

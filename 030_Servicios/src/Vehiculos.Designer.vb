@@ -173,7 +173,7 @@ Partial Class Vehiculos
         Me.Label13.ForeColor = System.Drawing.SystemColors.ControlText
         Me.Label13.Location = New System.Drawing.Point(232, 64)
         Me.Label13.Name = "Label13"
-        Me.Label13.Size = New System.Drawing.Size(276, 20)
+        Me.Label13.Size = New System.Drawing.Size(280, 20)
         Me.Label13.TabIndex = 107
         Me.Label13.Text = "Label13"
         '
@@ -205,7 +205,7 @@ Partial Class Vehiculos
         Me.Label14.ForeColor = System.Drawing.SystemColors.ControlText
         Me.Label14.Location = New System.Drawing.Point(232, 88)
         Me.Label14.Name = "Label14"
-        Me.Label14.Size = New System.Drawing.Size(276, 20)
+        Me.Label14.Size = New System.Drawing.Size(280, 20)
         Me.Label14.TabIndex = 110
         Me.Label14.Text = "Label14"
         '
@@ -237,7 +237,7 @@ Partial Class Vehiculos
         Me.Label15.ForeColor = System.Drawing.SystemColors.ControlText
         Me.Label15.Location = New System.Drawing.Point(232, 112)
         Me.Label15.Name = "Label15"
-        Me.Label15.Size = New System.Drawing.Size(276, 20)
+        Me.Label15.Size = New System.Drawing.Size(280, 20)
         Me.Label15.TabIndex = 113
         Me.Label15.Text = "Label15"
         '
@@ -269,7 +269,7 @@ Partial Class Vehiculos
         Me.Label16.ForeColor = System.Drawing.SystemColors.ControlText
         Me.Label16.Location = New System.Drawing.Point(232, 136)
         Me.Label16.Name = "Label16"
-        Me.Label16.Size = New System.Drawing.Size(276, 20)
+        Me.Label16.Size = New System.Drawing.Size(280, 20)
         Me.Label16.TabIndex = 116
         Me.Label16.Text = "Label16"
         '
