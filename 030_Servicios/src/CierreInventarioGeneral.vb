@@ -4,7 +4,7 @@ Imports System.Reflection.Assembly
 Imports QuaneRio
 
 Public Class CierreInventarioGeneral
-    Dim sentInventario As New Inventario
+    Dim sentInventario As New QuaneRio.Inventario
 
     Public Sub New()
         MyBase.New()

@@ -12,6 +12,8 @@ Partial Public Class DevolucionMateriales
     Private sentDevolucionMateriales As sentDevolucionMateriales.DevolucionMateriales
     Private dtCodigo, dtDescripcion As DataTable
     Private canDecimales As Integer
+    Private CargarDatos As Boolean = True
+    Private Color1, Color2 As String
     Dim actualizaDetalle, agregaDetalle As Boolean
 
 

@@ -404,7 +404,7 @@ Partial Public Class OrdenTrabajoManoObra
     ''' <summary>
     ''' Enter here adds the detail line and is marked handled, so the box does not receive it.
     ''' </summary>
-    Private Sub TextBox6_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TextBox6_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox6.KeyPress
         Dim keyAscii As Short = CShort(Asc(e.KeyChar))
         If InStr(StringCadena, Chr(keyAscii)) = 0 Then
             keyAscii = 0

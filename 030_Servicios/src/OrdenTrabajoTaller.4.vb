@@ -441,21 +441,21 @@ Partial Public Class OrdenTrabajoTaller
     Private Sub Fuente()
         ' An unchecked date picker has no date set, and the strikeout shows that.
         If Textbox8.Checked = False Then
-            Textbox8.Font = New Font("Microsoft Sans Serif", CDbl(TAMANO1) + 0.25, FontStyle.Strikeout)
+            Textbox8.Font = New Font("Microsoft Sans Serif", CSng(TAMANO1) + 0.25F, FontStyle.Strikeout)
         Else
-            Textbox8.Font = New Font("Microsoft Sans Serif", CDbl(TAMANO1) + 0.25, FontStyle.Regular)
+            Textbox8.Font = New Font("Microsoft Sans Serif", CSng(TAMANO1) + 0.25F, FontStyle.Regular)
         End If
 
         If TEXTBOX9.Checked = False Then
-            TEXTBOX9.Font = New Font("Microsoft Sans Serif", CDbl(TAMANO1) + 0.25, FontStyle.Strikeout)
+            TEXTBOX9.Font = New Font("Microsoft Sans Serif", CSng(TAMANO1) + 0.25F, FontStyle.Strikeout)
         Else
-            TEXTBOX9.Font = New Font("Microsoft Sans Serif", CDbl(TAMANO1) + 0.25, FontStyle.Regular)
+            TEXTBOX9.Font = New Font("Microsoft Sans Serif", CSng(TAMANO1) + 0.25F, FontStyle.Regular)
         End If
 
         If textbox22.Checked = False Then
-            textbox22.Font = New Font("Microsoft Sans Serif", CDbl(TAMANO1) + 0.25, FontStyle.Strikeout)
+            textbox22.Font = New Font("Microsoft Sans Serif", CSng(TAMANO1) + 0.25F, FontStyle.Strikeout)
         Else
-            textbox22.Font = New Font("Microsoft Sans Serif", CDbl(TAMANO1) + 0.25, FontStyle.Regular)
+            textbox22.Font = New Font("Microsoft Sans Serif", CSng(TAMANO1) + 0.25F, FontStyle.Regular)
         End If
     End Sub
 
