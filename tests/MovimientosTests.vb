@@ -1,0 +1,190 @@
+Imports Servicios
+
+''' <summary>
+''' The movement and process screens, driven through their own handlers: each test shows the
+''' form (not modal), fills its fields as a user would, runs the handler and reads back the
+''' database. The question boxes that a job ends in (MsgBox, frmMensaje) are answered by a timer.
+''' </summary>
+<Collection("BaseDeDatos")>
+Public Class MovimientosTests
+
+    Public Sub New(bd As BaseDeDatos)
+        Sesion.Ingresar()
+        Preparar()
+    End Sub
+
+#Region "Ayudas"
+
+    ' Rows the movements need: a document type with a numbering range for this workstation, a
+    ' concept, a spare part with cost, a customer, a receiver and today's rates.
+    Private Shared Sub Preparar()
+        Dim hoy As String = Today.ToString("yyyyMMdd")
+        Sql("IF NOT EXISTS (SELECT 1 FROM TIPOCOMPROBANTE WHERE CODCOMPROBANTE = 90) " & _
+            "INSERT INTO TIPOCOMPROBANTE (CODCOMPROBANTE, NUMTIPOCOMPRO, DESCOMPROBANTE, INVENTARIO, CODEMPRESA) VALUES (90, '90', 'MOVIMIENTO', 1, 1)")
+        Sql("IF NOT EXISTS (SELECT 1 FROM DETPC WHERE CODCOMPROBANTE = 90) " & _
+            "INSERT INTO DETPC (CODEMPRESA, CODSUCURSAL, CODCOMPROBANTE, IP, IMPRESORA, RANGO2, ULTIMO) VALUES (1, 1, 90, @IP, '', 999, 0)", "@IP", Principal.IpMaquina)
+        Sql("IF NOT EXISTS (SELECT 1 FROM CONCEPTO WHERE CODCONCEPTO = 90) " & _
+            "INSERT INTO CONCEPTO (CODCONCEPTO, NUMCONCEPTO, DESCONCEPTO, CODEMPRESA) VALUES (90, '90', 'AJUSTE DE PRUEBA', 1)")
+        Sql("IF NOT EXISTS (SELECT 1 FROM PRODUCTOS WHERE CODPRODUCTO = 90) " & _
+            "INSERT INTO PRODUCTOS (CODPRODUCTO, CODIGOBARRA, DESPRODUCTO, CODMONEDA, CODIVA, ULTIMOCOSTO, COSTOPP, PRODUCTOACTIVO, CONTROLASTOCK, CODEMPRESA) " & _
+            "VALUES (90, 'P90', 'FILTRO DE ACEITE', 1, 0, 10, 10, 1, 1, 1)")
+        Sql("IF NOT EXISTS (SELECT 1 FROM SUCURSAL WHERE CODSUCURSAL = 90) " & _
+            "INSERT INTO SUCURSAL (CODSUCURSAL, NUMSUCURSAL, DESSUCURSAL, CODEMPRESA) VALUES (90, '90', 'TALLER NORTE', 1)")
+        Sql("IF NOT EXISTS (SELECT 1 FROM CHOFERES WHERE CODCHOFER = 90) " & _
+            "INSERT INTO CHOFERES (CODCHOFER, NUMCHOFER, DESCHOFER, CODEMPRESA) VALUES (90, 'C90', 'JUAN PEREZ', 1)")
+        Sql("IF NOT EXISTS (SELECT 1 FROM VEHICULOS WHERE CODVEHICULO = 90) " & _
+            "INSERT INTO VEHICULOS (CODVEHICULO, NUMVEHICULO, DESVEHICULO, CODSUCURSAL, CODEMPRESA) VALUES (90, 'V90', 'CAMION 90', 1, 1)")
+        Sql("IF NOT EXISTS (SELECT 1 FROM COTIZACION WHERE FECHAMOVIMIENTO = CAST(@F AS DATETIME) AND CODMONEDA = 1) " & _
+            "INSERT INTO COTIZACION (CODMONEDA, FECHAMOVIMIENTO, FACTORVENTA, FACTORCOBRO, CODEMPRESA) VALUES (1, CAST(@F AS DATETIME), 1, 1, 1)", "@F", hoy)
+        Sql("IF NOT EXISTS (SELECT 1 FROM COTIZACION WHERE FECHAMOVIMIENTO = CAST(@F AS DATETIME) AND CODMONEDA = 2) " & _
+            "INSERT INTO COTIZACION (CODMONEDA, FECHAMOVIMIENTO, FACTORVENTA, FACTORCOBRO, CODEMPRESA) VALUES (2, CAST(@F AS DATETIME), 40, 40, 1)", "@F", hoy)
+    End Sub
+
+    Friend Shared Function Sql(ByVal texto As String, ByVal ParamArray parametros() As Object) As Object
+        Dim cnn As New SqlConnection
+        Dim ser As New BD.ABD
+        ser.Abrir(cnn)
+        Try
+            Dim cmd As New SqlCommand(texto, cnn)
+            For i As Integer = 0 To parametros.Length - 2 Step 2
+                cmd.Parameters.AddWithValue(CStr(parametros(i)), parametros(i + 1))
+            Next
+            Return cmd.ExecuteScalar()
+        Finally
+            ser.Cerrar(cnn)
+        End Try
+    End Function
+
+    ' Runs a method or handler of the form by name (most are private).
+    Friend Shared Function Llamar(ByVal f As Object, ByVal nombre As String, ByVal ParamArray args() As Object) As Object
+        Dim m = f.GetType().GetMethod(nombre, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic)
+        Try
+            Return m.Invoke(f, args)
+        Catch ex As Reflection.TargetInvocationException
+            Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(ex.InnerException).Throw()
+            Return Nothing
+        End Try
+    End Function
+
+    Friend Shared Function Campo(ByVal f As Object, ByVal nombre As String) As Object
+        Return f.GetType().GetField(nombre, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public).GetValue(f)
+    End Function
+
+    ' Answers every question box (MsgBox, frmMensaje) that opens while accion runs.
+    Friend Shared Sub Contestando(ByVal respuesta As DialogResult, ByVal accion As Action)
+        Dim reloj As New Timer With {.Interval = 50}
+        AddHandler reloj.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms
+                                       If f.Visible AndAlso f.Modal Then
+                                           If TypeOf f Is frmMensaje Then
+                                               f.DialogResult = If(respuesta = DialogResult.Yes, DialogResult.Yes, DialogResult.No)
+                                           Else
+                                               f.DialogResult = respuesta
+                                           End If
+                                           Exit For
+                                       End If
+                                   Next
+                               End Sub
+        reloj.Start()
+        Try
+            accion()
+        Finally
+            reloj.Stop()
+            reloj.Dispose()
+        End Try
+    End Sub
+
+    Private Shared Function Stock(ByVal producto As Long) As Decimal
+        Dim v As Object = Sql("SELECT SUM(CANTIDAD) FROM PRODUCTOSUCURSAL WHERE CODPRODUCTO = @P AND CODSUCURSAL = 1", "@P", producto)
+        Return If(IsDBNull(v), 0D, CDec(v))
+    End Function
+
+    Private Shared Function Aviso() As String
+        Return Principal.MDI.WinPopup1.WinPopupMensaje
+    End Function
+
+    Private Shared Sub Validar(ByVal f As Object, ByVal caja As String)
+        Llamar(f, caja & "_Validated", f, EventArgs.Empty)
+    End Sub
+
+#End Region
+
+#Region "Ajustes"
+
+    <Fact>
+    Public Sub AjusteNuevoConUnaLineaGrabaSubeElStockYAvanzaLaNumeracion()
+        Dim antes As Decimal = Stock(90)
+        Dim ultimo As Decimal = CDec(Sql("SELECT ULTIMO FROM DETPC WHERE CODCOMPROBANTE = 90"))
+        Using f As New Ajustes
+            f.Show()
+            f.cmdNuevo.PerformClick()
+            f.TextBox3.Text = "90" : Validar(f, "TextBox3")
+            f.TextBox7.Text = "90" : Validar(f, "TextBox7")
+            f.TextBox9.Text = "P90" : Validar(f, "TextBox9")
+            f.TxtMoneda3.Text = "3" : Validar(f, "TxtMoneda3")
+            Llamar(f, "agregarDetalle")
+            Contestando(DialogResult.No, Sub() f.cmdGrabar.PerformClick())
+            Assert.Equal("Registro grabado correctamente", Aviso())
+            Dim codigo As Long = CLng(f.TextBox1.Text)
+            Assert.Equal(ultimo + 1, CDec(Sql("SELECT NUMAJUSTE FROM AJUSTE WHERE CODAJUSTE = @C", "@C", codigo)))
+            Assert.Equal(ultimo + 1, CDec(Sql("SELECT ULTIMO FROM DETPC WHERE CODCOMPROBANTE = 90")))
+            Assert.Equal(antes + 3, Stock(90))
+        End Using
+    End Sub
+
+#End Region
+
+#Region "Inventario y transferencias"
+
+    <Fact>
+    Public Sub InventarioNuevoConUnaLineaGrabaConElNumeroSiguiente()
+        Dim ultimo As Decimal = CDec(Sql("SELECT ULTIMO FROM DETPC WHERE CODCOMPROBANTE = 90"))
+        Using f As New Inventario
+            f.Show()
+            f.cmdNuevo.PerformClick()
+            f.TextBox3.Text = "90" : Validar(f, "TextBox3")
+            f.TextBox9.Text = "P90" : Validar(f, "TextBox9")
+            f.TxtMoneda3.Text = "7" : Validar(f, "TxtMoneda3")
+            Llamar(f, "agregarDetalle")
+            Contestando(DialogResult.No, Sub() f.cmdGrabar.PerformClick())
+            Assert.Equal("Registro grabado correctamente", Aviso())
+            Dim codigo As Long = CLng(f.TextBox1.Text)
+            Assert.Equal(ultimo + 1, CDec(Sql("SELECT NUMINVENTARIO FROM INVENTARIO WHERE CODINVENTARIO = @C", "@C", codigo)))
+            Assert.Equal(7D, CDec(Sql("SELECT CANTIDAD FROM INVENTARIODETALLE WHERE CODINVENTARIO = @C", "@C", codigo)))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub InventarioSinComprobanteNoSeGraba()
+        Using f As New Inventario
+            f.Show()
+            f.cmdNuevo.PerformClick()
+            Dim antes As Object = Sql("SELECT COUNT(*) FROM INVENTARIO")
+            f.cmdGrabar.PerformClick()
+            Assert.Equal("Ingrese un comprobante", Aviso())
+            Assert.Equal(antes, Sql("SELECT COUNT(*) FROM INVENTARIO"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TransferenciaDeUnVehiculoAOtraSucursalSeGraba()
+        Using f As New Transferencias
+            f.Show()
+            f.cmdNuevo.PerformClick()
+            f.TextBox2.Text = "90" : Validar(f, "TextBox2")
+            f.TextBox3.Text = "90" : Validar(f, "TextBox3")
+            f.TextBox6.Text = "V90" : Validar(f, "TextBox6")
+            f.TextBox9.Text = "C90" : Validar(f, "TextBox9")
+            f.TxtMoneda3.Text = "1500"
+            Llamar(f, "agregarDetalle")
+            Contestando(DialogResult.No, Sub() f.cmdGrabar.PerformClick())
+            Assert.StartsWith("Registro grabado", Aviso())
+            Dim codigo As Long = CLng(f.TextBox8.Text)
+            Assert.Equal(90D, CDec(Sql("SELECT SUCURSALDESTINO FROM TRANFERENCIA WHERE CODTRANSFERENCIA = @C", "@C", codigo)))
+            Assert.Equal(90D, CDec(Sql("SELECT CODVEHICULO FROM TRANSFERENCIASDETALLETALLER WHERE CODTRANSFERENCIA = @C", "@C", codigo)))
+        End Using
+    End Sub
+
+#End Region
+
+End Class
