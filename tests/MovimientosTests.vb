@@ -30,6 +30,26 @@ Public Class MovimientosTests
             "VALUES (90, 'P90', 'FILTRO DE ACEITE', 1, 0, 10, 10, 1, 1, 1)")
         Sql("IF NOT EXISTS (SELECT 1 FROM SUCURSAL WHERE CODSUCURSAL = 90) " & _
             "INSERT INTO SUCURSAL (CODSUCURSAL, NUMSUCURSAL, DESSUCURSAL, CODEMPRESA) VALUES (90, '90', 'TALLER NORTE', 1)")
+        Sql("IF NOT EXISTS (SELECT 1 FROM IVA WHERE CODIVA = 90) " & _
+            "INSERT INTO IVA (CODIVA, NUMIVA, DESIVA, PORCENTAJEIVA, CODEMPRESA) VALUES (90, '90', 'IVA 10', 10, 1)")
+        Sql("IF NOT EXISTS (SELECT 1 FROM PRODUCTOS WHERE CODPRODUCTO = 91) " & _
+            "INSERT INTO PRODUCTOS (CODPRODUCTO, CODIGOBARRA, DESPRODUCTO, CODMONEDA, CODIVA, ULTIMOCOSTO, COSTOPP, PRODUCTOACTIVO, CONTROLASTOCK, CODEMPRESA) " & _
+            "VALUES (91, 'P91', 'BUJIA', 1, 90, 5, 5, 1, 1, 1)")
+        Sql("IF NOT EXISTS (SELECT 1 FROM PRODUCTOSUCURSAL WHERE CODPRODUCTO = 91) " & _
+            "INSERT INTO PRODUCTOSUCURSAL (CODPRODUCTO, CODSUCURSAL, CANTIDAD, STOCKINICIAL) VALUES (91, 1, 1000, 0)")
+        Sql("IF NOT EXISTS (SELECT 1 FROM TIPOCLIENTE WHERE CODTIPOCLIENTE = 90) " & _
+            "INSERT INTO TIPOCLIENTE (CODTIPOCLIENTE, NUMTIPOCLIENTE, DESTIPOCLIENTE, CODEMPRESA) VALUES (90, '90', 'TALLER', 1)")
+        Sql("IF NOT EXISTS (SELECT 1 FROM PRECIO WHERE CODPRODUCTO = 91) " & _
+            "INSERT INTO PRECIO (CODTIPOCLIENTE, CODSUCURSAL, CODPRODUCTO, CODEMPRESA, CODMONEDA, PRECIOVENTA) VALUES (90, 1, 91, 1, 1, 8)")
+        Sql("IF NOT EXISTS (SELECT 1 FROM OTTECNICO WHERE CODTECNICO = 90) " & _
+            "INSERT INTO OTTECNICO (CODTECNICO, NUMTECNICO, DESTECNICO, RECEPCION, CODEMPRESA) VALUES (90, 'T90', 'MECANICO UNO', 0, 1)")
+        Sql("IF NOT EXISTS (SELECT 1 FROM OTTECNICO WHERE CODTECNICO = 91) " & _
+            "INSERT INTO OTTECNICO (CODTECNICO, NUMTECNICO, DESTECNICO, RECEPCION, CODEMPRESA) VALUES (91, 'R91', 'RECEPCION UNO', 1, 1)")
+        Sql("IF NOT EXISTS (SELECT 1 FROM CLIENTES WHERE CODCLIENTE = 90) " & _
+            "INSERT INTO CLIENTES (CODCLIENTE, NUMCLIENTE, NOMBRE, APELLIDO, CODTIPOCLIENTE, CODEMPRESA) VALUES (90, 'CL90', 'ANA', 'GOMEZ', 90, 1)")
+        Sql("IF NOT EXISTS (SELECT 1 FROM OTCABECERA WHERE CODOT = 90) " & _
+            "INSERT INTO OTCABECERA (CODOT, CODSUCURSAL, CODCOMPROBANTE, CODTECNICO, CODCLIENTE, NUMOT, FECHAMOVIMIENTO, FECHAPROCESO, MARCA, MODELO, ESN, OBSERVACION, ESTADO, TOTALOT, CODEMPRESA) " & _
+            "VALUES (90, 1, 90, 91, 90, 9090, GETDATE(), GETDATE(), 'NOKIA', '1100', 'E90', 'NO ENCIENDE', 0, 1000, 1)")
         Sql("IF NOT EXISTS (SELECT 1 FROM CHOFERES WHERE CODCHOFER = 90) " & _
             "INSERT INTO CHOFERES (CODCHOFER, NUMCHOFER, DESCHOFER, CODEMPRESA) VALUES (90, 'C90', 'JUAN PEREZ', 1)")
         Sql("IF NOT EXISTS (SELECT 1 FROM VEHICULOS WHERE CODVEHICULO = 90) " & _
@@ -182,6 +202,70 @@ Public Class MovimientosTests
             Dim codigo As Long = CLng(f.TextBox8.Text)
             Assert.Equal(90D, CDec(Sql("SELECT SUCURSALDESTINO FROM TRANFERENCIA WHERE CODTRANSFERENCIA = @C", "@C", codigo)))
             Assert.Equal(90D, CDec(Sql("SELECT CODVEHICULO FROM TRANSFERENCIASDETALLETALLER WHERE CODTRANSFERENCIA = @C", "@C", codigo)))
+        End Using
+    End Sub
+
+#End Region
+
+#Region "Pedido y devolucion de materiales"
+
+    ' Saves a materials request of quantity of P91 for the work order 9090; returns its code.
+    Private Shared Function Pedir(ByVal cantidad As String) As Long
+        Using f As New PedidoMateriales
+            f.Show()
+            f.cmdNuevo.PerformClick()
+            f.TextBox2.Text = "90" : Validar(f, "TextBox2")
+            f.TextBox7.Text = "T90" : Validar(f, "TextBox7")
+            f.TextBox4.Text = "9090" : Validar(f, "TextBox4")
+            f.TextBox6.Text = "P91" : Validar(f, "TextBox6")
+            f.TxtMoneda3.Text = cantidad : Validar(f, "TxtMoneda3")
+            Llamar(f, "AgregarDetalle")
+            Contestando(DialogResult.No, Sub() f.cmdGrabar.PerformClick())
+            Assert.Equal("Comprobante no impreso", Aviso())
+        End Using
+        Return CLng(Sql("SELECT MAX(CODOTPEDIDO) FROM OTPEDIDOCABECERA"))
+    End Function
+
+    <Fact>
+    Public Sub PedidoDeMaterialesParaUnaOrdenGrabaYBajaElStock()
+        Dim antes As Decimal = Stock(91)
+        Dim codigo As Long = Pedir("4")
+        Assert.Equal(90D, CDec(Sql("SELECT CODOT FROM OTPEDIDOCABECERA WHERE CODOTPEDIDO = @C", "@C", codigo)))
+        Assert.Equal(4D, CDec(Sql("SELECT CANTIDAD FROM OTPEDIDODETALLE WHERE CODOTPEDIDO = @C", "@C", codigo)))
+        Assert.Equal(antes - 4, Stock(91))
+    End Sub
+
+    <Fact>
+    Public Sub DevolucionDeParteDeUnPedidoGrabaYDevuelveElStock()
+        Dim pedido As Long = Pedir("5")
+        Dim numero As String = CStr(Sql("SELECT NUMOTPEDIDO FROM OTPEDIDOCABECERA WHERE CODOTPEDIDO = @C", "@C", pedido))
+        Dim antes As Decimal = Stock(91)
+        Using f As New DevolucionMateriales
+            f.Show()
+            f.cmdNuevo.PerformClick()
+            f.TextBox2.Text = "90" : Validar(f, "TextBox2")
+            f.TextBox4.Text = numero : Validar(f, "TextBox4")
+            f.TextBox6.Text = "P91" : Validar(f, "TextBox6")
+            f.TxtMoneda3.Text = "2" : Validar(f, "TxtMoneda3")
+            Llamar(f, "AgregarDetalle")
+            Contestando(DialogResult.No, Sub() f.cmdGrabar.PerformClick())
+            Assert.Equal("Comprobante no impreso", Aviso())
+        End Using
+        Dim codigo As Long = CLng(Sql("SELECT MAX(CODOTDEVOLUCION) FROM OTDEVOLUCIONCABECERA"))
+        Assert.Equal(CDec(pedido), CDec(Sql("SELECT CODOTPEDIDO FROM OTDEVOLUCIONCABECERA WHERE CODOTDEVOLUCION = @C", "@C", codigo)))
+        Assert.Equal(2D, CDec(Sql("SELECT CANTIDAD FROM OTDEVOLUCIONDETALLE WHERE CODOTDEVOLUCION = @C", "@C", codigo)))
+        Assert.Equal(antes + 2, Stock(91))
+    End Sub
+
+    <Fact>
+    Public Sub PedidoSinOrdenNoSeGraba()
+        Using f As New PedidoMateriales
+            f.Show()
+            f.cmdNuevo.PerformClick()
+            f.TextBox2.Text = "90" : Validar(f, "TextBox2")
+            f.TextBox7.Text = "T90" : Validar(f, "TextBox7")
+            f.cmdGrabar.PerformClick()
+            Assert.Equal("Ingrese una Orden", Aviso())
         End Using
     End Sub
 

@@ -9,7 +9,7 @@ Partial Public Class DevolucionMateriales
     Inherits System.Windows.Forms.Form
 
 
-    Private sentDevolucionMateriales As sentDevolucionMateriales.DevolucionMateriales
+    Private sentDevolucionMateriales As New sentDevolucionMateriales.DevolucionMateriales
     Private dtCodigo, dtDescripcion As DataTable
     Private canDecimales As Integer
     Private CargarDatos As Boolean = True

@@ -1,6 +1,11 @@
 Partial Class DevolucionMateriales
     Inherits System.Windows.Forms.Form
 
+    Public Sub New()
+        MyBase.New()
+        InitializeComponent()
+    End Sub
+
     Friend WithEvents TxtMoneda5 As TxtMoneda.TxtMoneda
     Friend WithEvents TxtMoneda2 As TxtMoneda.TxtMoneda
     Friend WithEvents TxtMoneda1 As TxtMoneda.TxtMoneda
