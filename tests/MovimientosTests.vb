@@ -123,6 +123,16 @@ Public Class MovimientosTests
         Return Principal.MDI.WinPopup1.WinPopupMensaje
     End Function
 
+    ' The grids of the report window: one per table of the report's data.
+    Friend Shared Function Grillas(ByVal control As Control) As List(Of DataGridView)
+        Dim lista As New List(Of DataGridView)
+        If TypeOf control Is DataGridView Then lista.Add(CType(control, DataGridView))
+        For Each hijo As Control In control.Controls
+            lista.AddRange(Grillas(hijo))
+        Next
+        Return lista
+    End Function
+
     Private Shared Sub Validar(ByVal f As Object, ByVal caja As String)
         Llamar(f, caja & "_Validated", f, EventArgs.Empty)
     End Sub
@@ -266,6 +276,47 @@ Public Class MovimientosTests
             f.TextBox7.Text = "T90" : Validar(f, "TextBox7")
             f.cmdGrabar.PerformClick()
             Assert.Equal("Ingrese una Orden", Aviso())
+        End Using
+    End Sub
+
+#End Region
+
+#Region "Orden de trabajo del taller"
+
+    <Fact>
+    Public Sub OrdenDeTallerNuevaGrabaYSeImprimeEnLaVentanaDeInformes()
+        Using f As New OrdenTrabajoTaller
+            f.Show()
+            f.cmdNuevo.PerformClick()
+            f.TextBox1.Text = "OT-901" : Validar(f, "TextBox1")
+            f.TextBox11.Text = "1" : Validar(f, "TextBox11")
+            f.TextBox2.Text = "V90" : f.TextBox2.Tag = 90 : Validar(f, "TextBox2")
+            f.TextBox3.Text = "12000"
+            Validar(f, "TextBox15")
+            f.Fecha1.Text = Today.ToString("dd/MM/yyyy")
+            f.Fecha2.Text = Today.ToString("dd/MM/yyyy")
+            f.cmdGrabar.PerformClick()
+            Assert.Equal("Registro guardado correctamente", Aviso())
+            Assert.Equal(90D, CDec(Sql("SELECT CODVEHICULO FROM ORDENTRABAJOTALLER WHERE NUMORDENTALLER = 'OT-901'")))
+
+            f.TextBox1.Text = "OT-901"
+            f.cmdReporte.PerformClick()
+            Application.DoEvents()
+            Dim cabecera As DataGridView = Grillas(Principal.Ver)(0)
+            Assert.Equal("OT-901", cabecera.Rows(0).Cells("NUMORDENTALLER").Value)
+            Assert.Equal("CAMION 90", cabecera.Rows(0).Cells("DESVEHICULO").Value)
+            Principal.Ver.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub OrdenDeTallerSinVehiculoNoSeGraba()
+        Using f As New OrdenTrabajoTaller
+            f.Show()
+            f.cmdNuevo.PerformClick()
+            f.TextBox1.Text = "OT-902" : Validar(f, "TextBox1")
+            f.cmdGrabar.PerformClick()
+            Assert.Equal("Ingrese un Codigo Vehiculo", Aviso())
         End Using
     End Sub
 

@@ -5,7 +5,7 @@ Imports BD.Datos
 
 Partial Public Class OrdenTrabajoTaller
     Inherits System.Windows.Forms.Form
-    Dim sentordentrabajotaller As SentOrdenTrabajoTaller.SentOrdenTrabajoTaller
+    Dim sentordentrabajotaller As New SentOrdenTrabajoTaller.SentOrdenTrabajoTaller
 
 
 #Region "Pistas Tema Talleres"
