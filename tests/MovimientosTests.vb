@@ -53,7 +53,7 @@ Public Class MovimientosTests
         Sql("IF NOT EXISTS (SELECT 1 FROM CHOFERES WHERE CODCHOFER = 90) " & _
             "INSERT INTO CHOFERES (CODCHOFER, NUMCHOFER, DESCHOFER, CODEMPRESA) VALUES (90, 'C90', 'JUAN PEREZ', 1)")
         Sql("IF NOT EXISTS (SELECT 1 FROM VEHICULOS WHERE CODVEHICULO = 90) " & _
-            "INSERT INTO VEHICULOS (CODVEHICULO, NUMVEHICULO, DESVEHICULO, CODSUCURSAL, CODEMPRESA) VALUES (90, 'V90', 'CAMION 90', 1, 1)")
+            "INSERT INTO VEHICULOS (CODVEHICULO, NUMVEHICULO, DESVEHICULO, CODCHOFER, CODSUCURSAL, CODEMPRESA) VALUES (90, 'V90', 'CAMION 90', 90, 1, 1)")
         Sql("IF NOT EXISTS (SELECT 1 FROM COTIZACION WHERE FECHAMOVIMIENTO = CAST(@F AS DATETIME) AND CODMONEDA = 1) " & _
             "INSERT INTO COTIZACION (CODMONEDA, FECHAMOVIMIENTO, FACTORVENTA, FACTORCOBRO, CODEMPRESA) VALUES (1, CAST(@F AS DATETIME), 1, 1, 1)", "@F", hoy)
         Sql("IF NOT EXISTS (SELECT 1 FROM COTIZACION WHERE FECHAMOVIMIENTO = CAST(@F AS DATETIME) AND CODMONEDA = 2) " & _
@@ -317,6 +317,45 @@ Public Class MovimientosTests
             f.TextBox1.Text = "OT-902" : Validar(f, "TextBox1")
             f.cmdGrabar.PerformClick()
             Assert.Equal("Ingrese un Codigo Vehiculo", Aviso())
+        End Using
+    End Sub
+
+#End Region
+
+#Region "Procesos"
+
+    <Fact>
+    Public Sub CierreDeUnaOrdenPendienteYSuReapertura()
+        Sql("INSERT INTO ORDENTRABAJOTALLER (CODORDENTALLER, NUMORDENTALLER, CODVEHICULO, FECHAENTRADA, FECHASALIDA, CODEMPRESA) " & _
+            "VALUES (903, '903', 90, GETDATE(), GETDATE(), 1)")
+        Using f As New AutorizacionOrdenTrabajo
+            f.Show()
+            f.cmdBuscar.PerformClick()
+            Dim dt As DataTable = CType(Campo(f, "dtDetalle"), DataTable)
+            Dim fila As Integer = dt.Rows.IndexOf(dt.Select("NUMORDENTALLER = '903'")(0))
+            Dim celda As Rectangle = f.dgDetalle.GetCellBounds(fila, 0)
+            Llamar(f, "dgDetalle_MouseUp", f.dgDetalle, New MouseEventArgs(MouseButtons.Left, 1, celda.X + 2, celda.Y + 2, 0))
+            Contestando(DialogResult.Yes, Sub() f.cmdProcesar.PerformClick())
+            Assert.Equal("Proceso realizado correctamente", Aviso())
+        End Using
+        Assert.Equal(1, CInt(Sql("SELECT REVISADO FROM ORDENTRABAJOTALLER WHERE CODORDENTALLER = 903")))
+        Assert.False(IsDBNull(Sql("SELECT SALIDAREAL FROM ORDENTRABAJOTALLER WHERE CODORDENTALLER = 903")))
+
+        Using f As New AbrirOrdenTrabajo
+            f.Show()
+            f.TextBox3.Text = "903" : Validar(f, "TextBox3")
+            Contestando(DialogResult.Yes, Sub() f.bt_abrir.PerformClick())
+            Assert.Equal("Proceso realizado correctamente", Aviso())
+        End Using
+        Assert.True(IsDBNull(Sql("SELECT REVISADO FROM ORDENTRABAJOTALLER WHERE CODORDENTALLER = 903")))
+    End Sub
+
+    <Fact>
+    Public Sub AbrirUnaOrdenSinNumeroLoPide()
+        Using f As New AbrirOrdenTrabajo
+            f.Show()
+            f.bt_abrir.PerformClick()
+            Assert.Equal("Ingrese el Numero de la Orden de Trabajo", Aviso())
         End Using
     End Sub
 
