@@ -23,6 +23,8 @@ Public Class MovimientosTests
             "INSERT INTO TIPOCOMPROBANTE (CODCOMPROBANTE, NUMTIPOCOMPRO, DESCOMPROBANTE, INVENTARIO, CODEMPRESA) VALUES (90, '90', 'MOVIMIENTO', 1, 1)")
         Sql("IF NOT EXISTS (SELECT 1 FROM DETPC WHERE CODCOMPROBANTE = 90) " & _
             "INSERT INTO DETPC (CODEMPRESA, CODSUCURSAL, CODCOMPROBANTE, IP, IMPRESORA, RANGO2, ULTIMO) VALUES (1, 1, 90, @IP, '', 999, 0)", "@IP", Principal.IpMaquina)
+        Sql("IF NOT EXISTS (SELECT 1 FROM DETPC WHERE CODCOMPROBANTE = 90 AND CODSUCURSAL = 90) " & _
+            "INSERT INTO DETPC (CODEMPRESA, CODSUCURSAL, CODCOMPROBANTE, IP, IMPRESORA, RANGO2, ULTIMO) VALUES (1, 90, 90, @IP, '', 999, 0)", "@IP", Principal.IpMaquina)
         Sql("IF NOT EXISTS (SELECT 1 FROM CONCEPTO WHERE CODCONCEPTO = 90) " & _
             "INSERT INTO CONCEPTO (CODCONCEPTO, NUMCONCEPTO, DESCONCEPTO, CODEMPRESA) VALUES (90, '90', 'AJUSTE DE PRUEBA', 1)")
         Sql("IF NOT EXISTS (SELECT 1 FROM PRODUCTOS WHERE CODPRODUCTO = 90) " & _
@@ -30,6 +32,11 @@ Public Class MovimientosTests
             "VALUES (90, 'P90', 'FILTRO DE ACEITE', 1, 0, 10, 10, 1, 1, 1)")
         Sql("IF NOT EXISTS (SELECT 1 FROM SUCURSAL WHERE CODSUCURSAL = 90) " & _
             "INSERT INTO SUCURSAL (CODSUCURSAL, NUMSUCURSAL, DESSUCURSAL, CODEMPRESA) VALUES (90, '90', 'TALLER NORTE', 1)")
+        For Each p As Integer In New Integer() {92, 93}
+            Sql("IF NOT EXISTS (SELECT 1 FROM PRODUCTOS WHERE CODPRODUCTO = @P) " & _
+                "INSERT INTO PRODUCTOS (CODPRODUCTO, CODIGOBARRA, DESPRODUCTO, CODMONEDA, CODIVA, ULTIMOCOSTO, COSTOPP, PRODUCTOACTIVO, CONTROLASTOCK, CODEMPRESA) " & _
+                "VALUES (@P, 'P' + CAST(@P AS VARCHAR(10)), 'CORREA', 1, 0, 10, 10, 1, 1, 1)", "@P", p)
+        Next
         Sql("IF NOT EXISTS (SELECT 1 FROM IVA WHERE CODIVA = 90) " & _
             "INSERT INTO IVA (CODIVA, NUMIVA, DESIVA, PORCENTAJEIVA, CODEMPRESA) VALUES (90, '90', 'IVA 10', 10, 1)")
         Sql("IF NOT EXISTS (SELECT 1 FROM PRODUCTOS WHERE CODPRODUCTO = 91) " & _
@@ -114,6 +121,28 @@ Public Class MovimientosTests
         End Try
     End Sub
 
+    ' Picks, in the search window that opens while accion runs, the row whose description holds texto.
+    Friend Shared Sub Eligiendo(ByVal texto As String, ByVal accion As Action)
+        Dim reloj As New Timer With {.Interval = 50}
+        AddHandler reloj.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms
+                                       If TypeOf f Is BuscadoresGrilla AndAlso f.Visible Then
+                                           reloj.Stop()
+                                           CType(f, BuscadoresGrilla).txtBuscar.Text = texto
+                                           CType(f, BuscadoresGrilla).cmdAceptar.PerformClick()
+                                           Exit For
+                                       End If
+                                   Next
+                               End Sub
+        reloj.Start()
+        Try
+            accion()
+        Finally
+            reloj.Stop()
+            reloj.Dispose()
+        End Try
+    End Sub
+
     Private Shared Function Stock(ByVal producto As Long) As Decimal
         Dim v As Object = Sql("SELECT SUM(CANTIDAD) FROM PRODUCTOSUCURSAL WHERE CODPRODUCTO = @P AND CODSUCURSAL = 1", "@P", producto)
         Return If(IsDBNull(v), 0D, CDec(v))
@@ -182,6 +211,53 @@ Public Class MovimientosTests
             Assert.Equal(ultimo + 1, CDec(Sql("SELECT NUMINVENTARIO FROM INVENTARIO WHERE CODINVENTARIO = @C", "@C", codigo)))
             Assert.Equal(7D, CDec(Sql("SELECT CANTIDAD FROM INVENTARIODETALLE WHERE CODINVENTARIO = @C", "@C", codigo)))
         End Using
+    End Sub
+
+    ' Counts cantidad of producto in branch 90 in a new general or partial inventory.
+    Private Shared Sub Inventariar(ByVal producto As String, ByVal cantidad As String, ByVal general As Boolean)
+        Using f As New Inventario
+            f.Show()
+            f.cmdNuevo.PerformClick()
+            f.TextBox2.Text = "90" : Validar(f, "TextBox2")
+            f.TextBox3.Text = "90" : Validar(f, "TextBox3")
+            f.RadioButton1.Checked = general : f.RadioButton2.Checked = Not general
+            f.TextBox9.Text = producto : Validar(f, "TextBox9")
+            f.TxtMoneda3.Text = cantidad : Validar(f, "TxtMoneda3")
+            Llamar(f, "agregarDetalle")
+            Contestando(DialogResult.No, Sub() f.cmdGrabar.PerformClick())
+            Assert.StartsWith("Registro grabado", Aviso())
+        End Using
+    End Sub
+
+    Private Shared Function StockEn90(ByVal producto As Long) As Decimal
+        Return CDec(Sql("SELECT CANTIDAD FROM PRODUCTOSUCURSAL WHERE CODPRODUCTO = @P AND CODSUCURSAL = 90", "@P", producto))
+    End Function
+
+    <Fact>
+    Public Sub CierreDeInventarioGeneralDejaElStockContado()
+        Inventariar("P92", "11", True)
+        Using f As New CierreInventarioGeneral
+            f.Show()
+            f.TextBox2.Text = "90" : Validar(f, "TextBox2")
+            f.Fecha1.Text = Today.ToString("dd/MM/yyyy")
+            Contestando(DialogResult.Yes, Sub() f.cmdCierre.PerformClick())
+            Assert.Equal("Inventario General cerrado correctamente", Aviso())
+        End Using
+        Assert.Equal(11D, StockEn90(92))
+        Assert.Equal(0, CInt(Sql("SELECT COUNT(*) FROM INVENTARIO WHERE CODSUCURSAL = 90 AND TIPOINVENTARIO = 1 AND ESTADO = 0")))
+    End Sub
+
+    <Fact>
+    Public Sub CierreDeInventarioParcialDejaElStockContado()
+        Inventariar("P93", "6", False)
+        Using f As New CierreInventarioParcial
+            f.Show()
+            f.TextBox2.Text = "90" : Validar(f, "TextBox2")
+            f.Fecha1.Text = Today.ToString("dd/MM/yyyy")
+            Contestando(DialogResult.Yes, Sub() f.cmdCierre.PerformClick())
+            Assert.Equal("Inventario Parcial cerrado correctamente", Aviso())
+        End Using
+        Assert.Equal(6D, StockEn90(93))
     End Sub
 
     <Fact>
@@ -356,6 +432,33 @@ Public Class MovimientosTests
             f.Show()
             f.bt_abrir.PerformClick()
             Assert.Equal("Ingrese el Numero de la Orden de Trabajo", Aviso())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CotizacionDeUnaMonedaBuscadaSeGraba()
+        Using f As New Cotizacion
+            f.Show()
+            Eligiendo("DOLAR", Sub() Llamar(f, "TextBox1_KeyPress", f.TextBox1, New KeyPressEventArgs("*"c)))
+            Assert.Equal(2, CInt(f.TextBox1.Tag))
+            Assert.Equal("DOLAR", f.Label2.Text)
+            f.Fecha1.Text = "02/01/2020"
+            f.TxtMoneda1.Text = "42" : f.TxtMoneda2.Text = "43"
+            Llamar(f, "AgregarCotizacion")
+            Assert.Equal("Registro guardado correctamente", Aviso())
+        End Using
+        Assert.Equal(42D, CDec(Sql("SELECT FACTORCOBRO FROM COTIZACION WHERE CODMONEDA = 2 AND FECHAMOVIMIENTO = CAST('20200102' AS DATETIME)")))
+        Assert.Equal(43D, CDec(Sql("SELECT FACTORVENTA FROM COTIZACION WHERE CODMONEDA = 2 AND FECHAMOVIMIENTO = CAST('20200102' AS DATETIME)")))
+    End Sub
+
+    <Fact>
+    Public Sub CotizacionSinFactorNoSeGraba()
+        Using f As New Cotizacion
+            f.Show()
+            f.TextBox1.Text = "2" : Validar(f, "TextBox1")
+            f.Fecha1.Text = "03/01/2020"
+            Llamar(f, "AgregarCotizacion")
+            Assert.Equal("Ingrese un factor", Aviso())
         End Using
     End Sub
 
