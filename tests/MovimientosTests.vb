@@ -57,6 +57,14 @@ Public Class MovimientosTests
         Sql("IF NOT EXISTS (SELECT 1 FROM OTCABECERA WHERE CODOT = 90) " & _
             "INSERT INTO OTCABECERA (CODOT, CODSUCURSAL, CODCOMPROBANTE, CODTECNICO, CODCLIENTE, NUMOT, FECHAMOVIMIENTO, FECHAPROCESO, MARCA, MODELO, ESN, OBSERVACION, ESTADO, TOTALOT, CODEMPRESA) " & _
             "VALUES (90, 1, 90, 91, 90, 9090, GETDATE(), GETDATE(), 'NOKIA', '1100', 'E90', 'NO ENCIENDE', 0, 1000, 1)")
+        Sql("IF NOT EXISTS (SELECT 1 FROM OTCABECERA WHERE CODOT = 91) " & _
+            "INSERT INTO OTCABECERA (CODOT, CODSUCURSAL, CODCOMPROBANTE, CODTECNICO, CODCLIENTE, NUMOT, FECHAMOVIMIENTO, FECHAPROCESO, MARCA, MODELO, ESN, OBSERVACION, ESTADO, TOTALOT, CODEMPRESA) " & _
+            "VALUES (91, 1, 90, 91, 90, 9091, GETDATE(), GETDATE(), 'MOTOROLA', 'V3', 'E91', 'PANTALLA ROTA', 0, 0, 1)")
+        Sql("IF NOT EXISTS (SELECT 1 FROM OTCABECERA WHERE CODOT = 92) " & _
+            "INSERT INTO OTCABECERA (CODOT, CODSUCURSAL, CODCOMPROBANTE, CODTECNICO, CODCLIENTE, NUMOT, FECHAMOVIMIENTO, FECHAPROCESO, MARCA, MODELO, ESN, OBSERVACION, ESTADO, TOTALOT, CODEMPRESA) " & _
+            "VALUES (92, 1, 90, 91, 90, 9092, GETDATE(), GETDATE(), 'SIEMENS', 'C35', 'E92', 'NO CARGA', 0, 1000, 1)")
+        Sql("IF NOT EXISTS (SELECT 1 FROM OTPROBLEMASOLUCION WHERE CODOT = 92) " & _
+            "INSERT INTO OTPROBLEMASOLUCION (CODDETALLE, CODOT, DESCRIPCION, PRECIO, PORCENTAJEIVA, CODMONEDA, CODEMPRESA) VALUES (1, 92, 'CAMBIO DE CONECTOR', 1000, 0, 1, 1)")
         Sql("IF NOT EXISTS (SELECT 1 FROM CHOFERES WHERE CODCHOFER = 90) " & _
             "INSERT INTO CHOFERES (CODCHOFER, NUMCHOFER, DESCHOFER, CODEMPRESA) VALUES (90, 'C90', 'JUAN PEREZ', 1)")
         Sql("IF NOT EXISTS (SELECT 1 FROM VEHICULOS WHERE CODVEHICULO = 90) " & _
@@ -460,6 +468,50 @@ Public Class MovimientosTests
             Llamar(f, "AgregarCotizacion")
             Assert.Equal("Ingrese un factor", Aviso())
         End Using
+    End Sub
+
+#End Region
+
+#Region "Solucion y mano de obra de una orden"
+
+    <Fact>
+    Public Sub SolucionDeUnaOrdenBuscadaSeGrabaYSaleEnSuInforme()
+        Using f As New OrdenTrabajoSolucion
+            f.Show()
+            Eligiendo("9091", Sub() f.cmdBuscar.PerformClick())
+            Assert.Equal(91, CInt(Val(f.Tag)))
+            Contestando(DialogResult.Yes, Sub() f.cmdModificar.PerformClick())
+            f.TextBox6.Text = "CAMBIO DE PANTALLA"
+            f.TextBox10.Text = "1" : Validar(f, "TextBox10")
+            f.TextBox11.Text = "10" : Validar(f, "TextBox11")
+            f.TxtMoneda1.Text = "150"
+            Llamar(f, "AgregarDetalle")
+            Contestando(DialogResult.No, Sub() f.cmdGrabar.PerformClick())
+        End Using
+        Assert.Equal(150D, CDec(Sql("SELECT PRECIO FROM OTPROBLEMASOLUCION WHERE CODOT = 91")))
+        Dim informe As DataSet = Principal.informe.ImpOrdenTrabajoSolucion(91)
+        Assert.Equal("PANTALLA ROTA", informe.Tables("CABECERA").Rows(0)("OBSERVACION"))
+        Assert.Equal("CAMBIO DE PANTALLA", informe.Tables("SOLUCION").Rows(0)("DESCRIPCION"))
+    End Sub
+
+    <Fact>
+    Public Sub ManoDeObraDeUnaOrdenSeAgregaConEnterYSeGraba()
+        Using f As New OrdenTrabajoManoObra
+            f.Show()
+            Eligiendo("9092", Sub() f.cmdBuscar.PerformClick())
+            Eligiendo("MECANICO UNO", Sub() f.cmdModificar.PerformClick())
+            Assert.Equal(90, CInt(Val(f.TextBox5.Tag)))
+            f.Fecha3.Text = Today.ToString("dd/MM/yyyy")
+            f.TxtMoneda2.Text = "2"
+            f.TxtMoneda1.Text = "300"
+            f.TextBox6.Text = "DESARME Y LIMPIEZA"
+            Llamar(f, "TextBox6_KeyPress", f.TextBox6, New KeyPressEventArgs(ChrW(13)))
+            Contestando(DialogResult.No, Sub() f.cmdGrabar.PerformClick())
+            Assert.Equal("Comprobante no impreso", Aviso())
+        End Using
+        Assert.Equal(300D, CDec(Sql("SELECT IMPORTE FROM OTMANOOBRA WHERE CODOT = 92 AND CODTECNICO = 90")))
+        Dim informe As DataSet = Principal.informe.ImpOrdenTrabajoManoObra(92)
+        Assert.Equal("DESARME Y LIMPIEZA", informe.Tables("MANOOBRA").Rows(0)("DESCRIPCION"))
     End Sub
 
 #End Region
