@@ -1,7 +1,7 @@
 ''' <summary>
-''' Report "Control de Carga de Compras": the compras loaded, with their supplier and total, within the branch, voucher type, number, currency and
-''' date ranges, shown in VerInformes. An empty code leaves that end open; both dates are
-''' required.
+''' Report "Control de Carga de Compras": the compras loaded, with their supplier and total, within
+''' the branch, voucher type, number, currency and date ranges, shown in VerInformes. An empty code
+''' leaves that end open; both dates are required.
 ''' </summary>
 Partial Public Class ControlCargaCompras
 

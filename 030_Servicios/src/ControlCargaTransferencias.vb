@@ -1,7 +1,7 @@
 ''' <summary>
-''' Report "Control de Carga de Transferencias": the transferencias loaded, with their count of lines, within the branch, voucher type, number, currency and
-''' date ranges, shown in VerInformes. An empty code leaves that end open; both dates are
-''' required.
+''' Report "Control de Carga de Transferencias": the transferencias loaded, with their count of
+''' lines, within the branch, voucher type, number, currency and date ranges, shown in VerInformes.
+''' An empty code leaves that end open; both dates are required.
 ''' </summary>
 Partial Public Class ControlCargaTransferencias
 
@@ -175,8 +175,8 @@ Partial Public Class ControlCargaTransferencias
     End Sub
 
     ''' <summary>
-    ''' Codes are compared as text, the numbers as numbers. Both dates are required and the hasta may not
-    ''' come before the desde.
+    ''' Codes are compared as text, the numbers as numbers. Both dates are required and the hasta
+    ''' may not come before the desde.
     ''' </summary>
     Public Function Validaciones() As Boolean
         If TextBox1.Text.Trim.Length <> 0 And TextBox2.Text.Trim.Length <> 0 Then

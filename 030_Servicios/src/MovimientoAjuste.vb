@@ -1,6 +1,6 @@
 ''' <summary>
-''' Report "Movimiento de Ajustes": the product lines of the ajustes within the branch, product and date ranges, shown in
-''' VerInformes. An empty code leaves that end open; both dates are required.
+''' Report "Movimiento de Ajustes": the product lines of the ajustes within the branch, product and
+''' date ranges, shown in VerInformes. An empty code leaves that end open; both dates are required.
 ''' </summary>
 Partial Public Class MovimientoAjuste
 

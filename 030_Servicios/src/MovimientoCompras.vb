@@ -1,6 +1,6 @@
 ''' <summary>
-''' Report "Movimiento de Compras": the product lines of the compras within the branch, product and date ranges, shown in
-''' VerInformes. An empty code leaves that end open; both dates are required.
+''' Report "Movimiento de Compras": the product lines of the compras within the branch, product and
+''' date ranges, shown in VerInformes. An empty code leaves that end open; both dates are required.
 ''' </summary>
 Partial Public Class MovimientoCompras
 

@@ -1,6 +1,7 @@
 ''' <summary>
-''' Report "Movimiento de Productos por Devolución": the product lines of the devoluciones de materiales within the branch, product and date ranges, shown in
-''' VerInformes. An empty code leaves that end open; both dates are required.
+''' Report "Movimiento de Productos por Devolución": the product lines of the devoluciones de
+''' materiales within the branch, product and date ranges, shown in VerInformes. An empty code
+''' leaves that end open; both dates are required.
 ''' </summary>
 Partial Public Class MovimientoDevolucionMateriales
 

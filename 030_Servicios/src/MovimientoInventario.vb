@@ -1,6 +1,7 @@
 ''' <summary>
-''' Report "Movimiento de Inventario": the product lines of the inventarios within the branch, product and date ranges, shown in
-''' VerInformes. An empty code leaves that end open; both dates are required.
+''' Report "Movimiento de Inventario": the product lines of the inventarios within the branch,
+''' product and date ranges, shown in VerInformes. An empty code leaves that end open; both dates
+''' are required.
 ''' </summary>
 Partial Public Class MovimientoInventario
 

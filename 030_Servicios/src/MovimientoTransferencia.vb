@@ -1,6 +1,7 @@
 ''' <summary>
-''' Report "Movimiento de Transferencias": the vehicles transferred (the branch is the origin) within the branch, vehicle and date ranges, shown in
-''' VerInformes. An empty code leaves that end open; both dates are required.
+''' Report "Movimiento de Transferencias": the vehicles transferred (the branch is the origin)
+''' within the branch, vehicle and date ranges, shown in VerInformes. An empty code leaves that end
+''' open; both dates are required.
 ''' </summary>
 Partial Public Class MovimientoTransferencia
 
