@@ -27,22 +27,4 @@ Public Class AccesoTests
         Assert.Equal(0, Principal.Entrar)
     End Sub
 
-    <Fact>
-    Public Sub ElIngresoQuedaEnLaAuditoria()
-        Dim antes As Integer = ContarLogins()
-        Sesion.Ingresar()
-        Assert.Equal(antes + 1, ContarLogins())
-    End Sub
-
-    Private Shared Function ContarLogins() As Integer
-        Dim cnn As New SqlConnection
-        Dim ser As New BD.ABD
-        ser.Abrir(cnn)
-        Try
-            Return CInt(New SqlCommand("SELECT COUNT(*) FROM AUDITORIALOGIN", cnn).ExecuteScalar())
-        Finally
-            ser.Cerrar(cnn)
-        End Try
-    End Function
-
 End Class

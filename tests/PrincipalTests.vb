@@ -1,0 +1,71 @@
+Imports Servicios
+
+''' <summary>
+''' What Principal reads at start-up from a fresh database, and the look it gives the screens.
+''' </summary>
+<Collection("BaseDeDatos")>
+Public Class PrincipalTests
+
+    Public Sub New(bd As BaseDeDatos)
+    End Sub
+
+    <Fact>
+    Public Sub ElSistemaTallerTieneSuFechaDeActualizacionYLaEmpresaSusParametros()
+        Dim codSistema As Long = Principal.funcion.Validar_Tabla("CODSISTEMAS", "SISTEMAS", "DESSISTEMAS", "TALLER", 1)
+        Assert.Equal(1L, codSistema)
+        Dim dr As SqlDataReader = Principal.funcion.FechaSistema(codSistema, 1)
+        Try
+            Assert.True(dr.Read())
+            Assert.IsType(Of Date)(dr("FECHAACTUALIZACION"))
+        Finally
+            dr.Close()
+        End Try
+
+        Dim parametros As SqlDataReader = New SentParametros.ConParametros().BuscarParametro(1)
+        Try
+            Assert.True(parametros.Read())
+            Assert.Equal("0", parametros("CUENTACOMPRA").ToString)
+        Finally
+            parametros.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AsignarEventosDaAlFormularioLasLetrasYElSeparadorDeLaConfiguracion()
+        Sesion.Ingresar()
+        Using f As New Form
+            Dim texto As New TextBox, boton As New Button, fecha As New Fecha.Fecha
+            f.Controls.AddRange({texto, boton, fecha})
+            Principal.TAMANO1 = "10"
+            Principal.CONCOLOR3 = "200,10,20"
+            Principal.AsignarEventos(f)
+            Assert.Equal(10.25F, texto.Font.Size)
+            Assert.Equal(Color.FromArgb(200, 10, 20), boton.ForeColor)
+            Assert.Equal("/", fecha.Separador)
+        End Using
+        Principal.CargarConfiguraciones()
+    End Sub
+
+    <Fact>
+    Public Sub ElIngresoGuardaLaMacDeLaMaquina()
+        Sesion.Ingresar()
+        Dim esperada As String = ""
+        For Each nic In Net.NetworkInformation.NetworkInterface.GetAllNetworkInterfaces()
+            If nic.OperationalStatus = Net.NetworkInformation.OperationalStatus.Up AndAlso nic.NetworkInterfaceType <> Net.NetworkInformation.NetworkInterfaceType.Loopback _
+               AndAlso nic.GetIPProperties().UnicastAddresses.Count > 0 AndAlso nic.GetPhysicalAddress().GetAddressBytes().Length > 0 Then
+                esperada = String.Join(":", nic.GetPhysicalAddress().GetAddressBytes().Select(Function(b) b.ToString("X2")))
+                Exit For
+            End If
+        Next
+        Dim cnn As New SqlConnection
+        Dim ser As New BD.ABD
+        ser.Abrir(cnn)
+        Try
+            Dim mac = New SqlCommand("SELECT TOP 1 MAC FROM AUDITORIALOGIN ORDER BY CODIGO DESC", cnn).ExecuteScalar()
+            Assert.Equal(esperada, mac.ToString)
+        Finally
+            ser.Cerrar(cnn)
+        End Try
+    End Sub
+
+End Class
