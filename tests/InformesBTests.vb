@@ -174,17 +174,6 @@ Public Class InformesBTests
         Return Nothing
     End Function
 
-    Private Shared Sub Ejecutar(ByVal sql As String)
-        Dim cnn As New SqlConnection
-        Dim ser As New BD.ABD
-        ser.Abrir(cnn)
-        Try
-            Call New SqlCommand(sql, cnn).ExecuteNonQuery()
-        Finally
-            ser.Cerrar(cnn)
-        End Try
-    End Sub
-
     Private Shared Function Tabla(ByVal columnas As String, ParamArray filas()() As Object) As DataTable
         Dim t As New DataTable
         For Each c In columnas.Split(","c)
@@ -196,59 +185,76 @@ Public Class InformesBTests
         Return t
     End Function
 
+    ''' <summary>The code of a catalog row by its number.</summary>
+    Private Shared Function Codigo(ByVal campoCodigo As String, ByVal tabla As String, ByVal campoNumero As String, ByVal numero As String) As Long
+        Return Principal.funcion.Validar_Tabla(campoCodigo, tabla, campoNumero, numero, 1)
+    End Function
+
     ''' <summary>
-    ''' Catalog rows and this workstation's voucher counters, then in each kind of movement: one inside the range (IB1, 10/03/2024, a line
-    ''' of INFB-A or IBV1 and a line of INFB-C or IBV3 outside the codes), one on 20/03/2024 and one
-    ''' in branch IB2.
+    ''' The catalog rows and this workstation's voucher ranges, then in each kind of movement: one
+    ''' inside the range (IB1, 10/03/2024, a line of INFB-A or IBV1 and a line of INFB-C or IBV3
+    ''' outside the codes), one on 20/03/2024 and one in branch IB2.
     ''' </summary>
     Private Shared Sub Preparar()
-        Ejecutar("INSERT INTO SUCURSAL (CODSUCURSAL, NUMSUCURSAL, DESSUCURSAL, CODEMPRESA) VALUES (8101, 'IB1', 'SUCURSAL IB1', 1) " &
-                 "INSERT INTO SUCURSAL (CODSUCURSAL, NUMSUCURSAL, DESSUCURSAL, CODEMPRESA) VALUES (8102, 'IB2', 'SUCURSAL IB2', 1) " &
-                 "INSERT INTO TIPOCOMPROBANTE (CODCOMPROBANTE, NUMTIPOCOMPRO, DESCOMPROBANTE, CODEMPRESA) VALUES (8101, 'IBC', 'COMPROBANTE IB', 1) " &
-                 "INSERT INTO CONCEPTO (CODCONCEPTO, NUMCONCEPTO, DESCONCEPTO, CODEMPRESA) VALUES (8101, 'IBC', 'CONCEPTO IB', 1) " &
-                 "INSERT INTO PROVEEDOR (CODPROVEEDOR, NUMPROVEEDOR, NOMBRE, CODEMPRESA) VALUES (8101, 'IBP', 'PROVEEDOR IB', 1) " &
-                 "INSERT INTO CHOFERES (CODCHOFER, NUMCHOFER, DESCHOFER, CODEMPRESA) VALUES (8101, 'IBCH', 'CHOFER IB', 1) " &
-                 "INSERT INTO PRODUCTOS (CODPRODUCTO, CODIGOBARRA, DESPRODUCTO, CODMONEDA, CODEMPRESA) VALUES (8101, 'INFB-A', 'PRODUCTO A', 1, 1) " &
-                 "INSERT INTO PRODUCTOS (CODPRODUCTO, CODIGOBARRA, DESPRODUCTO, CODMONEDA, CODEMPRESA) VALUES (8103, 'INFB-C', 'PRODUCTO C', 1, 1) " &
-                 "INSERT INTO VEHICULOS (CODVEHICULO, NUMVEHICULO, DESVEHICULO, CODCHOFER, CODEMPRESA) VALUES (8101, 'IBV1', 'VEHICULO 1', 8101, 1) " &
-                 "INSERT INTO VEHICULOS (CODVEHICULO, NUMVEHICULO, DESVEHICULO, CODCHOFER, CODEMPRESA) VALUES (8103, 'IBV3', 'VEHICULO 3', 8101, 1) " &
-                 "INSERT INTO DETPC (CODEMPRESA, CODSUCURSAL, CODCOMPROBANTE, IP, ULTIMO) VALUES (1, 8101, 8101, '127.0.0.1', 0) " &
-                 "INSERT INTO DETPC (CODEMPRESA, CODSUCURSAL, CODCOMPROBANTE, IP, ULTIMO) VALUES (1, 8102, 8101, '127.0.0.1', 0)")
+        Dim usuario As Long = Principal.UsuCodigo
+        Dim ip As String = Principal.IpMaquina
+        Assert.True(New SentSucursal.Sucursal().Insertar("IB1", "SUCURSAL IB1", 0, "", "", usuario, 1))
+        Assert.True(New SentSucursal.Sucursal().Insertar("IB2", "SUCURSAL IB2", 0, "", "", usuario, 1))
+        Dim suc1 As Long = Codigo("CODSUCURSAL", "SUCURSAL", "NUMSUCURSAL", "IB1")
+        Dim suc2 As Long = Codigo("CODSUCURSAL", "SUCURSAL", "NUMSUCURSAL", "IB2")
+        Assert.True(New SentTipoComprobante.TipoComprobante().Insertar("IBC", "COMPROBANTE IB", "0", "0", "0", "0", "0", "0", "0", "0", "0", "1", "0", usuario, 1))
+        Dim comp As Long = Codigo("CODCOMPROBANTE", "TIPOCOMPROBANTE", "NUMTIPOCOMPRO", "IBC")
+        Assert.True(New SentRangoComprobante.RangoComprobante().Insertar(suc1, comp, ip, "", 1, 999, 0, usuario, 1))
+        Assert.True(New SentRangoComprobante.RangoComprobante().Insertar(suc2, comp, ip, "", 1, 999, 0, usuario, 1))
+        Assert.True(New SentConcepto.Concepto().Insertar("IBC", "CONCEPTO IB", usuario, 1))
+        Dim concepto As Long = Codigo("CODCONCEPTO", "CONCEPTO", "NUMCONCEPTO", "IBC")
+        Assert.True(New SentChoferes.SentChoferes().Insertar("IBCH", "CHOFER IB", usuario, 1))
+        Dim chofer As Long = Codigo("CODCHOFER", "CHOFERES", "NUMCHOFER", "IBCH")
+        For Each v In {"IBV1", "IBV3"}
+            Assert.True(New SentVehiculos.SentVehiculos().Insertar(v, 0, chofer, "VEHICULO " & v, "", "", suc1, "", "", "", "", 0, 0, usuario, 1))
+        Next
+        Dim v1 As Long = Codigo("CODVEHICULO", "VEHICULOS", "NUMVEHICULO", "IBV1")
+        Dim v3 As Long = Codigo("CODVEHICULO", "VEHICULOS", "NUMVEHICULO", "IBV3")
+        For Each barra In {"INFB-A", "INFB-C"}
+            Assert.True(New SentProducto.Producto().Insertar(barra, "", 0, 0, 0, 0, "", "", "", "", 0, 0, "0", 1, 0, "0", "0", "0",
+                "Repuesto " & barra, "01/01/2005", 1, "10", "0", "0", "0", "0", "", "", "", "", usuario, 1, "0", 1))
+        Next
+        Dim a As Long = Codigo("CODPRODUCTO", "PRODUCTOS", "CODIGOBARRA", "INFB-A")
+        Dim c As Long = Codigo("CODPRODUCTO", "PRODUCTOS", "CODIGOBARRA", "INFB-C")
 
-        Dim ip As String = "127.0.0.1"
-        Dim movimientos() As Object = {New Object() {8101, "10/03/2024", True}, New Object() {8101, "20/03/2024", False}, New Object() {8102, "10/03/2024", False}}
+        Dim movimientos() As Object = {New Object() {suc1, "10/03/2024", True}, New Object() {suc1, "20/03/2024", False}, New Object() {suc2, "10/03/2024", False}}
         For Each m As Object() In movimientos
             Dim sucursal As Long = m(0)
             Dim fecha As String = m(1)
             Dim dentro As Boolean = m(2)
 
-            Dim pedido = Tabla("CODPRODUCTO,CANTIDAD,PRECIO,COSTOULTIMO,COSTOPP,PORCENTAJEIVA,ESTADO,CODMONEDA", New Object() {8101, "3", "0", "0", "0", "0", 0, 1})
-            If dentro Then pedido.Rows.Add(8103, "9", "0", "0", "0", "0", 0, 1)
-            Assert.True(New SentPedidoMateriales.PedidoMateriales().Insertar(fecha, 0, 0, 1, "1", "1", pedido, ip, sucursal, 8101, 1, 1))
+            Dim pedido = Tabla("CODPRODUCTO,CANTIDAD,PRECIO,COSTOULTIMO,COSTOPP,PORCENTAJEIVA,ESTADO,CODMONEDA", New Object() {a, "3", "0", "0", "0", "0", 0, 1})
+            If dentro Then pedido.Rows.Add(c, "9", "0", "0", "0", "0", 0, 1)
+            Assert.True(New SentPedidoMateriales.PedidoMateriales().Insertar(fecha, 0, 0, 1, "1", "1", pedido, ip, sucursal, comp, usuario, 1))
 
-            Dim devolucion = Tabla("CODPRODUCTO,CANTIDAD,COSTOULTIMO,COSTOPP,PORCENTAJEIVA,CODMONEDA", New Object() {8101, "4", "0", "0", "0", 1})
-            If dentro Then devolucion.Rows.Add(8103, "9", "0", "0", "0", 1)
-            Assert.True(New sentDevolucionMateriales.DevolucionMateriales().Insertar(fecha, 0, 1, "1", "1", devolucion, ip, sucursal, 8101, 1, 1))
+            Dim devolucion = Tabla("CODPRODUCTO,CANTIDAD,COSTOULTIMO,COSTOPP,PORCENTAJEIVA,CODMONEDA", New Object() {a, "4", "0", "0", "0", 1})
+            If dentro Then devolucion.Rows.Add(c, "9", "0", "0", "0", 1)
+            Assert.True(New sentDevolucionMateriales.DevolucionMateriales().Insertar(fecha, 0, 1, "1", "1", devolucion, ip, sucursal, comp, usuario, 1))
 
-            Dim ajuste = Tabla("Codproducto,Cantidad,costopromedio,Costo", New Object() {8101, "5", "0", "0"})
-            If dentro Then ajuste.Rows.Add(8103, "9", "0", "0")
-            Assert.NotEqual(0L, New SentAjustes.Ajustes().Insertar(1, 1, 1, sucursal, 8101, "", fecha, "1", "1", 8101, 1, "0", ajuste, ip))
+            Dim ajuste = Tabla("Codproducto,Cantidad,costopromedio,Costo", New Object() {a, "5", "0", "0"})
+            If dentro Then ajuste.Rows.Add(c, "9", "0", "0")
+            Assert.NotEqual(0L, New SentAjustes.Ajustes().Insertar(1, usuario, 1, sucursal, comp, "", fecha, "1", "1", concepto, 1, "0", ajuste, ip))
 
-            Dim inventario = Tabla("CodProducto,Cantidad,CostoPromedio", New Object() {8101, "6", "0"})
-            If dentro Then inventario.Rows.Add(8103, "9", "0")
-            Assert.NotEqual(0L, New QuaneRio.Inventario().Insertar(1, 1, 1, sucursal, 8101, "", fecha, "0", "1", "1", 0, inventario, ip))
+            Dim inventario = Tabla("CodProducto,Cantidad,CostoPromedio", New Object() {a, "6", "0"})
+            If dentro Then inventario.Rows.Add(c, "9", "0")
+            Assert.NotEqual(0L, New QuaneRio.Inventario().Insertar(1, usuario, 1, sucursal, comp, "", fecha, "0", "1", "1", 0, inventario, ip))
 
-            Dim transferencia = Tabla("Codproducto,CodChofer,Cantidad", New Object() {8101, 8101, "1"})
-            If dentro Then transferencia.Rows.Add(8103, 8101, "1")
-            Dim destino As Long = If(sucursal = 8101, 8102, 8101)
-            Assert.NotEqual(0L, New SentTransferencias.Transferencias().Insertar(sucursal, destino, 8101, "", fecha, 1, "1", "1", 1, 1, transferencia, ip, "0"))
+            Dim transferencia = Tabla("Codproducto,CodChofer,Cantidad", New Object() {v1, chofer, "1"})
+            If dentro Then transferencia.Rows.Add(v3, chofer, "1")
+            Dim destino As Long = If(sucursal = suc1, suc2, suc1)
+            Assert.NotEqual(0L, New SentTransferencias.Transferencias().Insertar(sucursal, destino, comp, "", fecha, 1, "1", "1", 1, usuario, transferencia, ip, "0"))
 
             Dim columnas = "Codproducto,cantidad,costo,costoBruto,UltimoCosto,poriva,FactorPromedio,CostoPPMaestro,Costopp,sugemayo,sugedeta"
-            Dim compra = Tabla(columnas, New Object() {8101, "7", "10", "10", "10", "0", "10", "10", "10", "", ""})
-            If dentro Then compra.Rows.Add(8103, "9", "10", "10", "10", "0", "10", "10", "10", "", "")
-            Dim numero As String = If(dentro, "IB-0001", If(sucursal = 8101, "IB-0002", "IB-0003"))
+            Dim compra = Tabla(columnas, New Object() {a, "7", "10", "10", "10", "0", "10", "10", "10", "", ""})
+            If dentro Then compra.Rows.Add(c, "9", "10", "10", "10", "0", "10", "10", "10", "", "")
+            Dim numero As String = If(dentro, "IB-0001", If(sucursal = suc1, "IB-0002", "IB-0003"))
             Dim vacia As New DataTable
-            Assert.NotEqual(0L, New SentCompras.Compras().Insertar(1, 1, 1, sucursal, 8101, 8101, numero, fecha, "1", "1", "0", "100", "0", "100", "0", "100", "", compra,
+            Assert.NotEqual(0L, New SentCompras.Compras().Insertar(1, usuario, 1, sucursal, 0, comp, numero, fecha, "1", "1", "0", "100", "0", "100", "0", "100", "", compra,
                                                                      vacia, ip, 0, 0, 0, vacia, vacia, vacia, vacia, vacia, vacia, vacia, 2))
         Next
     End Sub
