@@ -1283,6 +1283,11 @@ VALUES (1, 1, 2, 2, 2, 'dd/MM/yyyy',
     0, 0, 0, 0, 0,
     0, 0, '', '', '', '', 1, GETDATE());
 
+-- Cost centres and expense types are kept by the accounting program of the suite; a purchase
+-- needs one of each, so the company starts with a general one.
+INSERT INTO CENTROCOSTO (CODCENTRO, NUMCENTRO, DESCENTRO, CODEMPRESA) VALUES (1, '1', 'GENERAL', 1);
+INSERT INTO TIPOGASTODET (CODTIPOGASTODET, NUMTIPOGASTODET, DESTIPOGASTODET, CODEMPRESA) VALUES (1, '1', 'GENERAL', 1);
+
 INSERT INTO PARAMETROS (CODEMPRESA, CUENTACOMPRA, CUENTATEMPORAL1, CUENTATEMPORAL2, CUENTATEMPORAL3, CUENTATEMPORAL4, CODUSUARIO, FECGRA)
 VALUES (1, 0, 0, 0, 0, 0, 1, GETDATE());
 
