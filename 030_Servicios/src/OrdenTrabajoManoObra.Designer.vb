@@ -94,14 +94,14 @@ Partial Public Class OrdenTrabajoManoObra
         Me.TextBox1.Size = New System.Drawing.Size(100, 20)
         Me.TextBox1.TabIndex = 2
         '
-        'Label2
+        'Label13
         '
-        Me.Label2.BackColor = System.Drawing.Color.Transparent
-        Me.Label2.Text = "Label2"
-        Me.Label2.Location = New System.Drawing.Point(278, 12)
-        Me.Label2.Name = "Label2"
-        Me.Label2.Size = New System.Drawing.Size(200, 20)
-        Me.Label2.TabIndex = 3
+        Me.Label13.BackColor = System.Drawing.Color.Transparent
+        Me.Label13.Text = "Label13"
+        Me.Label13.Location = New System.Drawing.Point(278, 12)
+        Me.Label13.Name = "Label13"
+        Me.Label13.Size = New System.Drawing.Size(200, 20)
+        Me.Label13.TabIndex = 3
         '
         'Label3
         '
@@ -122,14 +122,14 @@ Partial Public Class OrdenTrabajoManoObra
         Me.TextBox2.Size = New System.Drawing.Size(100, 20)
         Me.TextBox2.TabIndex = 5
         '
-        'Label13
+        'Label2
         '
-        Me.Label13.BackColor = System.Drawing.Color.Transparent
-        Me.Label13.Text = "Label13"
-        Me.Label13.Location = New System.Drawing.Point(278, 36)
-        Me.Label13.Name = "Label13"
-        Me.Label13.Size = New System.Drawing.Size(200, 20)
-        Me.Label13.TabIndex = 6
+        Me.Label2.BackColor = System.Drawing.Color.Transparent
+        Me.Label2.Text = "Label2"
+        Me.Label2.Location = New System.Drawing.Point(278, 36)
+        Me.Label2.Name = "Label2"
+        Me.Label2.Size = New System.Drawing.Size(200, 20)
+        Me.Label2.TabIndex = 6
         '
         'Label4
         '
@@ -205,14 +205,14 @@ Partial Public Class OrdenTrabajoManoObra
         Me.Label8.Size = New System.Drawing.Size(150, 20)
         Me.Label8.TabIndex = 14
         '
-        'TextBox4
+        'TextBox7
         '
-        Me.TextBox4.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
-        Me.TextBox4.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
-        Me.TextBox4.Location = New System.Drawing.Point(168, 108)
-        Me.TextBox4.Name = "TextBox4"
-        Me.TextBox4.Size = New System.Drawing.Size(100, 20)
-        Me.TextBox4.TabIndex = 15
+        Me.TextBox7.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TextBox7.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TextBox7.Location = New System.Drawing.Point(168, 108)
+        Me.TextBox7.Name = "TextBox7"
+        Me.TextBox7.Size = New System.Drawing.Size(100, 20)
+        Me.TextBox7.TabIndex = 15
         '
         'Label15
         '
@@ -233,14 +233,14 @@ Partial Public Class OrdenTrabajoManoObra
         Me.Label17.Size = New System.Drawing.Size(150, 20)
         Me.Label17.TabIndex = 17
         '
-        'TextBox7
+        'TextBox4
         '
-        Me.TextBox7.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
-        Me.TextBox7.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
-        Me.TextBox7.Location = New System.Drawing.Point(168, 132)
-        Me.TextBox7.Name = "TextBox7"
-        Me.TextBox7.Size = New System.Drawing.Size(100, 20)
-        Me.TextBox7.TabIndex = 18
+        Me.TextBox4.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TextBox4.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TextBox4.Location = New System.Drawing.Point(168, 132)
+        Me.TextBox4.Name = "TextBox4"
+        Me.TextBox4.Size = New System.Drawing.Size(100, 20)
+        Me.TextBox4.TabIndex = 18
         '
         'Label18
         '
@@ -556,85 +556,85 @@ Partial Public Class OrdenTrabajoManoObra
         Me.Borrar2.TabIndex = 51
         Me.Tool1.SetToolTip(Me.Borrar2, "Eliminar registro")
         '
-        'cmdAnterior
-        '
-        Me.cmdAnterior.Text = "<"
-        Me.cmdAnterior.Location = New System.Drawing.Point(4, 4)
-        Me.cmdAnterior.Name = "cmdAnterior"
-        Me.cmdAnterior.Size = New System.Drawing.Size(80, 26)
-        Me.cmdAnterior.TabIndex = 52
-        '
-        'cmdEliminar
-        '
-        Me.cmdEliminar.Text = "Eliminar"
-        Me.cmdEliminar.Location = New System.Drawing.Point(4, 32)
-        Me.cmdEliminar.Name = "cmdEliminar"
-        Me.cmdEliminar.Size = New System.Drawing.Size(80, 26)
-        Me.cmdEliminar.TabIndex = 53
-        '
-        'cmdSiguiente
-        '
-        Me.cmdSiguiente.Text = ">"
-        Me.cmdSiguiente.Location = New System.Drawing.Point(4, 60)
-        Me.cmdSiguiente.Name = "cmdSiguiente"
-        Me.cmdSiguiente.Size = New System.Drawing.Size(80, 26)
-        Me.cmdSiguiente.TabIndex = 54
-        '
         'cmdNuevo
         '
         Me.cmdNuevo.Text = "Nuevo"
-        Me.cmdNuevo.Location = New System.Drawing.Point(4, 88)
+        Me.cmdNuevo.Location = New System.Drawing.Point(4, 4)
         Me.cmdNuevo.Name = "cmdNuevo"
         Me.cmdNuevo.Size = New System.Drawing.Size(80, 26)
-        Me.cmdNuevo.TabIndex = 55
-        '
-        'cmdPrimero
-        '
-        Me.cmdPrimero.Text = "<<"
-        Me.cmdPrimero.Location = New System.Drawing.Point(4, 116)
-        Me.cmdPrimero.Name = "cmdPrimero"
-        Me.cmdPrimero.Size = New System.Drawing.Size(80, 26)
-        Me.cmdPrimero.TabIndex = 56
-        '
-        'cmdUltimo
-        '
-        Me.cmdUltimo.Text = ">>"
-        Me.cmdUltimo.Location = New System.Drawing.Point(4, 144)
-        Me.cmdUltimo.Name = "cmdUltimo"
-        Me.cmdUltimo.Size = New System.Drawing.Size(80, 26)
-        Me.cmdUltimo.TabIndex = 57
+        Me.cmdNuevo.TabIndex = 52
         '
         'cmdModificar
         '
         Me.cmdModificar.Text = "Modificar"
-        Me.cmdModificar.Location = New System.Drawing.Point(4, 172)
+        Me.cmdModificar.Location = New System.Drawing.Point(4, 32)
         Me.cmdModificar.Name = "cmdModificar"
         Me.cmdModificar.Size = New System.Drawing.Size(80, 26)
-        Me.cmdModificar.TabIndex = 58
+        Me.cmdModificar.TabIndex = 53
         '
         'cmdGrabar
         '
         Me.cmdGrabar.Text = "&Grabar"
-        Me.cmdGrabar.Location = New System.Drawing.Point(4, 200)
+        Me.cmdGrabar.Location = New System.Drawing.Point(4, 60)
         Me.cmdGrabar.Name = "cmdGrabar"
         Me.cmdGrabar.Size = New System.Drawing.Size(80, 26)
-        Me.cmdGrabar.TabIndex = 59
-        '
-        'cmdBuscar
-        '
-        Me.cmdBuscar.Text = "Buscar"
-        Me.cmdBuscar.Location = New System.Drawing.Point(4, 228)
-        Me.cmdBuscar.Name = "cmdBuscar"
-        Me.cmdBuscar.Size = New System.Drawing.Size(80, 26)
-        Me.cmdBuscar.TabIndex = 60
+        Me.cmdGrabar.TabIndex = 54
         '
         'cmdCancelar
         '
         Me.cmdCancelar.Text = "Cancelar"
-        Me.cmdCancelar.Location = New System.Drawing.Point(4, 256)
+        Me.cmdCancelar.Location = New System.Drawing.Point(4, 88)
         Me.cmdCancelar.Name = "cmdCancelar"
         Me.cmdCancelar.Size = New System.Drawing.Size(80, 26)
-        Me.cmdCancelar.TabIndex = 61
+        Me.cmdCancelar.TabIndex = 55
+        '
+        'cmdEliminar
+        '
+        Me.cmdEliminar.Text = "Eliminar"
+        Me.cmdEliminar.Location = New System.Drawing.Point(4, 116)
+        Me.cmdEliminar.Name = "cmdEliminar"
+        Me.cmdEliminar.Size = New System.Drawing.Size(80, 26)
+        Me.cmdEliminar.TabIndex = 56
+        '
+        'cmdBuscar
+        '
+        Me.cmdBuscar.Text = "Buscar"
+        Me.cmdBuscar.Location = New System.Drawing.Point(4, 144)
+        Me.cmdBuscar.Name = "cmdBuscar"
+        Me.cmdBuscar.Size = New System.Drawing.Size(80, 26)
+        Me.cmdBuscar.TabIndex = 57
+        '
+        'cmdPrimero
+        '
+        Me.cmdPrimero.Text = "<<"
+        Me.cmdPrimero.Location = New System.Drawing.Point(4, 172)
+        Me.cmdPrimero.Name = "cmdPrimero"
+        Me.cmdPrimero.Size = New System.Drawing.Size(80, 26)
+        Me.cmdPrimero.TabIndex = 58
+        '
+        'cmdAnterior
+        '
+        Me.cmdAnterior.Text = "<"
+        Me.cmdAnterior.Location = New System.Drawing.Point(4, 200)
+        Me.cmdAnterior.Name = "cmdAnterior"
+        Me.cmdAnterior.Size = New System.Drawing.Size(80, 26)
+        Me.cmdAnterior.TabIndex = 59
+        '
+        'cmdSiguiente
+        '
+        Me.cmdSiguiente.Text = ">"
+        Me.cmdSiguiente.Location = New System.Drawing.Point(4, 228)
+        Me.cmdSiguiente.Name = "cmdSiguiente"
+        Me.cmdSiguiente.Size = New System.Drawing.Size(80, 26)
+        Me.cmdSiguiente.TabIndex = 60
+        '
+        'cmdUltimo
+        '
+        Me.cmdUltimo.Text = ">>"
+        Me.cmdUltimo.Location = New System.Drawing.Point(4, 256)
+        Me.cmdUltimo.Name = "cmdUltimo"
+        Me.cmdUltimo.Size = New System.Drawing.Size(80, 26)
+        Me.cmdUltimo.TabIndex = 61
         '
         'Panel2
         '
@@ -644,16 +644,16 @@ Partial Public Class OrdenTrabajoManoObra
         Me.Panel2.Name = "Panel2"
         Me.Panel2.Size = New System.Drawing.Size(88, 288)
         Me.Panel2.TabIndex = 62
-        Me.Panel2.Controls.Add(Me.cmdAnterior)
-        Me.Panel2.Controls.Add(Me.cmdEliminar)
-        Me.Panel2.Controls.Add(Me.cmdSiguiente)
         Me.Panel2.Controls.Add(Me.cmdNuevo)
-        Me.Panel2.Controls.Add(Me.cmdPrimero)
-        Me.Panel2.Controls.Add(Me.cmdUltimo)
         Me.Panel2.Controls.Add(Me.cmdModificar)
         Me.Panel2.Controls.Add(Me.cmdGrabar)
-        Me.Panel2.Controls.Add(Me.cmdBuscar)
         Me.Panel2.Controls.Add(Me.cmdCancelar)
+        Me.Panel2.Controls.Add(Me.cmdEliminar)
+        Me.Panel2.Controls.Add(Me.cmdBuscar)
+        Me.Panel2.Controls.Add(Me.cmdPrimero)
+        Me.Panel2.Controls.Add(Me.cmdAnterior)
+        Me.Panel2.Controls.Add(Me.cmdSiguiente)
+        Me.Panel2.Controls.Add(Me.cmdUltimo)
         '
         'Label11
         '
