@@ -1,0 +1,519 @@
+Imports Servicios
+
+''' <summary>
+''' The movement and process screens, driven through their own handlers: each test shows the
+''' form (not modal), fills its fields as a user would, runs the handler and reads back the
+''' database. The question boxes that a job ends in (MsgBox, frmMensaje) are answered by a timer.
+''' </summary>
+<Collection("BaseDeDatos")>
+Public Class MovimientosTests
+
+    Public Sub New(bd As BaseDeDatos)
+        Sesion.Ingresar()
+        Preparar()
+    End Sub
+
+#Region "Ayudas"
+
+    ' Rows the movements need: a document type with a numbering range for this workstation, a
+    ' concept, a spare part with cost, a customer, a receiver and today's rates.
+    Private Shared Sub Preparar()
+        Dim hoy As String = Today.ToString("yyyyMMdd")
+        Sql("IF NOT EXISTS (SELECT 1 FROM TIPOCOMPROBANTE WHERE CODCOMPROBANTE = 90) " & _
+            "INSERT INTO TIPOCOMPROBANTE (CODCOMPROBANTE, NUMTIPOCOMPRO, DESCOMPROBANTE, INVENTARIO, CODEMPRESA) VALUES (90, '90', 'MOVIMIENTO', 1, 1)")
+        Sql("IF NOT EXISTS (SELECT 1 FROM DETPC WHERE CODCOMPROBANTE = 90) " & _
+            "INSERT INTO DETPC (CODEMPRESA, CODSUCURSAL, CODCOMPROBANTE, IP, IMPRESORA, RANGO2, ULTIMO) VALUES (1, 1, 90, @IP, '', 999, 0)", "@IP", Principal.IpMaquina)
+        Sql("IF NOT EXISTS (SELECT 1 FROM DETPC WHERE CODCOMPROBANTE = 90 AND CODSUCURSAL = 90) " & _
+            "INSERT INTO DETPC (CODEMPRESA, CODSUCURSAL, CODCOMPROBANTE, IP, IMPRESORA, RANGO2, ULTIMO) VALUES (1, 90, 90, @IP, '', 999, 0)", "@IP", Principal.IpMaquina)
+        Sql("IF NOT EXISTS (SELECT 1 FROM CONCEPTO WHERE CODCONCEPTO = 90) " & _
+            "INSERT INTO CONCEPTO (CODCONCEPTO, NUMCONCEPTO, DESCONCEPTO, CODEMPRESA) VALUES (90, '90', 'AJUSTE DE PRUEBA', 1)")
+        Sql("IF NOT EXISTS (SELECT 1 FROM PRODUCTOS WHERE CODPRODUCTO = 90) " & _
+            "INSERT INTO PRODUCTOS (CODPRODUCTO, CODIGOBARRA, DESPRODUCTO, CODMONEDA, CODIVA, ULTIMOCOSTO, COSTOPP, PRODUCTOACTIVO, CONTROLASTOCK, CODEMPRESA) " & _
+            "VALUES (90, 'P90', 'FILTRO DE ACEITE', 1, 0, 10, 10, 1, 1, 1)")
+        Sql("IF NOT EXISTS (SELECT 1 FROM SUCURSAL WHERE CODSUCURSAL = 90) " & _
+            "INSERT INTO SUCURSAL (CODSUCURSAL, NUMSUCURSAL, DESSUCURSAL, CODEMPRESA) VALUES (90, '90', 'TALLER NORTE', 1)")
+        For Each p As Integer In New Integer() {92, 93}
+            Sql("IF NOT EXISTS (SELECT 1 FROM PRODUCTOS WHERE CODPRODUCTO = @P) " & _
+                "INSERT INTO PRODUCTOS (CODPRODUCTO, CODIGOBARRA, DESPRODUCTO, CODMONEDA, CODIVA, ULTIMOCOSTO, COSTOPP, PRODUCTOACTIVO, CONTROLASTOCK, CODEMPRESA) " & _
+                "VALUES (@P, 'P' + CAST(@P AS VARCHAR(10)), 'CORREA', 1, 0, 10, 10, 1, 1, 1)", "@P", p)
+        Next
+        Sql("IF NOT EXISTS (SELECT 1 FROM IVA WHERE CODIVA = 90) " & _
+            "INSERT INTO IVA (CODIVA, NUMIVA, DESIVA, PORCENTAJEIVA, CODEMPRESA) VALUES (90, '90', 'IVA 10', 10, 1)")
+        Sql("IF NOT EXISTS (SELECT 1 FROM PRODUCTOS WHERE CODPRODUCTO = 91) " & _
+            "INSERT INTO PRODUCTOS (CODPRODUCTO, CODIGOBARRA, DESPRODUCTO, CODMONEDA, CODIVA, ULTIMOCOSTO, COSTOPP, PRODUCTOACTIVO, CONTROLASTOCK, CODEMPRESA) " & _
+            "VALUES (91, 'P91', 'BUJIA', 1, 90, 5, 5, 1, 1, 1)")
+        Sql("IF NOT EXISTS (SELECT 1 FROM PRODUCTOSUCURSAL WHERE CODPRODUCTO = 91) " & _
+            "INSERT INTO PRODUCTOSUCURSAL (CODPRODUCTO, CODSUCURSAL, CANTIDAD, STOCKINICIAL) VALUES (91, 1, 1000, 0)")
+        Sql("IF NOT EXISTS (SELECT 1 FROM TIPOCLIENTE WHERE CODTIPOCLIENTE = 90) " & _
+            "INSERT INTO TIPOCLIENTE (CODTIPOCLIENTE, NUMTIPOCLIENTE, DESTIPOCLIENTE, CODEMPRESA) VALUES (90, '90', 'TALLER', 1)")
+        Sql("IF NOT EXISTS (SELECT 1 FROM PRECIO WHERE CODPRODUCTO = 91) " & _
+            "INSERT INTO PRECIO (CODTIPOCLIENTE, CODSUCURSAL, CODPRODUCTO, CODEMPRESA, CODMONEDA, PRECIOVENTA) VALUES (90, 1, 91, 1, 1, 8)")
+        Sql("IF NOT EXISTS (SELECT 1 FROM OTTECNICO WHERE CODTECNICO = 90) " & _
+            "INSERT INTO OTTECNICO (CODTECNICO, NUMTECNICO, DESTECNICO, RECEPCION, CODEMPRESA) VALUES (90, 'T90', 'MECANICO UNO', 0, 1)")
+        Sql("IF NOT EXISTS (SELECT 1 FROM OTTECNICO WHERE CODTECNICO = 91) " & _
+            "INSERT INTO OTTECNICO (CODTECNICO, NUMTECNICO, DESTECNICO, RECEPCION, CODEMPRESA) VALUES (91, 'R91', 'RECEPCION UNO', 1, 1)")
+        Sql("IF NOT EXISTS (SELECT 1 FROM CLIENTES WHERE CODCLIENTE = 90) " & _
+            "INSERT INTO CLIENTES (CODCLIENTE, NUMCLIENTE, NOMBRE, APELLIDO, CODTIPOCLIENTE, CODEMPRESA) VALUES (90, 'CL90', 'ANA', 'GOMEZ', 90, 1)")
+        Sql("IF NOT EXISTS (SELECT 1 FROM OTCABECERA WHERE CODOT = 90) " & _
+            "INSERT INTO OTCABECERA (CODOT, CODSUCURSAL, CODCOMPROBANTE, CODTECNICO, CODCLIENTE, NUMOT, FECHAMOVIMIENTO, FECHAPROCESO, MARCA, MODELO, ESN, OBSERVACION, ESTADO, TOTALOT, CODEMPRESA) " & _
+            "VALUES (90, 1, 90, 91, 90, 9090, GETDATE(), GETDATE(), 'NOKIA', '1100', 'E90', 'NO ENCIENDE', 0, 1000, 1)")
+        Sql("IF NOT EXISTS (SELECT 1 FROM OTCABECERA WHERE CODOT = 91) " & _
+            "INSERT INTO OTCABECERA (CODOT, CODSUCURSAL, CODCOMPROBANTE, CODTECNICO, CODCLIENTE, NUMOT, FECHAMOVIMIENTO, FECHAPROCESO, MARCA, MODELO, ESN, OBSERVACION, ESTADO, TOTALOT, CODEMPRESA) " & _
+            "VALUES (91, 1, 90, 91, 90, 9091, GETDATE(), GETDATE(), 'MOTOROLA', 'V3', 'E91', 'PANTALLA ROTA', 0, 0, 1)")
+        Sql("IF NOT EXISTS (SELECT 1 FROM OTCABECERA WHERE CODOT = 92) " & _
+            "INSERT INTO OTCABECERA (CODOT, CODSUCURSAL, CODCOMPROBANTE, CODTECNICO, CODCLIENTE, NUMOT, FECHAMOVIMIENTO, FECHAPROCESO, MARCA, MODELO, ESN, OBSERVACION, ESTADO, TOTALOT, CODEMPRESA) " & _
+            "VALUES (92, 1, 90, 91, 90, 9092, GETDATE(), GETDATE(), 'SIEMENS', 'C35', 'E92', 'NO CARGA', 0, 1000, 1)")
+        Sql("IF NOT EXISTS (SELECT 1 FROM OTPROBLEMASOLUCION WHERE CODOT = 92) " & _
+            "INSERT INTO OTPROBLEMASOLUCION (CODDETALLE, CODOT, DESCRIPCION, PRECIO, PORCENTAJEIVA, CODMONEDA, CODEMPRESA) VALUES (1, 92, 'CAMBIO DE CONECTOR', 1000, 0, 1, 1)")
+        Sql("IF NOT EXISTS (SELECT 1 FROM CHOFERES WHERE CODCHOFER = 90) " & _
+            "INSERT INTO CHOFERES (CODCHOFER, NUMCHOFER, DESCHOFER, CODEMPRESA) VALUES (90, 'C90', 'JUAN PEREZ', 1)")
+        Sql("IF NOT EXISTS (SELECT 1 FROM VEHICULOS WHERE CODVEHICULO = 90) " & _
+            "INSERT INTO VEHICULOS (CODVEHICULO, NUMVEHICULO, DESVEHICULO, CODCHOFER, CODSUCURSAL, CODEMPRESA) VALUES (90, 'V90', 'CAMION 90', 90, 1, 1)")
+        Sql("IF NOT EXISTS (SELECT 1 FROM COTIZACION WHERE FECHAMOVIMIENTO = CAST(@F AS DATETIME) AND CODMONEDA = 1) " & _
+            "INSERT INTO COTIZACION (CODMONEDA, FECHAMOVIMIENTO, FACTORVENTA, FACTORCOBRO, CODEMPRESA) VALUES (1, CAST(@F AS DATETIME), 1, 1, 1)", "@F", hoy)
+        Sql("IF NOT EXISTS (SELECT 1 FROM COTIZACION WHERE FECHAMOVIMIENTO = CAST(@F AS DATETIME) AND CODMONEDA = 2) " & _
+            "INSERT INTO COTIZACION (CODMONEDA, FECHAMOVIMIENTO, FACTORVENTA, FACTORCOBRO, CODEMPRESA) VALUES (2, CAST(@F AS DATETIME), 40, 40, 1)", "@F", hoy)
+    End Sub
+
+    Friend Shared Function Sql(ByVal texto As String, ByVal ParamArray parametros() As Object) As Object
+        Dim cnn As New SqlConnection
+        Dim ser As New BD.ABD
+        ser.Abrir(cnn)
+        Try
+            Dim cmd As New SqlCommand(texto, cnn)
+            For i As Integer = 0 To parametros.Length - 2 Step 2
+                cmd.Parameters.AddWithValue(CStr(parametros(i)), parametros(i + 1))
+            Next
+            Return cmd.ExecuteScalar()
+        Finally
+            ser.Cerrar(cnn)
+        End Try
+    End Function
+
+    ' Runs a method or handler of the form by name (most are private).
+    Friend Shared Function Llamar(ByVal f As Object, ByVal nombre As String, ByVal ParamArray args() As Object) As Object
+        Dim m = f.GetType().GetMethod(nombre, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic)
+        Try
+            Return m.Invoke(f, args)
+        Catch ex As Reflection.TargetInvocationException
+            Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(ex.InnerException).Throw()
+            Return Nothing
+        End Try
+    End Function
+
+    Friend Shared Function Campo(ByVal f As Object, ByVal nombre As String) As Object
+        Return f.GetType().GetField(nombre, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public).GetValue(f)
+    End Function
+
+    ' Answers every question box (MsgBox, frmMensaje) that opens while accion runs.
+    Friend Shared Sub Contestando(ByVal respuesta As DialogResult, ByVal accion As Action)
+        Dim reloj As New Timer With {.Interval = 50}
+        AddHandler reloj.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms
+                                       If f.Visible AndAlso f.Modal Then
+                                           If TypeOf f Is frmMensaje Then
+                                               f.DialogResult = If(respuesta = DialogResult.Yes, DialogResult.Yes, DialogResult.No)
+                                           Else
+                                               f.DialogResult = respuesta
+                                           End If
+                                           Exit For
+                                       End If
+                                   Next
+                               End Sub
+        reloj.Start()
+        Try
+            accion()
+        Finally
+            reloj.Stop()
+            reloj.Dispose()
+        End Try
+    End Sub
+
+    ' Picks, in the search window that opens while accion runs, the row whose description holds texto.
+    Friend Shared Sub Eligiendo(ByVal texto As String, ByVal accion As Action)
+        Dim reloj As New Timer With {.Interval = 50}
+        AddHandler reloj.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms
+                                       If TypeOf f Is BuscadoresGrilla AndAlso f.Visible Then
+                                           reloj.Stop()
+                                           CType(f, BuscadoresGrilla).txtBuscar.Text = texto
+                                           CType(f, BuscadoresGrilla).cmdAceptar.PerformClick()
+                                           Exit For
+                                       End If
+                                   Next
+                               End Sub
+        reloj.Start()
+        Try
+            accion()
+        Finally
+            reloj.Stop()
+            reloj.Dispose()
+        End Try
+    End Sub
+
+    Private Shared Function Stock(ByVal producto As Long) As Decimal
+        Dim v As Object = Sql("SELECT SUM(CANTIDAD) FROM PRODUCTOSUCURSAL WHERE CODPRODUCTO = @P AND CODSUCURSAL = 1", "@P", producto)
+        Return If(IsDBNull(v), 0D, CDec(v))
+    End Function
+
+    Private Shared Function Aviso() As String
+        Return Principal.MDI.WinPopup1.WinPopupMensaje
+    End Function
+
+    ' The grids of the report window: one per table of the report's data.
+    Friend Shared Function Grillas(ByVal control As Control) As List(Of DataGridView)
+        Dim lista As New List(Of DataGridView)
+        If TypeOf control Is DataGridView Then lista.Add(CType(control, DataGridView))
+        For Each hijo As Control In control.Controls
+            lista.AddRange(Grillas(hijo))
+        Next
+        Return lista
+    End Function
+
+    Private Shared Sub Validar(ByVal f As Object, ByVal caja As String)
+        Llamar(f, caja & "_Validated", f, EventArgs.Empty)
+    End Sub
+
+#End Region
+
+#Region "Ajustes"
+
+    <Fact>
+    Public Sub AjusteNuevoConUnaLineaGrabaSubeElStockYAvanzaLaNumeracion()
+        Dim antes As Decimal = Stock(90)
+        Dim ultimo As Decimal = CDec(Sql("SELECT ULTIMO FROM DETPC WHERE CODCOMPROBANTE = 90"))
+        Using f As New Ajustes
+            f.Show()
+            f.cmdNuevo.PerformClick()
+            f.TextBox3.Text = "90" : Validar(f, "TextBox3")
+            f.TextBox7.Text = "90" : Validar(f, "TextBox7")
+            f.TextBox9.Text = "P90" : Validar(f, "TextBox9")
+            f.TxtMoneda3.Text = "3" : Validar(f, "TxtMoneda3")
+            Llamar(f, "agregarDetalle")
+            Contestando(DialogResult.No, Sub() f.cmdGrabar.PerformClick())
+            Assert.Equal("Registro grabado correctamente", Aviso())
+            Dim codigo As Long = CLng(f.TextBox1.Text)
+            Assert.Equal(ultimo + 1, CDec(Sql("SELECT NUMAJUSTE FROM AJUSTE WHERE CODAJUSTE = @C", "@C", codigo)))
+            Assert.Equal(ultimo + 1, CDec(Sql("SELECT ULTIMO FROM DETPC WHERE CODCOMPROBANTE = 90")))
+            Assert.Equal(antes + 3, Stock(90))
+        End Using
+    End Sub
+
+#End Region
+
+#Region "Inventario y transferencias"
+
+    <Fact>
+    Public Sub InventarioNuevoConUnaLineaGrabaConElNumeroSiguiente()
+        Dim ultimo As Decimal = CDec(Sql("SELECT ULTIMO FROM DETPC WHERE CODCOMPROBANTE = 90"))
+        Using f As New Inventario
+            f.Show()
+            f.cmdNuevo.PerformClick()
+            f.TextBox3.Text = "90" : Validar(f, "TextBox3")
+            f.TextBox9.Text = "P90" : Validar(f, "TextBox9")
+            f.TxtMoneda3.Text = "7" : Validar(f, "TxtMoneda3")
+            Llamar(f, "agregarDetalle")
+            Contestando(DialogResult.No, Sub() f.cmdGrabar.PerformClick())
+            Assert.Equal("Registro grabado correctamente", Aviso())
+            Dim codigo As Long = CLng(f.TextBox1.Text)
+            Assert.Equal(ultimo + 1, CDec(Sql("SELECT NUMINVENTARIO FROM INVENTARIO WHERE CODINVENTARIO = @C", "@C", codigo)))
+            Assert.Equal(7D, CDec(Sql("SELECT CANTIDAD FROM INVENTARIODETALLE WHERE CODINVENTARIO = @C", "@C", codigo)))
+        End Using
+    End Sub
+
+    ' Counts cantidad of producto in branch 90 in a new general or partial inventory.
+    Private Shared Sub Inventariar(ByVal producto As String, ByVal cantidad As String, ByVal general As Boolean)
+        Using f As New Inventario
+            f.Show()
+            f.cmdNuevo.PerformClick()
+            f.TextBox2.Text = "90" : Validar(f, "TextBox2")
+            f.TextBox3.Text = "90" : Validar(f, "TextBox3")
+            f.RadioButton1.Checked = general : f.RadioButton2.Checked = Not general
+            f.TextBox9.Text = producto : Validar(f, "TextBox9")
+            f.TxtMoneda3.Text = cantidad : Validar(f, "TxtMoneda3")
+            Llamar(f, "agregarDetalle")
+            Contestando(DialogResult.No, Sub() f.cmdGrabar.PerformClick())
+            Assert.StartsWith("Registro grabado", Aviso())
+        End Using
+    End Sub
+
+    Private Shared Function StockEn90(ByVal producto As Long) As Decimal
+        Return CDec(Sql("SELECT CANTIDAD FROM PRODUCTOSUCURSAL WHERE CODPRODUCTO = @P AND CODSUCURSAL = 90", "@P", producto))
+    End Function
+
+    <Fact>
+    Public Sub CierreDeInventarioGeneralDejaElStockContado()
+        Inventariar("P92", "11", True)
+        Using f As New CierreInventarioGeneral
+            f.Show()
+            f.TextBox2.Text = "90" : Validar(f, "TextBox2")
+            f.Fecha1.Text = Today.ToString("dd/MM/yyyy")
+            Contestando(DialogResult.Yes, Sub() f.cmdCierre.PerformClick())
+            Assert.Equal("Inventario General cerrado correctamente", Aviso())
+        End Using
+        Assert.Equal(11D, StockEn90(92))
+        Assert.Equal(0, CInt(Sql("SELECT COUNT(*) FROM INVENTARIO WHERE CODSUCURSAL = 90 AND TIPOINVENTARIO = 1 AND ESTADO = 0")))
+    End Sub
+
+    <Fact>
+    Public Sub CierreDeInventarioParcialDejaElStockContado()
+        Inventariar("P93", "6", False)
+        Using f As New CierreInventarioParcial
+            f.Show()
+            f.TextBox2.Text = "90" : Validar(f, "TextBox2")
+            f.Fecha1.Text = Today.ToString("dd/MM/yyyy")
+            Contestando(DialogResult.Yes, Sub() f.cmdCierre.PerformClick())
+            Assert.Equal("Inventario Parcial cerrado correctamente", Aviso())
+        End Using
+        Assert.Equal(6D, StockEn90(93))
+    End Sub
+
+    <Fact>
+    Public Sub InventarioSinComprobanteNoSeGraba()
+        Using f As New Inventario
+            f.Show()
+            f.cmdNuevo.PerformClick()
+            Dim antes As Object = Sql("SELECT COUNT(*) FROM INVENTARIO")
+            f.cmdGrabar.PerformClick()
+            Assert.Equal("Ingrese un comprobante", Aviso())
+            Assert.Equal(antes, Sql("SELECT COUNT(*) FROM INVENTARIO"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TransferenciaDeUnVehiculoAOtraSucursalSeGraba()
+        Using f As New Transferencias
+            f.Show()
+            f.cmdNuevo.PerformClick()
+            f.TextBox2.Text = "90" : Validar(f, "TextBox2")
+            f.TextBox3.Text = "90" : Validar(f, "TextBox3")
+            f.TextBox6.Text = "V90" : Validar(f, "TextBox6")
+            f.TextBox9.Text = "C90" : Validar(f, "TextBox9")
+            f.TxtMoneda3.Text = "1500"
+            Llamar(f, "agregarDetalle")
+            Contestando(DialogResult.No, Sub() f.cmdGrabar.PerformClick())
+            Assert.StartsWith("Registro grabado", Aviso())
+            Dim codigo As Long = CLng(f.TextBox8.Text)
+            Assert.Equal(90D, CDec(Sql("SELECT SUCURSALDESTINO FROM TRANFERENCIA WHERE CODTRANSFERENCIA = @C", "@C", codigo)))
+            Assert.Equal(90D, CDec(Sql("SELECT CODVEHICULO FROM TRANSFERENCIASDETALLETALLER WHERE CODTRANSFERENCIA = @C", "@C", codigo)))
+        End Using
+    End Sub
+
+#End Region
+
+#Region "Pedido y devolucion de materiales"
+
+    ' Saves a materials request of quantity of P91 for the work order 9090; returns its code.
+    Private Shared Function Pedir(ByVal cantidad As String) As Long
+        Using f As New PedidoMateriales
+            f.Show()
+            f.cmdNuevo.PerformClick()
+            f.TextBox2.Text = "90" : Validar(f, "TextBox2")
+            f.TextBox7.Text = "T90" : Validar(f, "TextBox7")
+            f.TextBox4.Text = "9090" : Validar(f, "TextBox4")
+            f.TextBox6.Text = "P91" : Validar(f, "TextBox6")
+            f.TxtMoneda3.Text = cantidad : Validar(f, "TxtMoneda3")
+            Llamar(f, "AgregarDetalle")
+            Contestando(DialogResult.No, Sub() f.cmdGrabar.PerformClick())
+            Assert.Equal("Comprobante no impreso", Aviso())
+        End Using
+        Return CLng(Sql("SELECT MAX(CODOTPEDIDO) FROM OTPEDIDOCABECERA"))
+    End Function
+
+    <Fact>
+    Public Sub PedidoDeMaterialesParaUnaOrdenGrabaYBajaElStock()
+        Dim antes As Decimal = Stock(91)
+        Dim codigo As Long = Pedir("4")
+        Assert.Equal(90D, CDec(Sql("SELECT CODOT FROM OTPEDIDOCABECERA WHERE CODOTPEDIDO = @C", "@C", codigo)))
+        Assert.Equal(4D, CDec(Sql("SELECT CANTIDAD FROM OTPEDIDODETALLE WHERE CODOTPEDIDO = @C", "@C", codigo)))
+        Assert.Equal(antes - 4, Stock(91))
+    End Sub
+
+    <Fact>
+    Public Sub DevolucionDeParteDeUnPedidoGrabaYDevuelveElStock()
+        Dim pedido As Long = Pedir("5")
+        Dim numero As String = CStr(Sql("SELECT NUMOTPEDIDO FROM OTPEDIDOCABECERA WHERE CODOTPEDIDO = @C", "@C", pedido))
+        Dim antes As Decimal = Stock(91)
+        Using f As New DevolucionMateriales
+            f.Show()
+            f.cmdNuevo.PerformClick()
+            f.TextBox2.Text = "90" : Validar(f, "TextBox2")
+            f.TextBox4.Text = numero : Validar(f, "TextBox4")
+            f.TextBox6.Text = "P91" : Validar(f, "TextBox6")
+            f.TxtMoneda3.Text = "2" : Validar(f, "TxtMoneda3")
+            Llamar(f, "AgregarDetalle")
+            Contestando(DialogResult.No, Sub() f.cmdGrabar.PerformClick())
+            Assert.Equal("Comprobante no impreso", Aviso())
+        End Using
+        Dim codigo As Long = CLng(Sql("SELECT MAX(CODOTDEVOLUCION) FROM OTDEVOLUCIONCABECERA"))
+        Assert.Equal(CDec(pedido), CDec(Sql("SELECT CODOTPEDIDO FROM OTDEVOLUCIONCABECERA WHERE CODOTDEVOLUCION = @C", "@C", codigo)))
+        Assert.Equal(2D, CDec(Sql("SELECT CANTIDAD FROM OTDEVOLUCIONDETALLE WHERE CODOTDEVOLUCION = @C", "@C", codigo)))
+        Assert.Equal(antes + 2, Stock(91))
+    End Sub
+
+    <Fact>
+    Public Sub PedidoSinOrdenNoSeGraba()
+        Using f As New PedidoMateriales
+            f.Show()
+            f.cmdNuevo.PerformClick()
+            f.TextBox2.Text = "90" : Validar(f, "TextBox2")
+            f.TextBox7.Text = "T90" : Validar(f, "TextBox7")
+            f.cmdGrabar.PerformClick()
+            Assert.Equal("Ingrese una Orden", Aviso())
+        End Using
+    End Sub
+
+#End Region
+
+#Region "Orden de trabajo del taller"
+
+    <Fact>
+    Public Sub OrdenDeTallerNuevaGrabaYSeImprimeEnLaVentanaDeInformes()
+        Using f As New OrdenTrabajoTaller
+            f.Show()
+            f.cmdNuevo.PerformClick()
+            f.TextBox1.Text = "OT-901" : Validar(f, "TextBox1")
+            f.TextBox11.Text = "1" : Validar(f, "TextBox11")
+            f.TextBox2.Text = "V90" : f.TextBox2.Tag = 90 : Validar(f, "TextBox2")
+            f.TextBox3.Text = "12000"
+            Validar(f, "TextBox15")
+            f.Fecha1.Text = Today.ToString("dd/MM/yyyy")
+            f.Fecha2.Text = Today.ToString("dd/MM/yyyy")
+            f.cmdGrabar.PerformClick()
+            Assert.Equal("Registro guardado correctamente", Aviso())
+            Assert.Equal(90D, CDec(Sql("SELECT CODVEHICULO FROM ORDENTRABAJOTALLER WHERE NUMORDENTALLER = 'OT-901'")))
+
+            f.TextBox1.Text = "OT-901"
+            f.cmdReporte.PerformClick()
+            Application.DoEvents()
+            Dim cabecera As DataGridView = Grillas(Principal.Ver)(0)
+            Assert.Equal("OT-901", cabecera.Rows(0).Cells("NUMORDENTALLER").Value)
+            Assert.Equal("CAMION 90", cabecera.Rows(0).Cells("DESVEHICULO").Value)
+            Principal.Ver.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub OrdenDeTallerSinVehiculoNoSeGraba()
+        Using f As New OrdenTrabajoTaller
+            f.Show()
+            f.cmdNuevo.PerformClick()
+            f.TextBox1.Text = "OT-902" : Validar(f, "TextBox1")
+            f.cmdGrabar.PerformClick()
+            Assert.Equal("Ingrese un Codigo Vehiculo", Aviso())
+        End Using
+    End Sub
+
+#End Region
+
+#Region "Procesos"
+
+    <Fact>
+    Public Sub CierreDeUnaOrdenPendienteYSuReapertura()
+        Sql("INSERT INTO ORDENTRABAJOTALLER (CODORDENTALLER, NUMORDENTALLER, CODVEHICULO, FECHAENTRADA, FECHASALIDA, CODEMPRESA) " & _
+            "VALUES (903, '903', 90, GETDATE(), GETDATE(), 1)")
+        Using f As New AutorizacionOrdenTrabajo
+            f.Show()
+            f.cmdBuscar.PerformClick()
+            Dim dt As DataTable = CType(Campo(f, "dtDetalle"), DataTable)
+            Dim fila As Integer = dt.Rows.IndexOf(dt.Select("NUMORDENTALLER = '903'")(0))
+            Dim celda As Rectangle = f.dgDetalle.GetCellBounds(fila, 0)
+            Llamar(f, "dgDetalle_MouseUp", f.dgDetalle, New MouseEventArgs(MouseButtons.Left, 1, celda.X + 2, celda.Y + 2, 0))
+            Contestando(DialogResult.Yes, Sub() f.cmdProcesar.PerformClick())
+            Assert.Equal("Proceso realizado correctamente", Aviso())
+        End Using
+        Assert.Equal(1, CInt(Sql("SELECT REVISADO FROM ORDENTRABAJOTALLER WHERE CODORDENTALLER = 903")))
+        Assert.False(IsDBNull(Sql("SELECT SALIDAREAL FROM ORDENTRABAJOTALLER WHERE CODORDENTALLER = 903")))
+
+        Using f As New AbrirOrdenTrabajo
+            f.Show()
+            f.TextBox3.Text = "903" : Validar(f, "TextBox3")
+            Contestando(DialogResult.Yes, Sub() f.bt_abrir.PerformClick())
+            Assert.Equal("Proceso realizado correctamente", Aviso())
+        End Using
+        Assert.True(IsDBNull(Sql("SELECT REVISADO FROM ORDENTRABAJOTALLER WHERE CODORDENTALLER = 903")))
+    End Sub
+
+    <Fact>
+    Public Sub AbrirUnaOrdenSinNumeroLoPide()
+        Using f As New AbrirOrdenTrabajo
+            f.Show()
+            f.bt_abrir.PerformClick()
+            Assert.Equal("Ingrese el Numero de la Orden de Trabajo", Aviso())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CotizacionDeUnaMonedaBuscadaSeGraba()
+        Using f As New Cotizacion
+            f.Show()
+            Eligiendo("DOLAR", Sub() Llamar(f, "TextBox1_KeyPress", f.TextBox1, New KeyPressEventArgs("*"c)))
+            Assert.Equal(2, CInt(f.TextBox1.Tag))
+            Assert.Equal("DOLAR", f.Label2.Text)
+            f.Fecha1.Text = "02/01/2020"
+            f.TxtMoneda1.Text = "42" : f.TxtMoneda2.Text = "43"
+            Llamar(f, "AgregarCotizacion")
+            Assert.Equal("Registro guardado correctamente", Aviso())
+        End Using
+        Assert.Equal(42D, CDec(Sql("SELECT FACTORCOBRO FROM COTIZACION WHERE CODMONEDA = 2 AND FECHAMOVIMIENTO = CAST('20200102' AS DATETIME)")))
+        Assert.Equal(43D, CDec(Sql("SELECT FACTORVENTA FROM COTIZACION WHERE CODMONEDA = 2 AND FECHAMOVIMIENTO = CAST('20200102' AS DATETIME)")))
+    End Sub
+
+    <Fact>
+    Public Sub CotizacionSinFactorNoSeGraba()
+        Using f As New Cotizacion
+            f.Show()
+            f.TextBox1.Text = "2" : Validar(f, "TextBox1")
+            f.Fecha1.Text = "03/01/2020"
+            Llamar(f, "AgregarCotizacion")
+            Assert.Equal("Ingrese un factor", Aviso())
+        End Using
+    End Sub
+
+#End Region
+
+#Region "Solucion y mano de obra de una orden"
+
+    <Fact>
+    Public Sub SolucionDeUnaOrdenBuscadaSeGrabaYSaleEnSuInforme()
+        Using f As New OrdenTrabajoSolucion
+            f.Show()
+            Eligiendo("9091", Sub() f.cmdBuscar.PerformClick())
+            Assert.Equal(91, CInt(Val(f.Tag)))
+            Contestando(DialogResult.Yes, Sub() f.cmdModificar.PerformClick())
+            f.TextBox6.Text = "CAMBIO DE PANTALLA"
+            f.TextBox10.Text = "1" : Validar(f, "TextBox10")
+            f.TextBox11.Text = "10" : Validar(f, "TextBox11")
+            f.TxtMoneda1.Text = "150"
+            Llamar(f, "AgregarDetalle")
+            Contestando(DialogResult.No, Sub() f.cmdGrabar.PerformClick())
+        End Using
+        Assert.Equal(150D, CDec(Sql("SELECT PRECIO FROM OTPROBLEMASOLUCION WHERE CODOT = 91")))
+        Dim informe As DataSet = Principal.informe.ImpOrdenTrabajoSolucion(91)
+        Assert.Equal("PANTALLA ROTA", informe.Tables("CABECERA").Rows(0)("OBSERVACION"))
+        Assert.Equal("CAMBIO DE PANTALLA", informe.Tables("SOLUCION").Rows(0)("DESCRIPCION"))
+    End Sub
+
+    <Fact>
+    Public Sub ManoDeObraDeUnaOrdenSeAgregaConEnterYSeGraba()
+        Using f As New OrdenTrabajoManoObra
+            f.Show()
+            Eligiendo("9092", Sub() f.cmdBuscar.PerformClick())
+            Eligiendo("MECANICO UNO", Sub() f.cmdModificar.PerformClick())
+            Assert.Equal(90, CInt(Val(f.TextBox5.Tag)))
+            f.Fecha3.Text = Today.ToString("dd/MM/yyyy")
+            f.TxtMoneda2.Text = "2"
+            f.TxtMoneda1.Text = "300"
+            f.TextBox6.Text = "DESARME Y LIMPIEZA"
+            Llamar(f, "TextBox6_KeyPress", f.TextBox6, New KeyPressEventArgs(ChrW(13)))
+            Contestando(DialogResult.No, Sub() f.cmdGrabar.PerformClick())
+            Assert.Equal("Comprobante no impreso", Aviso())
+        End Using
+        Assert.Equal(300D, CDec(Sql("SELECT IMPORTE FROM OTMANOOBRA WHERE CODOT = 92 AND CODTECNICO = 90")))
+        Dim informe As DataSet = Principal.informe.ImpOrdenTrabajoManoObra(92)
+        Assert.Equal("DESARME Y LIMPIEZA", informe.Tables("MANOOBRA").Rows(0)("DESCRIPCION"))
+    End Sub
+
+#End Region
+
+End Class
