@@ -5,7 +5,7 @@ Partial Public Class Producto
 
 
 #Region " Código generado por el Diseñador de Windows Forms "
-    Private sentProducto As SentProducto.Producto
+    Private sentProducto As New SentProducto.Producto
     Private CargarDatos As Boolean
     Private dtCodigo As DataTable
     Private direccionImagen As String
