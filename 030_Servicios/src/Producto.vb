@@ -376,7 +376,7 @@ Partial Public Class Producto
         ' The decimals come from the MONEDA row whose NUMMONEDA equals TextBox12. A currency with
         ' 0 decimals gets whole-number amounts; any other value uses CANDECIMALESIMPORTE, not the
         ' currency's own count.
-        decimales = Principal.funcion.Descripcion_Tabla("DECIMALES", "MONEDA", "NUMMONEDA", TextBox12.Text, EmpCodigo)
+        decimales = Val(Principal.funcion.Descripcion_Tabla("DECIMALES", "MONEDA", "NUMMONEDA", TextBox12.Text, EmpCodigo))
         If decimales = 0 Then
             TxtMoneda4.TxtMonedaDecimales = 0
             TxtMoneda5.TxtMonedaDecimales = 0
