@@ -131,4 +131,23 @@ Public Class ArchivosInformesTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub Proveedor_GrabaUnoNuevoLoRecorreYLoInforma()
+        Dim apellido As String = "GOMEZ" & Date.Now.Ticks Mod 100000
+        Using forma As Proveedor = Abrir(Of Proveedor)()
+            Pulsar(forma, "cmdNuevo")
+            Caja(forma, "TextBox2").Text = apellido
+            Caja(forma, "TextBox3").Text = "ANA"
+            Caja(forma, "TextBox5").Text = "80012345-6"
+            Pulsar(forma, "cmdGrabar")
+            Pulsar(forma, "cmdPrimero")
+            Pulsar(forma, "cmdUltimo")
+            Assert.Equal(apellido, Caja(forma, "TextBox2").Text)
+            Assert.Equal("80012345-6", Caja(forma, "TextBox5").Text)
+            forma.Close()
+        End Using
+        Dim filas = Principal.informe.InfProveedor("", 1, "", 1, "", "").Tables("PROVEEDOR").Select("APELLIDO = '" & apellido & "'")
+        Assert.Equal("ANA", filas(0)("NOMBRE"))
+    End Sub
+
 End Class

@@ -30,7 +30,7 @@ Partial Public Class Proveedor
     Friend WithEvents Label17 As System.Windows.Forms.Label
     Friend WithEvents TxtConta2 As TextConta.TxtConta
 
-    Dim sentFuncion As Funcion.Funcion
+    Dim sentFuncion As New Funcion.Funcion
 
     ''' <summary>
     ''' Every KeyPress handler on this form follows one pattern. The StringCadena filter runs first,

@@ -7,7 +7,7 @@ Imports System.Windows.Forms.DataGridTableStyle
 Imports System.Windows.Forms.DataGridTextBoxColumn
 Partial Public Class Proveedor
     Inherits System.Windows.Forms.Form
-    Dim sentProveedor As SentProiveedor.Proveedor
+    Dim sentProveedor As New SentProiveedor.Proveedor
     Private dtZona As DataTable
     Private tipo As Integer
     Private dtContacto As DataTable
