@@ -33,6 +33,10 @@ Public Class VSNetMenuProvider
 
     Private Sub Medir(ByVal sender As Object, ByVal e As MeasureItemEventArgs)
         Dim item As MenuItem = CType(sender, MenuItem)
+        If Not item.Visible Then
+            e.ItemHeight = 0
+            Return
+        End If
         Dim fuente As Font = SystemInformation.MenuFont
         Dim ancho As Integer = CInt(e.Graphics.MeasureString(item.Text, fuente).Width)
         If EnBarra(item) Then
@@ -51,6 +55,7 @@ Public Class VSNetMenuProvider
 
     Private Sub Dibujar(ByVal sender As Object, ByVal e As DrawItemEventArgs)
         Dim item As MenuItem = CType(sender, MenuItem)
+        If Not item.Visible Then Return
         Dim r As Rectangle = e.Bounds
         Dim marcado As Boolean = (e.State And DrawItemState.Selected) = DrawItemState.Selected AndAlso item.Enabled
         Dim colorTexto As Color = If(Not item.Enabled, SystemColors.GrayText, If(marcado, SystemColors.HighlightText, SystemColors.MenuText))
