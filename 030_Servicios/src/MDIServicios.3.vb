@@ -49,6 +49,7 @@ Partial Public Class MDIServicios
         ' closing events of the open children do not run after it, so any cleanup must happen
         ' before this point.
         GC.Collect()
+        Me.Close()
         Me.Dispose(True)
         End
     End Sub
