@@ -36,7 +36,7 @@ Public Class ControlCargaDevolucionMateriales
         Dim path As String = a.Location
         Dim pathSinNombre As String = path
         pathSinNombre = System.IO.Path.GetDirectoryName(path)
-        Dim FI As New System.IO.FileInfo(pathSinNombre & "\OndaNet.xml")
+        Dim FI As New System.IO.FileInfo(pathSinNombre & "\ElriVo.xml")
         Dim doc As New System.Xml.XmlDocument
         doc.Load(FI.FullName)
         Dim Node As System.Xml.XmlNode
@@ -64,7 +64,7 @@ Public Class ControlCargaDevolucionMateriales
         Dim path As String = a.Location
         Dim pathSinNombre As String = path
         pathSinNombre = System.IO.Path.GetDirectoryName(path)
-        Dim FI As New System.IO.FileInfo(pathSinNombre & "\OndaNet.xml")
+        Dim FI As New System.IO.FileInfo(pathSinNombre & "\ElriVo.xml")
         Dim doc As New System.Xml.XmlDocument
         doc.Load(FI.FullName)
         Dim Node As System.Xml.XmlNode
