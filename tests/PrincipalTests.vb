@@ -69,3 +69,59 @@ Public Class PrincipalTests
     End Sub
 
 End Class
+
+''' <summary>
+''' The main window's own jobs: the modules registered from ElriVo.xml and the exit recorded when
+''' it closes.
+''' </summary>
+<Collection("BaseDeDatos")>
+Public Class MDIServiciosTests
+
+    Public Sub New(bd As BaseDeDatos)
+    End Sub
+
+    Private Shared Function Contar(ByVal sql As String) As Integer
+        Dim cnn As New SqlConnection
+        Dim ser As New BD.ABD
+        ser.Abrir(cnn)
+        Try
+            Return CInt(New SqlCommand(sql, cnn).ExecuteScalar())
+        Finally
+            ser.Cerrar(cnn)
+        End Try
+    End Function
+
+    <Fact>
+    Public Sub VerificarModulosRegistraLosDeElriVoParaElUsuario()
+        Sesion.Ingresar()
+        Dim archivo As String = IO.Path.Combine(IO.Path.GetDirectoryName(GetType(MDIServicios).Assembly.Location), "ElriVo.xml")
+        Dim xml As New XmlDocument
+        xml.Load(archivo)
+        Dim modulos As XmlNode = xml.SelectSingleNode("configuration/Modulos")
+        modulos.RemoveAll()
+        For Each nombre In {"Ajustes", "Modulo de prueba"}
+            Dim add As XmlElement = xml.CreateElement("add")
+            add.SetAttribute("key", nombre)
+            add.SetAttribute("value", nombre)
+            modulos.AppendChild(add)
+        Next
+        xml.Save(archivo)
+
+        Principal.VerificarModulos()
+        Principal.VerificarModulos()
+
+        Assert.Equal(1, Contar("SELECT COUNT(*) FROM MODULOS WHERE DESMODULO = 'Ajustes'"))
+        Assert.Equal(1, Contar("SELECT COUNT(*) FROM MODULOS M, MODULOUSUARIO MU WHERE M.CODMODULO = MU.CODMODULO AND M.DESMODULO = 'Modulo de prueba' AND MU.CODUSUARIO = 1"))
+        Assert.Equal("Módulos verificados correctamente", Principal.MDI.WinPopup1.WinPopupMensaje)
+    End Sub
+
+    <Fact>
+    Public Sub CerrarLaVentanaPrincipalRegistraLaSalida()
+        Sesion.Ingresar()
+        Dim antes As Integer = Contar("SELECT COUNT(*) FROM AUDITORIALOGIN")
+        Principal.MDI.Show()
+        Principal.MDI.Close()
+        Assert.Equal(antes + 1, Contar("SELECT COUNT(*) FROM AUDITORIALOGIN"))
+    End Sub
+
+End Class
