@@ -76,7 +76,9 @@ Public Class VSNetMenuProvider
             e.Graphics.FillRectangle(SystemBrushes.Highlight, r.Left + 1, r.Top + 1, r.Width - 2, r.Height - 2)
         End If
 
-        Dim indice As Integer = _indices(item)
+        ' A menu merged from an MDI child is drawn through copies of its items, which keep no index.
+        Dim indice As Integer = -1
+        _indices.TryGetValue(item, indice)
         If Not EnBarra(item) AndAlso ImageList IsNot Nothing AndAlso indice >= 0 AndAlso indice < ImageList.Images.Count Then
             Dim imagen As Image = ImageList.Images(indice)
             Dim p As New Point(r.Left + (Margen - imagen.Width) \ 2, r.Top + (r.Height - imagen.Height) \ 2)
