@@ -86,6 +86,9 @@ Partial Public Class MDIServicios
         ' rather than reusing this one.
         Me.Close()
         Me.Dispose()
+        ' The closed window's pending messages are handled first, so that they don't end the
+        ' login's own message loop.
+        Application.DoEvents()
         Main()
     End Sub
 
