@@ -77,6 +77,9 @@ Public Class OtrasPantallasTests
             Assert.Equal("Registro grabado correctamente", Principal.MDI.WinPopup1.WinPopupMensaje)
             Assert.Equal(5D, CDec(Dato("SELECT CANTIDAD FROM PRODUCTOSUCURSAL WHERE CODPRODUCTO = " & producto & " AND CODSUCURSAL = 1")))
             Assert.Equal(100D, CDec(Dato("SELECT ULTIMOCOSTO FROM PRODUCTOS WHERE CODPRODUCTO = " & producto)))
+            Dim stock As DataTable = Principal.informe.InfStockValorizadoConOpciones(Now.ToShortDateString, "", "", "", "", "", "", "", "", "", "", "", "1", 1, 2,
+                True, False, "1", "", "", "", " AND P.CODPRODUCTO = " & producto, "", "", False, False, 0, 0).Tables("STOCK")
+            Assert.Equal(5D, CDec(stock.Rows(0)("CANTIDAD")))
             ' The saved purchase is read back: 5 x 100 plus 10% VAT.
             Assert.Equal("001-" & producto, frm.Textbox4.Text)
             Assert.Equal(550D, CDec(frm.TxtMoneda12.Text))
