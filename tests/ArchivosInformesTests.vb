@@ -8,17 +8,6 @@ Public Class ArchivosInformesTests
     Public Sub New(bd As BaseDeDatos)
     End Sub
 
-    Private Shared Function Escalar(ByVal sql As String) As Object
-        Dim cnn As New SqlConnection
-        Dim ser As New BD.ABD
-        ser.Abrir(cnn)
-        Try
-            Return New SqlCommand(sql, cnn).ExecuteScalar()
-        Finally
-            ser.Cerrar(cnn)
-        End Try
-    End Function
-
     Private Shared Function Abrir(Of T As {Form, New})() As T
         Sesion.Ingresar()
         Dim forma As New T
@@ -38,8 +27,8 @@ Public Class ArchivosInformesTests
 
     <Fact>
     Public Sub Mecanico_GrabaUnoNuevoYLoMuestraEnSuInforme()
-        Dim cargo As Long = CLng(Escalar("SELECT ISNULL(MAX(CODCARGO), 0) + 1 FROM CARGO"))
-        Escalar("INSERT INTO CARGO (CODCARGO, NUMCARGO, DESCARGO, CODEMPRESA) VALUES (" & cargo & ", 'C" & cargo & "', 'JEFE', 1)")
+        Dim cargo As Long = CLng(Sql("SELECT ISNULL(MAX(CODCARGO), 0) + 1 FROM CARGO"))
+        Sql("INSERT INTO CARGO (CODCARGO, NUMCARGO, DESCARGO, CODEMPRESA) VALUES (" & cargo & ", 'C" & cargo & "', 'JEFE', 1)")
         Dim numero As String = "M" & cargo
         Using forma As Mecanico = Abrir(Of Mecanico)()
             Pulsar(forma, "cmdNuevo")
@@ -51,7 +40,7 @@ Public Class ArchivosInformesTests
             forma.Close()
         End Using
 
-        Assert.Equal("PEREZ JUAN", Escalar("SELECT NOMBRE FROM MECANICO WHERE NUMMECANICO = '" & numero & "'"))
+        Assert.Equal("PEREZ JUAN", Sql("SELECT NOMBRE FROM MECANICO WHERE NUMMECANICO = '" & numero & "'"))
         Dim filas = Principal.informe.infmecanico(1).Tables("MECANICO").Select("NUMMECANICO = '" & numero & "'")
         Assert.Equal("JEFE", filas(0)("DESCARGO"))
     End Sub
@@ -67,7 +56,7 @@ Public Class ArchivosInformesTests
             Assert.True(CType(Caja(forma, "cmdGrabar"), Button).Enabled)
             forma.Close()
         End Using
-        Assert.Equal(0, CInt(Escalar("SELECT COUNT(*) FROM MECANICO WHERE NUMMECANICO = '" & numero & "'")))
+        Assert.Equal(0, CInt(Sql("SELECT COUNT(*) FROM MECANICO WHERE NUMMECANICO = '" & numero & "'")))
     End Sub
 
     <Fact>
@@ -85,13 +74,13 @@ Public Class ArchivosInformesTests
             Pulsar(forma, "cmdGrabar")
             forma.Close()
         End Using
-        Assert.Equal("FILTRO DE ACEITE", Escalar("SELECT DESPRODUCTO FROM PRODUCTOS WHERE CODIGOBARRA = '" & codigo & "'"))
+        Assert.Equal("FILTRO DE ACEITE", Sql("SELECT DESPRODUCTO FROM PRODUCTOS WHERE CODIGOBARRA = '" & codigo & "'"))
     End Sub
 
     <Fact>
     Public Sub RangoMonedaCotizacion_MuestraLasCotizacionesYRechazaFechasAlReves()
-        Escalar("DELETE FROM COTIZACION WHERE CODMONEDA = 1 AND FECHAMOVIMIENTO = CAST('15/03/2024' AS DATETIME)")
-        Escalar("INSERT INTO COTIZACION (CODMONEDA, FECHAMOVIMIENTO, FACTORVENTA, FACTORCOBRO, CODEMPRESA) VALUES (1, CAST('15/03/2024' AS DATETIME), 7300, 7250, 1)")
+        Sql("DELETE FROM COTIZACION WHERE CODMONEDA = 1 AND FECHAMOVIMIENTO = CAST('15/03/2024' AS DATETIME)")
+        Sql("INSERT INTO COTIZACION (CODMONEDA, FECHAMOVIMIENTO, FACTORVENTA, FACTORCOBRO, CODEMPRESA) VALUES (1, CAST('15/03/2024' AS DATETIME), 7300, 7250, 1)")
         Using forma As RangoMonedaCotizacion = Abrir(Of RangoMonedaCotizacion)()
             Caja(forma, "Fecha1").Text = "31/03/2024"
             Caja(forma, "Fecha2").Text = "01/03/2024"

@@ -14,17 +14,6 @@ Public Class CatalogosATests
         Sesion.Ingresar()
     End Sub
 
-    Private Function Escalar(ByVal sql As String, ByVal ParamArray valores() As Object) As Object
-        Using cn As New SqlConnection(bd.Conexion)
-            cn.Open()
-            Dim cmd As New SqlCommand(sql, cn)
-            For i As Integer = 0 To valores.Length - 1
-                cmd.Parameters.AddWithValue("@P" & i, valores(i))
-            Next
-            Return cmd.ExecuteScalar()
-        End Using
-    End Function
-
     ' The audit rows of a record as "insert modify delete" flags, e.g. "100 010 001".
     Private Function Auditorias(ByVal tabla As String, ByVal numCodigo As String) As String
         Using cn As New SqlConnection(bd.Conexion)
@@ -122,8 +111,8 @@ Public Class CatalogosATests
                             f.TextBox2.Text = "JEFE DE TALLER"
                         End Sub, "JEFE DE T",
                      Sub() f.TextBox2.Text = "JEFE DE TALLER MECANICO",
-                     Sub() Assert.Equal("JEFE DE TALLER MECANICO", Escalar("SELECT DESCARGO FROM CARGO WHERE NUMCARGO = 'CG3'")))
-            Assert.Null(Escalar("SELECT CODCARGO FROM CARGO WHERE NUMCARGO = 'CG3'"))
+                     Sub() Assert.Equal("JEFE DE TALLER MECANICO", Sql("SELECT DESCARGO FROM CARGO WHERE NUMCARGO = 'CG3'")))
+            Assert.Null(Sql("SELECT CODCARGO FROM CARGO WHERE NUMCARGO = 'CG3'"))
         End Using
         Assert.Equal("100 010 001", Auditorias("Cargo", "CG3"))
     End Sub
@@ -136,7 +125,7 @@ Public Class CatalogosATests
             f.TextBox1.Text = "CG9"
             f.cmdGrabar.PerformClick()
             Assert.True(f.cmdGrabar.Enabled)
-            Assert.Null(Escalar("SELECT CODCARGO FROM CARGO WHERE NUMCARGO = 'CG9'"))
+            Assert.Null(Sql("SELECT CODCARGO FROM CARGO WHERE NUMCARGO = 'CG9'"))
         End Using
     End Sub
 
@@ -148,8 +137,8 @@ Public Class CatalogosATests
                             f.TextBox2.Text = "JUAN PEREZ"
                         End Sub, "JUAN P",
                      Sub() f.TextBox2.Text = "JUAN PEREZ GOMEZ",
-                     Sub() Assert.Equal("JUAN PEREZ GOMEZ", Escalar("SELECT DESCHOFER FROM CHOFERES WHERE NUMCHOFER = 'CH1'")))
-            Assert.Null(Escalar("SELECT CODCHOFER FROM CHOFERES WHERE NUMCHOFER = 'CH1'"))
+                     Sub() Assert.Equal("JUAN PEREZ GOMEZ", Sql("SELECT DESCHOFER FROM CHOFERES WHERE NUMCHOFER = 'CH1'")))
+            Assert.Null(Sql("SELECT CODCHOFER FROM CHOFERES WHERE NUMCHOFER = 'CH1'"))
         End Using
         Assert.Equal("100 010 001", Auditorias("CHOFER%", "CH1"))
     End Sub
@@ -166,8 +155,8 @@ Public Class CatalogosATests
                          Assert.True(f.CheckBox1.Checked)
                          f.CheckBox1.Checked = False
                      End Sub,
-                     Sub() Assert.Equal(0, CInt(Escalar("SELECT RECEPCION FROM OTTECNICO WHERE NUMTECNICO = 'TE1'"))))
-            Assert.Null(Escalar("SELECT CODTECNICO FROM OTTECNICO WHERE NUMTECNICO = 'TE1'"))
+                     Sub() Assert.Equal(0, CInt(Sql("SELECT RECEPCION FROM OTTECNICO WHERE NUMTECNICO = 'TE1'"))))
+            Assert.Null(Sql("SELECT CODTECNICO FROM OTTECNICO WHERE NUMTECNICO = 'TE1'"))
         End Using
         Assert.Equal("100 010 001", Auditorias("T%cnico - Recepci%n", "TE1"))
     End Sub
@@ -180,8 +169,8 @@ Public Class CatalogosATests
                             f.TextBox2.Text = "LUIS COMPRAS"
                         End Sub, "LUIS C",
                      Sub() f.TextBox2.Text = "LUIS COMPRAS LOCALES",
-                     Sub() Assert.Equal("LUIS COMPRAS LOCALES", Escalar("SELECT DESRESPONSABLE FROM RESPONSABLE WHERE NUMRESPONSABLE = 'RC1'")))
-            Assert.Null(Escalar("SELECT DESRESPONSABLE FROM RESPONSABLE WHERE NUMRESPONSABLE = 'RC1'"))
+                     Sub() Assert.Equal("LUIS COMPRAS LOCALES", Sql("SELECT DESRESPONSABLE FROM RESPONSABLE WHERE NUMRESPONSABLE = 'RC1'")))
+            Assert.Null(Sql("SELECT DESRESPONSABLE FROM RESPONSABLE WHERE NUMRESPONSABLE = 'RC1'"))
         End Using
         Assert.Equal("100 010 001", Auditorias("Responsable de Compra", "RC1"))
     End Sub
@@ -191,7 +180,7 @@ Public Class CatalogosATests
         Dim r As New SentResponsableCompra.Responsable
         Assert.True(r.Insertar("RC9", "PRIMERO", Principal.UsuCodigo, 1))
         Assert.False(r.Insertar("RC9", "SEGUNDO", Principal.UsuCodigo, 1))
-        Assert.Equal("PRIMERO", Escalar("SELECT DESRESPONSABLE FROM RESPONSABLE WHERE NUMRESPONSABLE = 'RC9'"))
+        Assert.Equal("PRIMERO", Sql("SELECT DESRESPONSABLE FROM RESPONSABLE WHERE NUMRESPONSABLE = 'RC9'"))
     End Sub
 
     <Fact>
@@ -203,8 +192,8 @@ Public Class CatalogosATests
                             f.TextBox3.Text = "NORTE"
                         End Sub, "TALLER NO",
                      Sub() f.TextBox3.Text = "TALLER NORTE",
-                     Sub() Assert.Equal("TALLER NORTE", Escalar("SELECT NOMFANTASIA FROM EMPRESA WHERE CODEMPRESA = 77")))
-            Assert.Null(Escalar("SELECT CODEMPRESA FROM EMPRESA WHERE CODEMPRESA = 77"))
+                     Sub() Assert.Equal("TALLER NORTE", Sql("SELECT NOMFANTASIA FROM EMPRESA WHERE CODEMPRESA = 77")))
+            Assert.Null(Sql("SELECT CODEMPRESA FROM EMPRESA WHERE CODEMPRESA = 77"))
         End Using
         Assert.Equal("100 010 001", Auditorias("Empresa", "77"))
     End Sub
@@ -212,12 +201,12 @@ Public Class CatalogosATests
     <Fact>
     Public Sub Empresa_UnCodigoRepetidoSeRechaza()
         Assert.False(New SentEmpresa.Empresa().Insertar(1, "OTRA", "", Principal.UsuCodigo, 1))
-        Assert.NotEqual("OTRA", Escalar("SELECT DESEMPRESA FROM EMPRESA WHERE CODEMPRESA = 1"))
+        Assert.NotEqual("OTRA", Sql("SELECT DESEMPRESA FROM EMPRESA WHERE CODEMPRESA = 1"))
     End Sub
 
     <Fact>
     Public Sub Vehiculos_SeCreaBuscaModificaYEliminaConSuAuditoria()
-        Escalar("INSERT INTO TIPOTRANSPORTE (CODTRANSPORTE, NUMTRANSPORTE, DESTRANSPORTE, CODEMPRESA) VALUES (901, 'T9', 'CAMION', 1) " &
+        Sql("INSERT INTO TIPOTRANSPORTE (CODTRANSPORTE, NUMTRANSPORTE, DESTRANSPORTE, CODEMPRESA) VALUES (901, 'T9', 'CAMION', 1) " &
                 "INSERT INTO MARCA (CODMARCA, NUMMARCA, DESMARCA, CODEMPRESA) VALUES (901, 'M9', 'VOLVO', 1) " &
                 "INSERT INTO CHOFERES (CODCHOFER, NUMCHOFER, DESCHOFER, CODEMPRESA) VALUES (901, 'C9', 'PEDRO', 1)")
         Using f As New Vehiculos
@@ -235,8 +224,8 @@ Public Class CatalogosATests
                          Assert.Equal("PEDRO", f.Label14.Text)
                          f.TextBox11.Text = "FH 2020"
                      End Sub,
-                     Sub() Assert.Equal("FH 2020", Escalar("SELECT MODELO FROM VEHICULOS WHERE NUMVEHICULO = 'VH1'")))
-            Assert.Null(Escalar("SELECT CODVEHICULO FROM VEHICULOS WHERE NUMVEHICULO = 'VH1'"))
+                     Sub() Assert.Equal("FH 2020", Sql("SELECT MODELO FROM VEHICULOS WHERE NUMVEHICULO = 'VH1'")))
+            Assert.Null(Sql("SELECT CODVEHICULO FROM VEHICULOS WHERE NUMVEHICULO = 'VH1'"))
         End Using
         Assert.Equal("100 010 001", Auditorias("Vehiculos", "VH1"))
     End Sub
@@ -259,12 +248,12 @@ Public Class CatalogosATests
                          f.TextBox9.Text = "021 555 666"
                      End Sub,
                      Sub()
-                         Assert.Equal("021 555 666", Escalar("SELECT TELEFONO FROM CLIENTES WHERE NUMCLIENTE = '501'"))
+                         Assert.Equal("021 555 666", Sql("SELECT TELEFONO FROM CLIENTES WHERE NUMCLIENTE = '501'"))
                          ' The data class stores VB's True (-1) as 1.
-                         Assert.Equal(1, CInt(Escalar("SELECT CLIENTEEXENTO FROM CLIENTES WHERE NUMCLIENTE = '501'")))
-                         Assert.Equal(1500.5D, CDec(Escalar("SELECT LIMCREDITO FROM CLIENTES WHERE NUMCLIENTE = '501'")))
+                         Assert.Equal(1, CInt(Sql("SELECT CLIENTEEXENTO FROM CLIENTES WHERE NUMCLIENTE = '501'")))
+                         Assert.Equal(1500.5D, CDec(Sql("SELECT LIMCREDITO FROM CLIENTES WHERE NUMCLIENTE = '501'")))
                      End Sub)
-            Assert.Null(Escalar("SELECT CODCLIENTE FROM CLIENTES WHERE NUMCLIENTE = '501'"))
+            Assert.Null(Sql("SELECT CODCLIENTE FROM CLIENTES WHERE NUMCLIENTE = '501'"))
         End Using
         Assert.Equal("100 010 001", Auditorias("Clientes", "Codigo = 501 %"))
     End Sub

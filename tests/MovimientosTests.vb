@@ -75,21 +75,6 @@ Public Class MovimientosTests
             "INSERT INTO COTIZACION (CODMONEDA, FECHAMOVIMIENTO, FACTORVENTA, FACTORCOBRO, CODEMPRESA) VALUES (2, CAST(@F AS DATETIME), 40, 40, 1)", "@F", hoy)
     End Sub
 
-    Friend Shared Function Sql(ByVal texto As String, ByVal ParamArray parametros() As Object) As Object
-        Dim cnn As New SqlConnection
-        Dim ser As New BD.ABD
-        ser.Abrir(cnn)
-        Try
-            Dim cmd As New SqlCommand(texto, cnn)
-            For i As Integer = 0 To parametros.Length - 2 Step 2
-                cmd.Parameters.AddWithValue(CStr(parametros(i)), parametros(i + 1))
-            Next
-            Return cmd.ExecuteScalar()
-        Finally
-            ser.Cerrar(cnn)
-        End Try
-    End Function
-
     ' Runs a method or handler of the form by name (most are private).
     Friend Shared Function Llamar(ByVal f As Object, ByVal nombre As String, ByVal ParamArray args() As Object) As Object
         Dim m = f.GetType().GetMethod(nombre, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic)

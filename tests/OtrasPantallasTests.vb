@@ -9,19 +9,8 @@ Public Class OtrasPantallasTests
     Public Sub New(bd As BaseDeDatos)
     End Sub
 
-    Private Shared Function Dato(ByVal sql As String) As Object
-        Dim cnn As New SqlConnection
-        Dim ser As New BD.ABD
-        ser.Abrir(cnn)
-        Try
-            Return New SqlCommand(sql, cnn).ExecuteScalar()
-        Finally
-            ser.Cerrar(cnn)
-        End Try
-    End Function
-
     Private Shared Function Proximo(ByVal campo As String, ByVal tabla As String) As Long
-        Return CLng(Dato("SELECT ISNULL(MAX(" & campo & "), 0) + 1 FROM " & tabla))
+        Return CLng(Sql("SELECT ISNULL(MAX(" & campo & "), 0) + 1 FROM " & tabla))
     End Function
 
     Private Shared Sub Elegir(ByVal caja As TextBox, ByVal etiqueta As Label, ByVal codigo As Object, ByVal numero As String)
@@ -38,17 +27,17 @@ Public Class OtrasPantallasTests
     Private Shared Function DatosDeCompra(ByVal frm As Compra) As Long
         Dim n As Long = Proximo("CODPRODUCTO", "PRODUCTOS")
         Dim iva As Long = Proximo("CODIVA", "IVA")
-        Dato("INSERT INTO IVA (CODIVA, NUMIVA, DESIVA, PORCENTAJEIVA, COHEFICIENTE, CODEMPRESA) VALUES (" & iva & ", '" & iva & "', 'IVA 10', 10, 11, 1)")
-        Dato("INSERT INTO PRODUCTOS (CODPRODUCTO, CODIGOBARRA, DESPRODUCTO, CODIVA, CODMONEDA, ULTIMOCOSTO, COSTOPP, PRODUCTOACTIVO, CODEMPRESA) VALUES (" & n & ", 'CMP" & n & "', 'FILTRO', " & iva & ", 1, 80, 80, 1, 1)")
+        Sql("INSERT INTO IVA (CODIVA, NUMIVA, DESIVA, PORCENTAJEIVA, COHEFICIENTE, CODEMPRESA) VALUES (" & iva & ", '" & iva & "', 'IVA 10', 10, 11, 1)")
+        Sql("INSERT INTO PRODUCTOS (CODPRODUCTO, CODIGOBARRA, DESPRODUCTO, CODIVA, CODMONEDA, ULTIMOCOSTO, COSTOPP, PRODUCTOACTIVO, CODEMPRESA) VALUES (" & n & ", 'CMP" & n & "', 'FILTRO', " & iva & ", 1, 80, 80, 1, 1)")
         Dim prov As Long = Proximo("CODPROVEEDOR", "PROVEEDOR")
-        Dato("INSERT INTO PROVEEDOR (CODPROVEEDOR, NUMPROVEEDOR, NOMBRE, APELLIDO, CODEMPRESA) VALUES (" & prov & ", '" & prov & "', 'REPUESTOS', 'SA', 1)")
+        Sql("INSERT INTO PROVEEDOR (CODPROVEEDOR, NUMPROVEEDOR, NOMBRE, APELLIDO, CODEMPRESA) VALUES (" & prov & ", '" & prov & "', 'REPUESTOS', 'SA', 1)")
         Dim comp As Long = Proximo("CODCOMPROBANTE", "TIPOCOMPROBANTE")
-        Dato("INSERT INTO TIPOCOMPROBANTE (CODCOMPROBANTE, NUMTIPOCOMPRO, DESCOMPROBANTE, COMPRAS, CODEMPRESA) VALUES (" & comp & ", 'FC" & comp & "', 'FACTURA COMPRA', 1, 1)")
-        Dato("INSERT INTO RESPONSABLE (NUMRESPONSABLE, CODEMPRESA, DESRESPONSABLE) VALUES ('R" & n & "', 1, 'COMPRADOR')")
+        Sql("INSERT INTO TIPOCOMPROBANTE (CODCOMPROBANTE, NUMTIPOCOMPRO, DESCOMPROBANTE, COMPRAS, CODEMPRESA) VALUES (" & comp & ", 'FC" & comp & "', 'FACTURA COMPRA', 1, 1)")
+        Sql("INSERT INTO RESPONSABLE (NUMRESPONSABLE, CODEMPRESA, DESRESPONSABLE) VALUES ('R" & n & "', 1, 'COMPRADOR')")
         Dim centro As Long = Proximo("CODCENTRO", "CENTROCOSTO")
-        Dato("INSERT INTO CENTROCOSTO (CODCENTRO, NUMCENTRO, DESCENTRO, CODEMPRESA) VALUES (" & centro & ", '" & centro & "', 'TALLER', 1)")
+        Sql("INSERT INTO CENTROCOSTO (CODCENTRO, NUMCENTRO, DESCENTRO, CODEMPRESA) VALUES (" & centro & ", '" & centro & "', 'TALLER', 1)")
         Dim gasto As Long = Proximo("CODTIPOGASTODET", "TIPOGASTODET")
-        Dato("INSERT INTO TIPOGASTODET (CODTIPOGASTODET, NUMTIPOGASTODET, DESTIPOGASTODET, CODEMPRESA) VALUES (" & gasto & ", '" & gasto & "', 'REPUESTOS', 1)")
+        Sql("INSERT INTO TIPOGASTODET (CODTIPOGASTODET, NUMTIPOGASTODET, DESTIPOGASTODET, CODEMPRESA) VALUES (" & gasto & ", '" & gasto & "', 'REPUESTOS', 1)")
 
         Elegir(frm.TextBox3, frm.Label20, comp, "FC" & comp)
         frm.Textbox4.Text = "001-" & n
@@ -75,8 +64,8 @@ Public Class OtrasPantallasTests
             frm.cmdGrabar.PerformClick()
 
             Assert.Equal("Registro grabado correctamente", Principal.MDI.WinPopup1.WinPopupMensaje)
-            Assert.Equal(5D, CDec(Dato("SELECT CANTIDAD FROM PRODUCTOSUCURSAL WHERE CODPRODUCTO = " & producto & " AND CODSUCURSAL = 1")))
-            Assert.Equal(100D, CDec(Dato("SELECT ULTIMOCOSTO FROM PRODUCTOS WHERE CODPRODUCTO = " & producto)))
+            Assert.Equal(5D, CDec(Sql("SELECT CANTIDAD FROM PRODUCTOSUCURSAL WHERE CODPRODUCTO = " & producto & " AND CODSUCURSAL = 1")))
+            Assert.Equal(100D, CDec(Sql("SELECT ULTIMOCOSTO FROM PRODUCTOS WHERE CODPRODUCTO = " & producto)))
             Dim stock As DataTable = Principal.informe.InfStockValorizadoConOpciones(Now.ToShortDateString, "", "", "", "", "", "", "", "", "", "", "", "1", 1, 2,
                 True, False, "1", "", "", "", " AND P.CODPRODUCTO = " & producto, "", "", False, False, 0, 0).Tables("STOCK")
             Assert.Equal(5D, CDec(stock.Rows(0)("CANTIDAD")))
@@ -92,7 +81,7 @@ Public Class OtrasPantallasTests
         Using frm As New Compra
             frm.Show()
             Dim producto As Long = DatosDeCompra(frm)
-            Dim compras As Long = CLng(Dato("SELECT COUNT(*) FROM COMPRAS"))
+            Dim compras As Long = CLng(Sql("SELECT COUNT(*) FROM COMPRAS"))
             frm.TextBox9.Text = "CMP" & producto
             frm.BuscarProducto()
             frm.TxtMoneda3.Text = "0"
@@ -102,7 +91,7 @@ Public Class OtrasPantallasTests
 
             frm.cmdGrabar.PerformClick()
             Assert.StartsWith("El comprobante número", Principal.MDI.WinPopup1.WinPopupMensaje)
-            Assert.Equal(compras, CLng(Dato("SELECT COUNT(*) FROM COMPRAS")))
+            Assert.Equal(compras, CLng(Sql("SELECT COUNT(*) FROM COMPRAS")))
         End Using
     End Sub
 
@@ -162,12 +151,12 @@ Public Class OtrasPantallasTests
         Dim cliente As Long = Proximo("CODCLIENTE", "CLIENTES")
         Dim vendedor As Long = Proximo("CODVENDEDOR", "VENDEDOR")
         Dim producto As Long = Proximo("CODPRODUCTO", "PRODUCTOS")
-        Dato("INSERT INTO PRODUCTOS (CODPRODUCTO, CODIGOBARRA, DESPRODUCTO, PRODUCTOACTIVO, CODEMPRESA) VALUES (" & producto & ", 'ESN" & producto & "', 'RADIO', 1, 1)")
-        Dato("INSERT INTO EQUIPOSSTOCK (CODEQUIPO, CODEMPRESA) VALUES (" & equipo & ", 1)")
-        Dato("INSERT INTO CLIENTES (CODCLIENTE, NUMCLIENTE, NOMBRE, APELLIDO) VALUES (" & cliente & ", 'C" & cliente & "', 'ANA', 'ROJAS')")
-        Dato("INSERT INTO VENDEDOR (CODVENDEDOR, NUMVENDEDOR, DESVENDEDOR, CODEMPRESA) VALUES (" & vendedor & ", 'V1', 'LUIS', 1)")
-        Dato("INSERT INTO VENTAS (CODVENTA, NUMVENTA, FECHAVENTA, CODCLIENTE, CODSUCURSAL, CODVENDEDOR, CODEMPRESA) VALUES (" & venta & ", 4711, '2024-03-05', " & cliente & ", 1, " & vendedor & ", 1)")
-        Dato("INSERT INTO VENTASSUBDETALLE (CODVENTA, CODPRODUCTO, CODEQUIPO) VALUES (" & venta & ", " & producto & ", " & equipo & ")")
+        Sql("INSERT INTO PRODUCTOS (CODPRODUCTO, CODIGOBARRA, DESPRODUCTO, PRODUCTOACTIVO, CODEMPRESA) VALUES (" & producto & ", 'ESN" & producto & "', 'RADIO', 1, 1)")
+        Sql("INSERT INTO EQUIPOSSTOCK (CODEQUIPO, CODEMPRESA) VALUES (" & equipo & ", 1)")
+        Sql("INSERT INTO CLIENTES (CODCLIENTE, NUMCLIENTE, NOMBRE, APELLIDO) VALUES (" & cliente & ", 'C" & cliente & "', 'ANA', 'ROJAS')")
+        Sql("INSERT INTO VENDEDOR (CODVENDEDOR, NUMVENDEDOR, DESVENDEDOR, CODEMPRESA) VALUES (" & vendedor & ", 'V1', 'LUIS', 1)")
+        Sql("INSERT INTO VENTAS (CODVENTA, NUMVENTA, FECHAVENTA, CODCLIENTE, CODSUCURSAL, CODVENDEDOR, CODEMPRESA) VALUES (" & venta & ", 4711, '2024-03-05', " & cliente & ", 1, " & vendedor & ", 1)")
+        Sql("INSERT INTO VENTASSUBDETALLE (CODVENTA, CODPRODUCTO, CODEQUIPO) VALUES (" & venta & ", " & producto & ", " & equipo & ")")
         Using frm As New ConsultaESN
             frm.Show()
             frm.TextBox1.Text = CStr(equipo)

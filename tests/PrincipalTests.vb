@@ -57,15 +57,7 @@ Public Class PrincipalTests
                 Exit For
             End If
         Next
-        Dim cnn As New SqlConnection
-        Dim ser As New BD.ABD
-        ser.Abrir(cnn)
-        Try
-            Dim mac = New SqlCommand("SELECT TOP 1 MAC FROM AUDITORIALOGIN ORDER BY CODIGO DESC", cnn).ExecuteScalar()
-            Assert.Equal(esperada, mac.ToString)
-        Finally
-            ser.Cerrar(cnn)
-        End Try
+        Assert.Equal(esperada, Sql("SELECT TOP 1 MAC FROM AUDITORIALOGIN ORDER BY CODIGO DESC").ToString)
     End Sub
 
 End Class
@@ -79,17 +71,6 @@ Public Class MDIServiciosTests
 
     Public Sub New(bd As BaseDeDatos)
     End Sub
-
-    Private Shared Function Contar(ByVal sql As String) As Integer
-        Dim cnn As New SqlConnection
-        Dim ser As New BD.ABD
-        ser.Abrir(cnn)
-        Try
-            Return CInt(New SqlCommand(sql, cnn).ExecuteScalar())
-        Finally
-            ser.Cerrar(cnn)
-        End Try
-    End Function
 
     <Fact>
     Public Sub VerificarModulosRegistraLosDeElriVoParaElUsuario()
@@ -110,18 +91,18 @@ Public Class MDIServiciosTests
         Principal.VerificarModulos()
         Principal.VerificarModulos()
 
-        Assert.Equal(1, Contar("SELECT COUNT(*) FROM MODULOS WHERE DESMODULO = 'Ajustes'"))
-        Assert.Equal(1, Contar("SELECT COUNT(*) FROM MODULOS M, MODULOUSUARIO MU WHERE M.CODMODULO = MU.CODMODULO AND M.DESMODULO = 'Modulo de prueba' AND MU.CODUSUARIO = 1"))
+        Assert.Equal(1, CInt(Sql("SELECT COUNT(*) FROM MODULOS WHERE DESMODULO = 'Ajustes'")))
+        Assert.Equal(1, CInt(Sql("SELECT COUNT(*) FROM MODULOS M, MODULOUSUARIO MU WHERE M.CODMODULO = MU.CODMODULO AND M.DESMODULO = 'Modulo de prueba' AND MU.CODUSUARIO = 1")))
         Assert.Equal("Módulos verificados correctamente", Principal.MDI.WinPopup1.WinPopupMensaje)
     End Sub
 
     <Fact>
     Public Sub CerrarLaVentanaPrincipalRegistraLaSalida()
         Sesion.Ingresar()
-        Dim antes As Integer = Contar("SELECT COUNT(*) FROM AUDITORIALOGIN")
+        Dim antes As Integer = CInt(Sql("SELECT COUNT(*) FROM AUDITORIALOGIN"))
         Principal.MDI.Show()
         Principal.MDI.Close()
-        Assert.Equal(antes + 1, Contar("SELECT COUNT(*) FROM AUDITORIALOGIN"))
+        Assert.Equal(antes + 1, CInt(Sql("SELECT COUNT(*) FROM AUDITORIALOGIN")))
     End Sub
 
 End Class

@@ -21,4 +21,23 @@ Public Module Sesion
         End If
     End Sub
 
+    ''' <summary>
+    ''' The first column of the first row of a query on the test database; parametros holds
+    ''' name, value, name, value...
+    ''' </summary>
+    Public Function Sql(ByVal texto As String, ByVal ParamArray parametros() As Object) As Object
+        Dim cnn As New SqlConnection
+        Dim ser As New BD.ABD
+        ser.Abrir(cnn)
+        Try
+            Dim cmd As New SqlCommand(texto, cnn)
+            For i As Integer = 0 To parametros.Length - 2 Step 2
+                cmd.Parameters.AddWithValue(CStr(parametros(i)), parametros(i + 1))
+            Next
+            Return cmd.ExecuteScalar()
+        Finally
+            ser.Cerrar(cnn)
+        End Try
+    End Function
+
 End Module
