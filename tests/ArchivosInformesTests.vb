@@ -60,21 +60,23 @@ Public Class ArchivosInformesTests
     End Sub
 
     <Fact>
-    Public Sub Producto_GrabaUnRepuestoConSusPaginas()
+    Public Sub Producto_GrabaUnRepuestoConLosCodigosDeLaBaseNueva()
         Dim codigo As String = "R" & Date.Now.Ticks Mod 1000000
         Using forma As Producto = Abrir(Of Producto)()
             Pulsar(forma, "cmdNuevo")
             Caja(forma, "TextBox1").Text = codigo
             Caja(forma, "TextBox2").Text = "FILTRO DE ACEITE"
+            ' Each code is typed and checked against its table, as leaving the box does.
             For Each nombre As String In {"TextBox19", "TextBox4", "TextBox5", "TextBox6", "TextBox8", "TextBox9", "TextBox10", "TextBox17", "TextBox12"}
                 Caja(forma, nombre).Text = "1"
-                Caja(forma, nombre).Tag = 1
+                MovimientosTests.Llamar(forma, nombre & "_Validated", forma, EventArgs.Empty)
             Next
             Caja(forma, "Fecha1").Text = "01/02/2024"
             Pulsar(forma, "cmdGrabar")
             forma.Close()
         End Using
-        Assert.Equal("FILTRO DE ACEITE", Sql("SELECT DESPRODUCTO FROM PRODUCTOS WHERE CODIGOBARRA = '" & codigo & "'"))
+        Assert.Equal("FILTRO DE ACEITE", Sql("SELECT DESPRODUCTO FROM PRODUCTOS WHERE CODIGOBARRA = @C AND CODPROVEEDOR = 1 AND CODFAMILIA = 1 AND CODLINEA = 1 " & _
+            "AND CODRUBRO = 1 AND CODMEDIDA = 1 AND CODESTADOPRODUCTO = 1 AND CODIVA = 1 AND CODDESCUENTO = 1 AND CODMONEDA = 1", "@C", codigo))
     End Sub
 
     <Fact>
