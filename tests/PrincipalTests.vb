@@ -105,4 +105,24 @@ Public Class MDIServiciosTests
         Assert.Equal(antes + 1, CInt(Sql("SELECT COUNT(*) FROM AUDITORIALOGIN")))
     End Sub
 
+    <Fact>
+    Public Sub LaPantallaModalDeAjustesQuedaDesechadaAlCerrarse()
+        Sesion.Ingresar()
+        Dim pantalla As Form = Nothing
+        Using reloj As New Timer With {.Interval = 50}
+            AddHandler reloj.Tick, Sub()
+                                       For Each f As Form In Application.OpenForms
+                                           If TypeOf f Is Ajustes AndAlso f.Visible Then
+                                               pantalla = f
+                                               f.Close()
+                                               Exit For
+                                           End If
+                                       Next
+                                   End Sub
+            reloj.Start()
+            Principal.MDI.MenuItem13.PerformClick()
+        End Using
+        Assert.True(pantalla.IsDisposed)
+    End Sub
+
 End Class

@@ -370,6 +370,7 @@ Partial Public Class Cotizacion
                 End If
 
             End If
+            dlgMensaje.Dispose()
 
         End If
 

@@ -456,6 +456,7 @@ Partial Public Class DevolucionMateriales
                     Mensaje("Registro no fue Eliminado")
                 End If
             End If
+            dlgMensaje.Dispose()
         End If
         cmdNuevo.Focus()
     End Sub

@@ -59,6 +59,7 @@ Partial Public Class MDIServicios
         ' Only level 1 gets the configuration dialog. Other levels get no dialog and no message.
         If UsuNivel = 1 Then
             frm.ShowDialog()
+            frm.Dispose()
         End If
     End Sub
 
@@ -117,6 +118,7 @@ Partial Public Class MDIServicios
     Private Sub MenuAcercaDe_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuAcercaDe.Click
         Dim frm As New AcercaDe
         frm.ShowDialog()
+        frm.Dispose()
 
     End Sub
 

@@ -248,6 +248,7 @@ Partial Public Class MDIServicios
             ' This runs even when the permission call returns False. The form still opens after
             ' the notice, with whatever button state that call left.
             ofrm.ShowDialog()
+            ofrm.Dispose()
         Else
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
         End If
@@ -293,6 +294,7 @@ Partial Public Class MDIServicios
             ' This is reached whether or not permissions were granted. Only a zero access result
             ' keeps the form from opening.
             ofrm.ShowDialog()
+            ofrm.Dispose()
         Else
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
         End If

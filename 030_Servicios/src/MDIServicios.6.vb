@@ -24,6 +24,7 @@ Partial Public Class MDIServicios
             ' applied by the call above first. If that call were moved after this line, the
             ' buttons would stay unset while the form is in use.
             f.ShowDialog()
+            f.Dispose()
         End If
     End Sub
 
@@ -59,6 +60,7 @@ Partial Public Class MDIServicios
             ' As in the adjustments handler, rights are applied before the modal ShowDialog,
             ' because nothing after it runs until the form is closed.
             f.ShowDialog()
+            f.Dispose()
         End If
 
     End Sub

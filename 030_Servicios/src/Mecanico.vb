@@ -378,6 +378,7 @@ Public Class Mecanico
                     Mensaje("Registro no fue Eliminado")
                 End If
             End If
+            msg.Dispose()
         End If
         cmdNuevo.Focus()
     End Sub

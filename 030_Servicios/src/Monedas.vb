@@ -364,6 +364,7 @@ Public Class Monedas
                     Mensaje("Registro no fue Eliminado")
                 End If
             End If
+            FrmM.Dispose()
         End If
         cmdNuevo.Focus()
     End Sub

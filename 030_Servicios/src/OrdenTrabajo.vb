@@ -511,6 +511,7 @@ Partial Public Class OrdenTrabajo
                     Mensaje("Registro no eliminado")
                 End If
             End If
+            mens.Dispose()
         End If
         cmdNuevo.Focus()
     End Sub

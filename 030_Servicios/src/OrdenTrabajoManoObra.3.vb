@@ -474,6 +474,7 @@ Partial Public Class OrdenTrabajoManoObra
                         Principal.Mensaje("Registros no fueron Eliminados", Cartel)
                     End If
                 End If
+                Res.Dispose()
             Else
                 Principal.Mensaje("Debe ingresar un Técnico", Cartel)
             End If

@@ -441,6 +441,7 @@ Partial Public Class OrdenTrabajoSolucion
                     Mensaje("Registros no fueron Eliminados", Nothing)
                 End If
             End If
+            frmMensaje.Dispose()
         End If
         cmdModificar.Focus()
     End Sub

@@ -174,6 +174,7 @@ Partial Public Class OrdenTrabajoTaller
 
                 End If
             End If
+            frmMensaje.Dispose()
         End If
         Me.cmdNuevo.Focus()
     End Sub

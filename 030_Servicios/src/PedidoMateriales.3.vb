@@ -512,6 +512,7 @@ Partial Public Class PedidoMateriales
                     Mensaje("Registro no fue Eliminado")
                 End If
             End If
+            frmMsg.Dispose()
         End If
         cmdNuevo.Focus()
     End Sub

@@ -177,6 +177,7 @@ Module Principal
 
         Acceso = New Acceso
         Acceso.ShowDialog()
+        Acceso.Dispose()
 
         'Cargar configuracion
         Configuraciones()
@@ -195,6 +196,7 @@ Module Principal
             ' ShowDialog blocks until the main window closes, so the report object must be set up
             ' before it.
             MDI.ShowDialog()
+            MDI.Dispose()
         End If
     End Sub
 

@@ -90,6 +90,7 @@ Partial Public Class Proveedor
         frm.MyCrystalReportViewer1.ReportSource = informe
         frm.WindowState = FormWindowState.Maximized
         frm.ShowDialog()
+        frm.Dispose()
     End Sub
     Private Sub cmdReporte_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles cmdReporte.MouseDown
         Dim dato As String

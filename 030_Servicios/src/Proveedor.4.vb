@@ -257,6 +257,7 @@ Partial Public Class Proveedor
                     Mensaje("Registro no fue Eliminado")
                 End If
             End If
+            msg.Dispose()
         End If
         cmdNuevo.Focus()
     End Sub

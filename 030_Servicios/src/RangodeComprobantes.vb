@@ -268,6 +268,7 @@ Public Class RangodeComprobantes
                 Mensaje("Registro no fue Eliminado")
             End If
         End If
+        FrmM.Dispose()
         cmdNuevo.Focus()
     End Sub
 

@@ -400,6 +400,7 @@ Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
                     Principal.Mensaje("Registro no fue Eliminado")
                 End If
             End If
+            M.Dispose()
         End If
         Me.cmdNuevo.Focus()
     End Sub

@@ -333,6 +333,7 @@ Public Class TipoServicio
                     Call Mensaje("Registro no fue Eliminado")
                 End If
             End If
+            frmMens.Dispose()
         End If
         cmdNuevo.Focus()
     End Sub

@@ -315,6 +315,7 @@ Public Class UsuariosContraseña
                     Mensaje("Registro no fue Eliminado", Nothing)
                 End If
             End If
+            Eliminar.Dispose()
         End If
 
     End Sub
