@@ -74,6 +74,18 @@ Public Class CatalogosBTests
         f.Close()
     End Sub
 
+    <Fact>
+    Public Sub TipoComprobante_UnCodigoRepetidoSeRechaza()
+        Call New SentTipoComprobante.TipoComprobante().Insertar("FCR", "FACTURA CONTADO", "0", "0", "0", "0", "0", "0", "0", "0", "0", "1", "0", Principal.UsuCodigo, 1)
+        Using f As New Servicios.TipoComprobante
+            f.Show()
+            f.cmdNuevo.PerformClick()
+            f.TextBox1.Text = "FCR"
+            f.ValidateChildren()
+            Assert.Equal("", f.TextBox1.Text)
+        End Using
+    End Sub
+
     ' New, save, search, modify and delete one record, checking the table after each step and the
     ' three audit rows at the end.
     Private Sub Recorrer(f As Form, tabla As String, campoNum As String, campoDes As String, auditoria As String, Optional llenar As Action(Of Form) = Nothing)

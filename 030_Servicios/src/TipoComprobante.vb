@@ -604,7 +604,7 @@ Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
 
     End Sub
     Private Sub TextBox1_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox1.Validated
-        Principal.Mensaje(Principal.funcion.crear_validated_codigo(Me.cmdGrabar, Me.TextBox1, Me.TextBox2, "NUMTIPOCOMPRO", "TIPOCOMPROBANTE", "DESCOMPROBANTE", Principal.EmpCodigo))
+        Principal.Mensaje(Principal.funcion.crear_validated_codigo(Me.cmdGrabar, Me.TextBox1, Me.TextBox2, "CODCOMPROBANTE", "TIPOCOMPROBANTE", "NUMTIPOCOMPRO", Principal.EmpCodigo))
     End Sub
 
     Private Sub TxtConta1_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtConta1.Validated
