@@ -166,6 +166,20 @@ Public Class InformesATests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ListadoVehiculos_TitulaAlChoferComoChofer()
+        Assert.True(New SentChoferes.SentChoferes().Insertar(p, "Chofer " & p, Principal.UsuCodigo, 1))
+        Using f As New ListadoVehiculos
+            f.Show()
+            f.TextBox9.Text = p
+            f.ValidateChildren()
+            f.cmdMostrar.PerformClick()
+        End Using
+        Dim titulos As DataTable = CType(MovimientosTests.Grillas(Principal.Ver)(1).DataSource, DataTable)
+        Principal.Ver.Close()
+        Assert.Equal("Chofer " & p, titulos.Rows(0)("CHOFERDESDE"))
+    End Sub
+
     ' ---- Data made through the program's data classes ----
 
     Private Function Sucursal(ByVal numero As String) As Long

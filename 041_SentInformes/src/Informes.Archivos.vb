@@ -128,7 +128,7 @@ Partial Public Class Informes
     ''' T, CH, M, V), by branch and vehicle number.
     ''' </summary>
     Public Function infListadovehiculos(ByVal sucursalDesde As String, ByVal sucursalHasta As String, ByVal transporteDesde As String, ByVal transporteHasta As String,
-                                        ByVal choferDesde As String, ByVal choferHasta As String, ByVal marcaDesde As String, ByVal marcaHasta As String,
+                                        ByVal marcaDesde As String, ByVal marcaHasta As String, ByVal choferDesde As String, ByVal choferHasta As String,
                                         ByVal vehiculoDesde As String, ByVal vehiculoHasta As String, ByVal condiciones As String, ByVal tipo As Integer) As DataSet
         Dim ds As New DataSet
         LlenarArchivos(ds, "VEHICULOS", "SELECT RTRIM(S.NUMSUCURSAL) AS NUMSUCURSAL, RTRIM(S.DESSUCURSAL) AS DESSUCURSAL, " &
