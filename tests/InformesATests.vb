@@ -180,6 +180,20 @@ Public Class InformesATests
         Assert.Equal("Chofer " & p, titulos.Rows(0)("CHOFERDESDE"))
     End Sub
 
+    <Fact>
+    Public Sub OrdenTrabajoPorFecha_AceptaLosNumerosDeOrdenDelTaller()
+        Sql("INSERT INTO ORDENTRABAJOTALLER (CODORDENTALLER, NUMORDENTALLER, CODEMPRESA) VALUES (916, '91601', 1) " &
+            "INSERT INTO ORDENTRABAJOTALLER (CODORDENTALLER, NUMORDENTALLER, CODEMPRESA) VALUES (917, '91602', 1)")
+        Using f As New RangoOrdenTrabajoCerradaFecha
+            f.Show()
+            f.TextBox5.Text = "91601"
+            f.TextBox6.Text = "91602"
+            f.ValidateChildren()
+            Assert.Equal("91601", f.TextBox5.Text)
+            Assert.Equal("91602", f.TextBox6.Text)
+        End Using
+    End Sub
+
     ' ---- Data made through the program's data classes ----
 
     Private Function Sucursal(ByVal numero As String) As Long

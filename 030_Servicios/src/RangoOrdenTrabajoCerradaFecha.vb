@@ -393,11 +393,11 @@ Public Class RangoOrdenTrabajoCerradaFecha
         ' A throwaway label fills the label argument, so no description is displayed for order
         ' numbers.
         Dim lblNuevo As New Label
-        Mensaje(funcion.descripcion_rango(TextBox5, lblNuevo, "NUMOT", "OTCABECERA", "NUMOT", EmpCodigo))
+        Mensaje(funcion.descripcion_rango(TextBox5, lblNuevo, "NUMORDENTALLER", "ORDENTRABAJOTALLER", "NUMORDENTALLER", EmpCodigo))
     End Sub
     Private Sub TextBox6_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox6.Validated
         Dim lblNuevo As New Label
-        Mensaje(funcion.descripcion_rango(TextBox6, lblNuevo, "NUMOT", "OTCABECERA", "NUMOT", EmpCodigo))
+        Mensaje(funcion.descripcion_rango(TextBox6, lblNuevo, "NUMORDENTALLER", "ORDENTRABAJOTALLER", "NUMORDENTALLER", EmpCodigo))
     End Sub
     Private Sub Fecha1_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Fecha1.Validated
         Mensaje(Fecha1.Mensaje, Nothing)
