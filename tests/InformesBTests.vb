@@ -122,6 +122,23 @@ Public Class InformesBTests
     End Sub
 
     <Fact>
+    Public Sub ControlCargaPedidoMateriales_ElTotalEsElImporteDeLaLinea()
+        Dim comp As Long = Codigo("CODCOMPROBANTE", "TIPOCOMPROBANTE", "NUMTIPOCOMPRO", "IBC")
+        Dim pedido = Tabla("CODPRODUCTO,CANTIDAD,PRECIO,COSTOULTIMO,COSTOPP,PORCENTAJEIVA,ESTADO,CODMONEDA",
+                           New Object() {Codigo("CODPRODUCTO", "PRODUCTOS", "CODIGOBARRA", "INFB-A"), "2", "60", "0", "0", "0", 0, 1})
+        Assert.True(New SentPedidoMateriales.PedidoMateriales().Insertar("05/04/2024", 0, 0, 1, "1", "1", pedido, Principal.IpMaquina,
+                                                                         Codigo("CODSUCURSAL", "SUCURSAL", "NUMSUCURSAL", "IB2"), comp, Principal.UsuCodigo, 1))
+        Dim f As New ControlCargaPedidoMateriales
+        f.Show()
+        f.TextBox1.Text = "IB2"
+        f.TextBox2.Text = "IB2"
+        f.Fecha1.Text = "05/04/2024"
+        f.Fecha2.Text = "05/04/2024"
+        f.cmdMostrar.PerformClick()
+        Assert.Equal(60D, CDec(Assert.Single(Mostrado(f))("TOTAL")))
+    End Sub
+
+    <Fact>
     Public Sub UnRangoVacioOInvertidoSeRechazaConUnMensaje()
         Using f As New MovimientoAjuste
             f.TextBox1.Text = "IB2"
