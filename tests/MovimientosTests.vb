@@ -420,6 +420,26 @@ Public Class MovimientosTests
     End Sub
 
     <Fact>
+    Public Sub CierreDeInventarioGeneralYParcialConservanElUltimoCosto()
+        Inventariar("P92", "2", True)
+        Using f As New CierreInventarioGeneral
+            f.Show()
+            f.TextBox2.Text = "90" : Validar(f, "TextBox2")
+            f.Fecha1.Text = Today.ToString("dd/MM/yyyy")
+            Contestando(DialogResult.Yes, Sub() f.cmdCierre.PerformClick())
+        End Using
+        Inventariar("P93", "3", False)
+        Using f As New CierreInventarioParcial
+            f.Show()
+            f.TextBox2.Text = "90" : Validar(f, "TextBox2")
+            f.Fecha1.Text = Today.ToString("dd/MM/yyyy")
+            Contestando(DialogResult.Yes, Sub() f.cmdCierre.PerformClick())
+        End Using
+        Assert.Equal(10D, CDec(Sql("SELECT ULTIMOCOSTO FROM PRODUCTOS WHERE CODPRODUCTO = 92")))
+        Assert.Equal(10D, CDec(Sql("SELECT ULTIMOCOSTO FROM PRODUCTOS WHERE CODPRODUCTO = 93")))
+    End Sub
+
+    <Fact>
     Public Sub AbrirUnaOrdenSinNumeroLoPide()
         Using f As New AbrirOrdenTrabajo
             f.Show()

@@ -486,7 +486,7 @@ Public Class Inventario
                   "           END " & vbCrLf &
                   "       END " & vbCrLf &
                   "       UPDATE PRODUCTOS SET COSTOANTERIOR = ULTIMOCOSTO, " & vbCrLf &
-                  "       ULTIMOCOSTO = @COSTOULTIMO " & vbCrLf &
+                  "       ULTIMOCOSTO = ISNULL(@COSTOULTIMO, ULTIMOCOSTO) " & vbCrLf &
                   "       WHERE CODPRODUCTO = @CODPRODUCTO " & vbCrLf &
                   " FETCH NEXT FROM CURSOR_INVENTARIO INTO @CODINVENTARIO, @CODPRODUCTO, @CANTIDAD, @COSTOULTIMO " & vbCrLf &
                   " END " & vbCrLf &
@@ -678,7 +678,7 @@ Public Class Inventario
                   "           END " & vbCrLf &
                   "       END " & vbCrLf &
                   "       UPDATE PRODUCTOS SET COSTOANTERIOR = ULTIMOCOSTO, " & vbCrLf &
-                  "       ULTIMOCOSTO = @COSTOULTIMO " & vbCrLf &
+                  "       ULTIMOCOSTO = ISNULL(@COSTOULTIMO, ULTIMOCOSTO) " & vbCrLf &
                   "       WHERE CODPRODUCTO = @CODPRODUCTO " & vbCrLf &
                   " FETCH NEXT FROM CURSOR_INVENTARIO INTO @CODINVENTARIO, @CODPRODUCTO, @CANTIDAD, @COSTOULTIMO " & vbCrLf &
                   " END " & vbCrLf &
