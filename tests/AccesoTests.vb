@@ -27,4 +27,12 @@ Public Class AccesoTests
         Assert.Equal(0, Principal.Entrar)
     End Sub
 
+    <Fact>
+    Public Sub ElIngresoSeAuditaConLaHoraDelIngreso()
+        Principal.fechaLogin = CStr(Date.Now.AddHours(-1))
+        Dim antes As Date = Date.Now.AddSeconds(-1)
+        Sesion.Ingresar()
+        Assert.True(CDate(Sql("SELECT FECHA FROM AUDITORIALOGIN WHERE CODIGO = (SELECT MAX(CODIGO) FROM AUDITORIALOGIN)")) >= antes)
+    End Sub
+
 End Class

@@ -77,7 +77,7 @@ Public Class Acceso
 
         Dim auditoria As New VelneLin.Auditoria
         Dim ip As String = Net.Dns.GetHostByName(Net.Dns.GetHostName()).AddressList(0).ToString
-        auditoria.InsertarLogin(EmpCodigo, sistema, fechaLogin, CStr(UsuCodigo), CStr(UsuNivel), ip, MacAddress())
+        auditoria.InsertarLogin(EmpCodigo, sistema, CStr(Date.Now), CStr(UsuCodigo), CStr(UsuNivel), ip, MacAddress())
         Return True
     End Function
 
