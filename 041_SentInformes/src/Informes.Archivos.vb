@@ -128,7 +128,7 @@ Partial Public Class Informes
     ''' T, CH, M, V), by branch and vehicle number.
     ''' </summary>
     Public Function infListadovehiculos(ByVal sucursalDesde As String, ByVal sucursalHasta As String, ByVal transporteDesde As String, ByVal transporteHasta As String,
-                                        ByVal choferDesde As String, ByVal choferHasta As String, ByVal marcaDesde As String, ByVal marcaHasta As String,
+                                        ByVal marcaDesde As String, ByVal marcaHasta As String, ByVal choferDesde As String, ByVal choferHasta As String,
                                         ByVal vehiculoDesde As String, ByVal vehiculoHasta As String, ByVal condiciones As String, ByVal tipo As Integer) As DataSet
         Dim ds As New DataSet
         LlenarArchivos(ds, "VEHICULOS", "SELECT RTRIM(S.NUMSUCURSAL) AS NUMSUCURSAL, RTRIM(S.DESSUCURSAL) AS DESSUCURSAL, " &
@@ -318,7 +318,7 @@ Partial Public Class Informes
         LlenarArchivos(ds, "PEDIDOMATERIALES", "SELECT RTRIM(S.NUMSUCURSAL) AS NUMSUCURSAL, RTRIM(S.DESSUCURSAL) AS DESSUCURSAL, " &
             "RTRIM(T.NUMTIPOCOMPRO) AS NUMTIPOCOMPRO, RTRIM(T.DESCOMPROBANTE) AS DESCOMPROBANTE, PM.NUMOTPEDIDO AS NUMERO, PM.FECHAMOV AS FECHA, " &
             "RTRIM(M.NUMMONEDA) AS NUMMONEDA, PM.COTIZACION1, PM.COTIZACION2, RTRIM(P.CODIGOBARRA) AS CODIGO, RTRIM(P.DESPRODUCTO) AS DESCRIPCION, " &
-            "D.CANTIDAD, D.PRECIO, D.CANTIDAD * D.PRECIO AS TOTAL FROM OTPEDIDOCABECERA PM " &
+            "D.CANTIDAD, D.PRECIO, D.PRECIO AS TOTAL FROM OTPEDIDOCABECERA PM " &
             "INNER JOIN OTPEDIDODETALLE D ON D.CODOTPEDIDO = PM.CODOTPEDIDO INNER JOIN PRODUCTOS P ON P.CODPRODUCTO = D.CODPRODUCTO " &
             "LEFT JOIN SUCURSAL S ON S.CODSUCURSAL = PM.CODSUCURSAL LEFT JOIN TIPOCOMPROBANTE T ON T.CODCOMPROBANTE = PM.CODCOMPROBANTE " &
             "LEFT JOIN MONEDA M ON M.CODMONEDA = PM.CODMONEDA WHERE PM.CODEMPRESA = @EMPRESA " & condiciones &
