@@ -197,18 +197,18 @@ Public Class SentOrdenTrabajoTaller
 
                 For i = 0 To detalle.Rows.Count - 1
                     costo = CStr(detalle.Rows(i).Item("Costo"))
-                    ' Both separators are dropped, not converted: "1.250,50" becomes "125050" and
-                    ' "2,5" becomes "25". That digit string is what reaches COSTOUNITARIO, and
-                    ' likewise TOTAL for the quantity.
+                    ' Dots are dropped and the comma becomes the decimal point, so "1.250,50"
+                    ' becomes "1250.50" and "2,5" becomes "2.5" before it reaches COSTOUNITARIO,
+                    ' and likewise TOTAL for the quantity.
                     costo = costo.Replace(".", "")
-                    costo = costo.Replace(",", "")
+                    costo = costo.Replace(",", ".")
 
                     ' total here is the parameter, already sent as @TOTAL above. From this point
-                    ' it holds the last stripped line amount, and that value is what the audit
+                    ' it holds the last converted line amount, and that value is what the audit
                     ' entry receives.
                     total = CStr(detalle.Rows(i).Item("Cantidad"))
                     total = total.Replace(".", "")
-                    total = total.Replace(",", "")
+                    total = total.Replace(",", ".")
                     Me.cmd.Parameters.AddWithValue("@PRODUCTO_" & i, detalle.Rows(i).Item("CodProducto"))
                     Me.cmd.Parameters.AddWithValue("@COSTO_" & i, costo)
                     Me.cmd.Parameters.AddWithValue("@CANTIDAD_" & i, total)
@@ -257,11 +257,11 @@ Public Class SentOrdenTrabajoTaller
 
                     costo = CStr(detalle1.Rows(i).Item("Costo"))
                     costo = costo.Replace(".", "")
-                    costo = costo.Replace(",", "")
+                    costo = costo.Replace(",", ".")
 
                     total = CStr(detalle1.Rows(i).Item("Cantidad"))
                     total = total.Replace(".", "")
-                    total = total.Replace(",", "")
+                    total = total.Replace(",", ".")
                     Me.cmd.Parameters.AddWithValue("@SERVICIO_" & i, detalle1.Rows(i).Item("CodServicio"))
                     Me.cmd.Parameters.AddWithValue("@MECANICO_" & i, detalle1.Rows(i).Item("CodMecanico"))
                     Me.cmd.Parameters.AddWithValue("@COSTO_" & i, costo)
@@ -469,11 +469,11 @@ Public Class SentOrdenTrabajoTaller
                 For i = 0 To detalle.Rows.Count - 1
                     costo = CStr(detalle.Rows(i).Item("Costo"))
                     costo = costo.Replace(".", "")
-                    costo = costo.Replace(",", "")
+                    costo = costo.Replace(",", ".")
 
                     total = CStr(detalle.Rows(i).Item("Cantidad"))
                     total = total.Replace(".", "")
-                    total = total.Replace(",", "")
+                    total = total.Replace(",", ".")
                     Me.cmd.Parameters.AddWithValue("@PRODUCTO_" & i, detalle.Rows(i).Item("CodProducto"))
                     Me.cmd.Parameters.AddWithValue("@COSTO_" & i, costo)
                     Me.cmd.Parameters.AddWithValue("@CANTIDAD_" & i, total)
@@ -520,11 +520,11 @@ Public Class SentOrdenTrabajoTaller
 
                     costo = CStr(detalle1.Rows(i).Item("Costo"))
                     costo = costo.Replace(".", "")
-                    costo = costo.Replace(",", "")
+                    costo = costo.Replace(",", ".")
 
                     total = CStr(detalle1.Rows(i).Item("Cantidad"))
                     total = total.Replace(".", "")
-                    total = total.Replace(",", "")
+                    total = total.Replace(",", ".")
                     Me.cmd.Parameters.AddWithValue("@SERVICIO_" & i, detalle1.Rows(i).Item("CodServicio"))
                     Me.cmd.Parameters.AddWithValue("@MECANICO_" & i, detalle1.Rows(i).Item("CodMecanico"))
                     Me.cmd.Parameters.AddWithValue("@COSTO_" & i, costo)
