@@ -30,10 +30,10 @@ Public Class SentOrdenTrabajoTaller
    
     Dim i As Integer
     Public Sub New()
-        ' This replaces the table created at the field, so it is named DETALLE.
-        ' DsRecorrerDescripcion, DsRecorrerDetalleServicio and DsRecorrerDetalleProducto all fill
-        ' it. Only rows are cleared, so columns from an earlier fill stay in its schema.
-        dtDescripcion = New DataTable("DETALLE")
+        ' DsRecorrerDetalleServicio and DsRecorrerDetalleProducto both fill this table, so the
+        ' header that DsRecorrerDescripcion returns is not cleared under the form's bindings.
+        ' Only rows are cleared, so columns from an earlier fill stay in its schema.
+        dtDetalle = New DataTable("DETALLE")
         dtProducto = New DataTable("PRODUCTO")
         dtServicio = New DataTable("TIPOSERVICIOS")
         cmd = New SqlCommand
@@ -807,7 +807,7 @@ Public Class SentOrdenTrabajoTaller
 
     Public Function DsRecorrerDetalleServicio(ByVal codigo As Long) As DataTable
         ser.Abrir(sqlc)
-        dtDescripcion.Rows.Clear()
+        dtDetalle.Rows.Clear()
         sql = ""
        
         ' TOTAL here carries HORASTRABAJO. The inner joins drop any line whose service or mechanic
@@ -825,20 +825,20 @@ Public Class SentOrdenTrabajoTaller
             cmd.Connection = sqlc
             cmd.CommandText = sql
             da = New SqlDataAdapter(cmd)
-            da.Fill(dtDescripcion)
+            da.Fill(dtDetalle)
         Catch ex As Exception
             MsgBox(ex.ToString)
         Finally
             ser.Cerrar(sqlc)
         End Try
-        Return dtDescripcion
+        Return dtDetalle
 
 
     End Function
 
     Public Function DsRecorrerDetalleProducto(ByVal codigo As Long) As DataTable
         ser.Abrir(sqlc)
-        dtDescripcion.Rows.Clear()
+        dtDetalle.Rows.Clear()
         sql = ""
 
         ' TOTAL is the line quantity. The inner join drops any line whose product is missing.
@@ -853,13 +853,13 @@ Public Class SentOrdenTrabajoTaller
             cmd.Connection = sqlc
             cmd.CommandText = sql
             da = New SqlDataAdapter(cmd)
-            da.Fill(dtDescripcion)
+            da.Fill(dtDetalle)
         Catch ex As Exception
             MsgBox(ex.ToString)
         Finally
             ser.Cerrar(sqlc)
         End Try
-        Return dtDescripcion
+        Return dtDetalle
     End Function
 
     Public Function ProductoDatos(ByVal codigoProducto As Long) As DataTable
