@@ -196,11 +196,11 @@ Partial Public Class OrdenTrabajoTaller
         Me.TextBox11.Text = ""
         Me.TextBox14.Text = ""
         Me.TextBox15.Text = ""
-        Me.TextBox15.Tag = ""
+        Me.TextBox15.Tag = 0
         Me.Label25.Text = ""
         Me.Label27.Text = ""
         Me.TextBox15.Text = ""
-        Me.TextBox15.Tag = ""
+        Me.TextBox15.Tag = 0
         ' Each picker is checked and set to 1 January 1900, which reads the same in day/month or
         ' month/day order and serves as the empty date.
         Me.Textbox8.Checked = True

@@ -283,7 +283,8 @@ Partial Public Class OrdenTrabajoTaller
         Me.textbox22.DataBindings.Add(New Binding("Text", Me.dtDescripcion, "HORAREAL"))
 
         Me.TextBox15.DataBindings.Add(New Binding("Text", Me.dtDescripcion, "NUMCOMPRA"))
-        Me.TextBox15.DataBindings.Add(New Binding("Tag", Me.dtDescripcion, "CODCOMPRA"))
+        ' An order without purchase (CODCOMPRA NULL) gets 0 in the Tag, as Numero Compra left empty.
+        Me.TextBox15.DataBindings.Add(New Binding("Tag", Me.dtDescripcion, "CODCOMPRA", True, DataSourceUpdateMode.OnValidation, 0))
 
         Me.CheckBox1.DataBindings.Add(New Binding("Tag", Me.dtDescripcion, "ORDEN"))
         ' The Tag holds the ORDEN value just bound. Zero means a plain order and hides the
@@ -330,7 +331,7 @@ Partial Public Class OrdenTrabajoTaller
         Me.TextBox14.DataBindings.Add(New Binding("Text", Me.dtDescripcion, "NUMSUCURSALORIGEN"))
         Me.Label27.DataBindings.Add(New Binding("Text", Me.dtDescripcion, "DESSUCURSALORIGEN"))
         Me.TextBox15.DataBindings.Add(New Binding("Text", Me.dtDescripcion, "NUMCOMPRA"))
-        Me.TextBox15.DataBindings.Add(New Binding("TAG", Me.dtDescripcion, "CODCOMPRA"))
+        Me.TextBox15.DataBindings.Add(New Binding("TAG", Me.dtDescripcion, "CODCOMPRA", True, DataSourceUpdateMode.OnValidation, 0))
         Me.TextBox3.DataBindings.Add(New Binding("Text", Me.dtDescripcion, "KILOMETRAJEACTUAL"))
         Me.Fecha1.DataBindings.Add(New Binding("Text", Me.dtDescripcion, "FECHAENTRADA"))
         Me.Fecha2.DataBindings.Add(New Binding("Text", Me.dtDescripcion, "FECHASALIDA"))
