@@ -346,6 +346,9 @@ Partial Public Class OrdenTrabajoTaller
     End Sub
 
     Private Sub OrdenTrabajoTaller_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        ' Maximized here, once the form is scaled to its font: maximized from the designer, Mono
+        ' scaled the Top|Right controls (record buttons, Imprimir) past the right edge.
+        Me.WindowState = FormWindowState.Maximized
         Limpiar()
         AsignarEventos(Me)
         AsignarEventos(Panel1)

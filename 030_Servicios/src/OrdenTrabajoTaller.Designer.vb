@@ -1175,7 +1175,6 @@ Partial Class OrdenTrabajoTaller
         Me.ShowInTaskbar = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "Orden Trabajo "
-        Me.WindowState = System.Windows.Forms.FormWindowState.Maximized
         CType(Me.DgDetalleProducto, System.ComponentModel.ISupportInitialize).EndInit()
         Me.Panel1.ResumeLayout(False)
         Me.Panel3.ResumeLayout(False)
