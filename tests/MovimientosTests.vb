@@ -67,6 +67,10 @@ Public Class MovimientosTests
             "INSERT INTO OTPROBLEMASOLUCION (CODDETALLE, CODOT, DESCRIPCION, PRECIO, PORCENTAJEIVA, CODMONEDA, CODEMPRESA) VALUES (1, 92, 'CAMBIO DE CONECTOR', 1000, 0, 1, 1)")
         Sql("IF NOT EXISTS (SELECT 1 FROM CHOFERES WHERE CODCHOFER = 90) " & _
             "INSERT INTO CHOFERES (CODCHOFER, NUMCHOFER, DESCHOFER, CODEMPRESA) VALUES (90, 'C90', 'JUAN PEREZ', 1)")
+        Sql("IF NOT EXISTS (SELECT 1 FROM TIPOSERVICIOS WHERE CODSERVICIO = 90) BEGIN " & _
+            "INSERT INTO TIPOSERVICIOS (CODSERVICIO, NUMSERVICIO, DESSERVICIO, COSTOUNITARIO, CODEMPRESA) VALUES (90, 'S90', 'CAMBIO DE ACEITE', 30000, 1) " & _
+            "INSERT INTO TIPOSERVICIOS (CODSERVICIO, NUMSERVICIO, DESSERVICIO, COSTOUNITARIO, CODEMPRESA) VALUES (91, 'S91', 'ALINEACION', 40000, 1) " & _
+            "INSERT INTO MECANICO (CODMECANICO, NUMMECANICO, NOMBRE, CODEMPRESA) VALUES (90, 'M90', 'PEDRO GOMEZ', 1) END")
         Sql("IF NOT EXISTS (SELECT 1 FROM VEHICULOS WHERE CODVEHICULO = 90) " & _
             "INSERT INTO VEHICULOS (CODVEHICULO, NUMVEHICULO, DESVEHICULO, CODCHOFER, CODSUCURSAL, CODEMPRESA) VALUES (90, 'V90', 'CAMION 90', 90, 1, 1)")
         Sql("IF NOT EXISTS (SELECT 1 FROM COTIZACION WHERE FECHAMOVIMIENTO = CAST(@F AS DATETIME) AND CODMONEDA = 1) " & _
@@ -352,23 +356,44 @@ Public Class MovimientosTests
 
 #Region "Orden de trabajo del taller"
 
+    ' Opened by its menu item, with Numero Compra never visited: two services with a mechanic and
+    ' two spare parts, one with 10 % IVA (5 -> 5,5), quantities of 1,5.
     <Fact>
-    Public Sub OrdenDeTallerNuevaGrabaYSeImprimeEnLaVentanaDeInformes()
-        Using f As New OrdenTrabajoTaller
-            f.Show()
-            f.cmdNuevo.PerformClick()
+    Public Sub OrdenDeTallerNuevaGrabaSusImportesYSeImprimeEnLaVentanaDeInformes()
+        Principal.MDI.Show()
+        Llamar(Principal.MDI, "MenuItem5_Click", Principal.MDI, EventArgs.Empty)
+        Using Principal.MDI
+            Dim f As OrdenTrabajoTaller = Principal.MDI.MdiChildren.OfType(Of OrdenTrabajoTaller)().Single()
+            Assert.True(f.ClientRectangle.Contains(f.Panel2.Bounds) AndAlso f.ClientRectangle.Contains(f.cmdReporte.Bounds))
+            Assert.False(f.cmdReporte.Bounds.IntersectsWith(f.TextBox20.Bounds))
+            f.cmdNuevo.Focus() : f.cmdNuevo.PerformClick()
             f.TextBox1.Text = "OT-901" : Validar(f, "TextBox1")
             f.TextBox11.Text = "1" : Validar(f, "TextBox11")
             f.TextBox2.Text = "V90" : f.TextBox2.Tag = 90 : Validar(f, "TextBox2")
             f.TextBox3.Text = "12000"
-            Validar(f, "TextBox15")
             f.Fecha1.Text = Today.ToString("dd/MM/yyyy")
             f.Fecha2.Text = Today.ToString("dd/MM/yyyy")
+            f.cmdmano.PerformClick()
+            For Each linea In {({"S90", "1"}), ({"S91", "1,5"})}
+                f.TextBox5.Text = linea(0) : Validar(f, "TextBox5")
+                f.TextBox6.Text = "M90" : Validar(f, "TextBox6")
+                f.TxtMoneda4.Text = linea(1) : Llamar(f, "txtmoneda4_KeyPress", f.TxtMoneda4, New KeyPressEventArgs(ChrW(13)))
+            Next
+            f.cmd_orden.PerformClick()
+            For Each linea In {({"P90", "2"}), ({"P91", "1,5"})}
+                f.TextBox12.Text = linea(0) : Validar(f, "TextBox12")
+                f.TxtMoneda2.Text = linea(1) : Llamar(f, "txtmoneda2_KeyPress", f.TxtMoneda2, New KeyPressEventArgs(ChrW(13)))
+            Next
             f.cmdGrabar.PerformClick()
             Assert.Equal("Registro guardado correctamente", Aviso())
-            Assert.Equal(90D, CDec(Sql("SELECT CODVEHICULO FROM ORDENTRABAJOTALLER WHERE NUMORDENTALLER = 'OT-901'")))
+            Assert.Equal("OT-901", f.TextBox1.Text)
+            Assert.Equal("CAMION 90", f.Label19.Text)
+            Dim c As Object = Sql("SELECT CODORDENTALLER FROM ORDENTRABAJOTALLER WHERE NUMORDENTALLER = 'OT-901'")
+            Assert.Equal(5.5D, CDec(Sql("SELECT COSTOUNITARIO FROM ORDENTALLERPRODUCTO WHERE CODORDENTALLER = @C AND CODPRODUCTO = 91", "@C", c)))
+            Assert.Equal(1.5D, CDec(Sql("SELECT TOTAL FROM ORDENTALLERPRODUCTO WHERE CODORDENTALLER = @C AND CODPRODUCTO = 91", "@C", c)))
+            Assert.Equal(40000D, CDec(Sql("SELECT COSTOUNITARIO FROM ORDENTALLERSERVICIO WHERE CODORDENTALLER = @C AND CODSERVICIO = 91", "@C", c)))
+            Assert.Equal(1.5D, CDec(Sql("SELECT HORASTRABAJO FROM ORDENTALLERSERVICIO WHERE CODORDENTALLER = @C AND CODSERVICIO = 91", "@C", c)))
 
-            f.TextBox1.Text = "OT-901"
             f.cmdReporte.PerformClick()
             Application.DoEvents()
             Dim cabecera As DataGridView = Grillas(Principal.Ver)(0)
@@ -378,11 +403,36 @@ Public Class MovimientosTests
         End Using
     End Sub
 
+    ' A saved order with a line, without purchase, brought back with >>: its header shows, it is
+    ' modified, and a new order then lets the focus leave Numero Compra.
+    <Fact>
+    Public Sub OrdenDeTallerTraidaConLasFlechasMuestraSuCabeceraYSeModifica()
+        Sql("DECLARE @C NUMERIC(18) SET @C = (SELECT ISNULL(MAX(CODORDENTALLER), 0) + 1 FROM ORDENTRABAJOTALLER) " & _
+            "INSERT INTO ORDENTRABAJOTALLER (CODORDENTALLER, NUMORDENTALLER, CODVEHICULO, KILOMETRAJEACTUAL, FECHAENTRADA, FECHASALIDA, OBSERVACION, TOTAL, ORDEN_M, CODSUCURSAL, CODSUCURSALORIGEN, CODEMPRESA) " & _
+            "VALUES (@C, 'OT-910', 90, 8000, GETDATE(), GETDATE(), 'FRENOS', 20, 0, 1, 1, 1) " & _
+            "INSERT INTO ORDENTALLERPRODUCTO (CODORDENTALLER, CODPRODUCTO, COSTOUNITARIO, TOTAL) VALUES (@C, 90, 10, 2)")
+        Using f As New OrdenTrabajoTaller
+            f.Show()
+            f.cmdUltimo.PerformClick()
+            Assert.Equal("OT-910", f.TextBox1.Text)
+            Assert.Equal("FRENOS", f.TextBox20.Text)
+            f.cmdModificar.PerformClick()
+            f.TextBox3.Text = "8000" ' typed again: the km brought back reads "8000,00"
+            f.cmdGrabar.PerformClick()
+            Assert.Equal("Registro Modificado", Aviso())
+            f.cmdNuevo.PerformClick()
+            Dim validando As New System.ComponentModel.CancelEventArgs
+            Llamar(f.TextBox15, "OnValidating", validando)
+            Assert.False(validando.Cancel)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub OrdenDeTallerSinVehiculoNoSeGraba()
         Using f As New OrdenTrabajoTaller
             f.Show()
-            f.cmdNuevo.PerformClick()
+            ' As a click does, Nuevo takes the focus from the lines' grid of the order shown.
+            f.cmdNuevo.Focus() : f.cmdNuevo.PerformClick()
             f.TextBox1.Text = "OT-902" : Validar(f, "TextBox1")
             f.cmdGrabar.PerformClick()
             Assert.Equal("Ingrese un Codigo Vehiculo", Aviso())
