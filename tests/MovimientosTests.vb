@@ -417,7 +417,6 @@ Public Class MovimientosTests
             Assert.Equal("OT-910", f.TextBox1.Text)
             Assert.Equal("FRENOS", f.TextBox20.Text)
             f.cmdModificar.PerformClick()
-            f.TextBox3.Text = "8000" ' typed again: the km brought back reads "8000,00"
             f.cmdGrabar.PerformClick()
             Assert.Equal("Registro Modificado", Aviso())
             f.cmdNuevo.PerformClick()
