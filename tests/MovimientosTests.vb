@@ -241,6 +241,8 @@ Public Class MovimientosTests
             Assert.Equal("Inventario General cerrado correctamente", Aviso())
         End Using
         Assert.Equal(11D, StockEn90(92))
+        ' The counted line carries no last cost: the product keeps its own.
+        Assert.Equal(10D, CDec(Sql("SELECT ULTIMOCOSTO FROM PRODUCTOS WHERE CODPRODUCTO = 92")))
         Assert.Equal(0, CInt(Sql("SELECT COUNT(*) FROM INVENTARIO WHERE CODSUCURSAL = 90 AND TIPOINVENTARIO = 1 AND ESTADO = 0")))
     End Sub
 
@@ -255,6 +257,7 @@ Public Class MovimientosTests
             Assert.Equal("Inventario Parcial cerrado correctamente", Aviso())
         End Using
         Assert.Equal(6D, StockEn90(93))
+        Assert.Equal(10D, CDec(Sql("SELECT ULTIMOCOSTO FROM PRODUCTOS WHERE CODPRODUCTO = 93")))
     End Sub
 
     <Fact>
@@ -466,26 +469,6 @@ Public Class MovimientosTests
             Assert.Equal("Proceso realizado correctamente", Aviso())
         End Using
         Assert.True(IsDBNull(Sql("SELECT REVISADO FROM ORDENTRABAJOTALLER WHERE CODORDENTALLER = 903")))
-    End Sub
-
-    <Fact>
-    Public Sub CierreDeInventarioGeneralYParcialConservanElUltimoCosto()
-        Inventariar("P92", "2", True)
-        Using f As New CierreInventarioGeneral
-            f.Show()
-            f.TextBox2.Text = "90" : Validar(f, "TextBox2")
-            f.Fecha1.Text = Today.ToString("dd/MM/yyyy")
-            Contestando(DialogResult.Yes, Sub() f.cmdCierre.PerformClick())
-        End Using
-        Inventariar("P93", "3", False)
-        Using f As New CierreInventarioParcial
-            f.Show()
-            f.TextBox2.Text = "90" : Validar(f, "TextBox2")
-            f.Fecha1.Text = Today.ToString("dd/MM/yyyy")
-            Contestando(DialogResult.Yes, Sub() f.cmdCierre.PerformClick())
-        End Using
-        Assert.Equal(10D, CDec(Sql("SELECT ULTIMOCOSTO FROM PRODUCTOS WHERE CODPRODUCTO = 92")))
-        Assert.Equal(10D, CDec(Sql("SELECT ULTIMOCOSTO FROM PRODUCTOS WHERE CODPRODUCTO = 93")))
     End Sub
 
     <Fact>
