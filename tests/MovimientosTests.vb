@@ -372,7 +372,8 @@ Public Class MovimientosTests
             f.cmdNuevo.Focus() : f.cmdNuevo.PerformClick()
             f.TextBox1.Text = "OT-901" : Validar(f, "TextBox1")
             f.TextBox11.Text = "1" : Validar(f, "TextBox11")
-            f.TextBox2.Text = "V90" : f.TextBox2.Tag = 90 : Validar(f, "TextBox2")
+            f.TextBox2.Text = "V90" : Validar(f, "TextBox2")
+            Assert.Equal("CAMION 90", f.Label19.Text)
             f.TextBox3.Text = "12000"
             f.Fecha1.Text = Today.ToString("dd/MM/yyyy")
             f.Fecha2.Text = Today.ToString("dd/MM/yyyy")
@@ -392,6 +393,7 @@ Public Class MovimientosTests
             Assert.Equal("OT-901", f.TextBox1.Text)
             Assert.Equal("CAMION 90", f.Label19.Text)
             Dim c As Object = Sql("SELECT CODORDENTALLER FROM ORDENTRABAJOTALLER WHERE NUMORDENTALLER = 'OT-901'")
+            Assert.Equal(90D, CDec(Sql("SELECT CODVEHICULO FROM ORDENTRABAJOTALLER WHERE CODORDENTALLER = @C", "@C", c)))
             Assert.Equal(5.5D, CDec(Sql("SELECT COSTOUNITARIO FROM ORDENTALLERPRODUCTO WHERE CODORDENTALLER = @C AND CODPRODUCTO = 91", "@C", c)))
             Assert.Equal(1.5D, CDec(Sql("SELECT TOTAL FROM ORDENTALLERPRODUCTO WHERE CODORDENTALLER = @C AND CODPRODUCTO = 91", "@C", c)))
             Assert.Equal(40000D, CDec(Sql("SELECT COSTOUNITARIO FROM ORDENTALLERSERVICIO WHERE CODORDENTALLER = @C AND CODSERVICIO = 91", "@C", c)))

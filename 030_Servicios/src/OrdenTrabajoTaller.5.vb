@@ -71,9 +71,7 @@ Partial Public Class OrdenTrabajoTaller
         ' The button caption acts as the mode flag: "&Grabar" inserts, and any other caption, such
         ' as "&Grabar Mod.", modifies the order whose code is in TextBox1.Tag.
         If Me.cmdGrabar.Text = "&Grabar" Then
-            ' The vehicle sent is TextBox2.Tag, not its text. Only the '*' search or loading a
-            ' record sets that Tag, so typing a vehicle number by hand does not change the vehicle
-            ' saved.
+            ' The vehicle sent is TextBox2.Tag, the key that the vehicle look-up stores.
             If sentordentrabajotaller.Insertar(Me.TextBox1.Text, _
             Me.TextBox2.Tag, Me.TextBox3.Text, _
             FechaHoraEntrada, _

@@ -545,6 +545,7 @@ Partial Public Class OrdenTrabajoTaller
             If psCodigo = 0 Then
                 Mensaje("Codigo No Existe !!!") : TextBox2.Focus()
             Else
+                TextBox2.Tag = psCodigo
                 Label19.Text = funcion.Descripcion_Tabla_Especial("DESVEHICULO", "VEHICULOS", "CODVEHICULO", Val(TextBox2.Tag))
                 ' Focus moves on only when the vehicle exists; otherwise it returns to TextBox2.
                 TextBox3.Focus()
