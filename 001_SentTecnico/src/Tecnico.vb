@@ -49,7 +49,7 @@ Public Class Tecnico
             ' The new code is MAX(CODTECNICO) + 1, worked out in the same batch as the insert. An
             ' empty table gives 1, and a highest code of 7 gives 8.
             sql = "DECLARE @CODIGO AS NUMERIC(18) " & _
-                  "SET @CODIGO = (SELECT ISNULL(MAX(CODTECNICO), 0) + 1 FROM OTTECNICO) " & _
+                  "SET @CODIGO = (SELECT ISNULL(MAX(CODTECNICO), 0) + 1 FROM OTTECNICO WITH (UPDLOCK, HOLDLOCK)) " & _
                   "INSERT INTO OTTECNICO(CODTECNICO, NUMTECNICO, DESTECNICO, RECEPCION, CODUSUARIO, CODEMPRESA, FECGRA) " & _
                   "VALUES(@CODIGO, @NUMTECNICO, @DESTECNICO, " & recepcion & ", " & codUsuario & ", " & codEmpresa & ", GETDATE())"
 
@@ -184,12 +184,18 @@ Public Class Tecnico
     Private Shared Function GetMacAddress() As String
         Dim Wmi As String = "SELECT * FROM Win32_NetworkAdapterConfiguration where IPEnabled = true"
         Dim Key As String
-        For Each MngObj As ManagementObject In New ManagementObjectSearcher(Wmi).Get()
-            Key = CStr(MngObj("MacAddress"))
-            If Not (Key Is Nothing) Then
-                Return Key
-            End If
-        Next
+        Using searcher As New ManagementObjectSearcher(Wmi)
+            Using moc As ManagementObjectCollection = searcher.Get()
+                For Each MngObj As ManagementObject In moc
+                    Using MngObj
+                        Key = CStr(MngObj("MacAddress"))
+                    End Using
+                    If Not (Key Is Nothing) Then
+                        Return Key
+                    End If
+                Next
+            End Using
+        End Using
         Return ""
     End Function
 
@@ -265,6 +271,7 @@ Public Class Tecnico
             da.Fill(dtCodigo)
 
         Catch ex As Exception
+            Throw
 
         Finally
             Call ser.Cerrar(sqlc)
@@ -293,6 +300,7 @@ Public Class Tecnico
             da.Fill(dtDescripcion)
 
         Catch ex As Exception
+            Throw
 
         Finally
             Call ser.Cerrar(sqlc)

@@ -3,6 +3,7 @@
 ' from the machine's network interfaces that are up and are not loopback.
 
 Public Class ManagementObject
+    Implements IDisposable
 
     Private ReadOnly propiedades As New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase)
 
@@ -25,13 +26,17 @@ Public Class ManagementObject
         Return propiedades(nombre)
     End Function
 
+    ' Nothing native is held here; Dispose is there for the callers' Using blocks.
+    Public Sub Dispose() Implements IDisposable.Dispose
+    End Sub
+
 End Class
 
 Public Class ManagementClass
 End Class
 
 Public Class ManagementObjectCollection
-    Implements IEnumerable(Of ManagementObject)
+    Implements IEnumerable(Of ManagementObject), IDisposable
 
     Private ReadOnly objetos As List(Of ManagementObject)
 
@@ -53,9 +58,13 @@ Public Class ManagementObjectCollection
         Return objetos.GetEnumerator()
     End Function
 
+    Public Sub Dispose() Implements IDisposable.Dispose
+    End Sub
+
 End Class
 
 Public Class ManagementObjectSearcher
+    Implements IDisposable
 
     Private ReadOnly consulta As String
 
@@ -88,5 +97,8 @@ Public Class ManagementObjectSearcher
         Next
         Return New ManagementObjectCollection(lista)
     End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+    End Sub
 
 End Class
