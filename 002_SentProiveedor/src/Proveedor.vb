@@ -360,14 +360,15 @@ Public Class Proveedor
                 " ISNULL(RTRIM(TC.DESCOMPROBANTE), ' ') AS DESCOMPROBANTE," & _
                 " ISNULL(CC.CODCONDICION, 0) AS CODCONDICION, ISNULL(RTRIM(CC.NUMCONDICION)," & _
                 " ' ') AS NUMCONDICION, ISNULL(RTRIM(CC.DESCONDICION), ' ') AS DESCONDICION," & _
-                " ISNULL(PC.CODPLANCUENTA, 0) AS CUENTACHEQUE," & _
-                " ISNULL(RTRIM(PC.NUMPLANCUENTA), ' ') AS NUMCUENTACHEQUE," & _
-                " ISNULL(RTRIM(PC.DESPLANCUENTA), ' ') AS DESCUENTACHEQUE," & _
+                " ISNULL(PCH.CODPLANCUENTA, 0) AS CUENTACHEQUE," & _
+                " ISNULL(RTRIM(PCH.NUMPLANCUENTA), ' ') AS NUMCUENTACHEQUE," & _
+                " ISNULL(RTRIM(PCH.DESPLANCUENTA), ' ') AS DESCUENTACHEQUE," & _
                 " RTRIM(P.OBSERVACION) AS OBSERVACION, P.CANTIDADDIAS ,P.PLAZOENTREGA ," & _
                 "ISNULL(RTRIM(P.NROTIMBRADO),'') AS TIMBRADO , ISNULL(CONVERT(VARCHAR(10), P.VALIDEZ,103),'') AS VALIDEZ , ISNULL(P.EXENTO,0) AS EXENTO" & _
                 " FROM PROVEEDOR P LEFT OUTER JOIN ZONA Z ON P.CODZONA = Z.CODZONA" & _
                 " LEFT OUTER JOIN CIUDAD C ON P.CODCIUDAD = C.CODCIUDAD" & _
                 " LEFT OUTER JOIN PLANCUENTAS PC ON P.CODPLANCUENTA = PC.CODPLANCUENTA" & _
+                " LEFT OUTER JOIN PLANCUENTAS PCH ON P.CODPLANCUENTACHEQUE = PCH.CODPLANCUENTA" & _
                 " LEFT OUTER JOIN TIPOCOMPROBANTE TC ON P.CODCOMPROBANTE = TC.CODCOMPROBANTE" & _
                 " LEFT OUTER JOIN CONDICIONPAGO CC ON P.CODCONDICION = CC.CODCONDICION" & _
                 " WHERE P.CODPROVEEDOR = " & codigo & " "
@@ -406,6 +407,8 @@ Public Class Proveedor
             da = New SqlDataAdapter(cmd)
             da.Fill(dtZona)
         Catch ex As Exception
+        Finally
+            ser.Cerrar(sqlc)
         End Try
         Return dtZona
     End Function
@@ -428,7 +431,9 @@ Public Class Proveedor
         Catch ex As Exception
             MsgBox(ex.ToString)
         Finally
-            dr.Close()
+            If Not dr Is Nothing Then
+                dr.Close()
+            End If
             ser.Cerrar(sqlc)
         End Try
         ' The Long result is returned as text. After an error the message is shown and "0" is
@@ -452,6 +457,8 @@ Public Class Proveedor
             da.Fill(dtContacto)
         Catch ex As Exception
             MsgBox(ex.ToString)
+        Finally
+            ser.Cerrar(sqlc)
         End Try
         Return dtContacto
     End Function
