@@ -44,7 +44,7 @@ Public Class SentMarcas
             ' insert. An empty table gives 1, and a highest code of 7 gives 8.
             sql = "DECLARE @CODIGO AS NUMERIC(18) " & _
                   "SET @CODIGO = (SELECT ISNULL(MAX(CODMARCA), 0) + 1 " & _
-                                 "FROM MARCA) " & _
+                                 "FROM MARCA WITH (UPDLOCK, HOLDLOCK)) " & _
                   "INSERT INTO MARCA(CODMARCA, NUMMARCA, DESMARCA, CODUSUARIO, CODEMPRESA, FECGRA) " & _
                   "VALUES(@CODIGO, @NUMMARCA, @DESMARCA, " & codUsuario & ", " & codEmpresa & ", GETDATE())"
             cmd.CommandText = sql
@@ -94,11 +94,17 @@ Public Class SentMarcas
     Private Shared Function GetMacAddress() As String
         Dim mc As String = "SELECT * FROM Win32_NetworkAdapterConfiguration where IPEnabled = true"
 
-        For Each mo As ManagementObject In New ManagementObjectSearcher(mc).Get
-            Dim MAC As String = CStr(mo("MacAddress"))
+        Using searcher As New ManagementObjectSearcher(mc)
+            Using moc As ManagementObjectCollection = searcher.Get
+                For Each mo As ManagementObject In moc
+                    Using mo
+                        Dim MAC As String = CStr(mo("MacAddress"))
 
-            If Not MAC Is Nothing Then Return MAC
-        Next
+                        If Not MAC Is Nothing Then Return MAC
+                    End Using
+                Next
+            End Using
+        End Using
 
         Return ""
     End Function
@@ -241,7 +247,7 @@ Public Class SentMarcas
             da.Fill(dtDescripcion)
 
         Catch ex As Exception
-
+            Throw
         Finally
             ser.Cerrar(sqlc)
         End Try
