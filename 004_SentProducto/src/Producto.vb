@@ -188,7 +188,7 @@ Public Class Producto
             If direccionImagen <> "" Then
                 ' The whole file is loaded into memory and sent as one Image parameter.
                 file = New System.IO.FileStream(direccionImagen, System.IO.FileMode.Open)
-                ReDim datos(file.Length)
+                ReDim datos(file.Length - 1)
                 file.Read(datos, 0, file.Length)
                 sql = ""
                 ' The UPDATE targets the code read back from the insert, so it touches only the
@@ -236,6 +236,9 @@ Public Class Producto
             ' Clearing the parameters here leaves the shared command empty for the next call,
             ' whether this one succeeded or failed.
             cmd.Parameters.Clear()
+            If file IsNot Nothing Then
+                file.Close()
+            End If
             ser.Cerrar(sqlc)
         End Try
     End Function
@@ -340,7 +343,7 @@ Public Class Producto
             ' picture removes the one already stored.
             If direccionImagen <> "" Then
                 file = New System.IO.FileStream(direccionImagen, System.IO.FileMode.Open)
-                ReDim datos(file.Length)
+                ReDim datos(file.Length - 1)
                 file.Read(datos, 0, file.Length)
                 sql = ""
                 sql = "UPDATE PRODUCTOS SET IMAGEN = @IMAGEN WHERE CODPRODUCTO = " & codigo & ""
@@ -376,6 +379,9 @@ Public Class Producto
             Return False
         Finally
             cmd.Parameters.Clear()
+            If file IsNot Nothing Then
+                file.Close()
+            End If
             ser.Cerrar(sqlc)
         End Try
     End Function
