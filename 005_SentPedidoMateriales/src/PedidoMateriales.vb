@@ -80,7 +80,8 @@ Public Class PedidoMateriales
             ' voucher type, then skips any number already used for that voucher type. For example,
             ' if ULTIMO is 41 and 42 and 43 already exist, the request gets 44 and ULTIMO is set
             ' to 44.
-            sql = "DECLARE @EXISTE INTEGER, @CONDICION INTEGER, " _
+            sql = "EXEC sp_getapplock @Resource = 'OTPEDIDOCABECERA', @LockMode = 'Exclusive', @LockOwner = 'Transaction' " _
+                & "DECLARE @EXISTE INTEGER, @CONDICION INTEGER, " _
                 & "@NUMEROCOMPROBANTE INTEGER, @NUMORDEN INTEGER, " _
                 & "@CODIGO AS NUMERIC(18) SET @CODIGO = " _
                 & "(SELECT ISNULL(MAX(CODOTPEDIDO), 0) + 1 FROM OTPEDIDOCABECERA) " _
@@ -300,7 +301,8 @@ Public Class PedidoMateriales
             cmd.Parameters.Clear()
 
             'Inicializando la variable Sql
-            sql = " DECLARE @CODIGO AS NUMERIC(18,0) " & _
+            sql = " SET XACT_ABORT ON " & _
+                " DECLARE @CODIGO AS NUMERIC(18,0) " & _
                 " DECLARE @CODPRODUCTO AS NUMERIC(18,0) " & _
                 " DECLARE @CODSUCURSAL AS NUMERIC(18, 0) " & _
                 " DECLARE @CANTIDAD AS NUMERIC(18,5) " & _
@@ -493,16 +495,18 @@ Public Class PedidoMateriales
     ''' </summary>
     Private Shared Function GetMacAddress() As String
         Dim consultaWMI As String = "SELECT * FROM Win32_NetworkAdapterConfiguration where IPEnabled = true"
-        Dim objetoBusqueda As New Management.ManagementObjectSearcher(consultaWMI)
-        Dim objetoGestion As Management.ManagementObject
-        Dim coleccionObjetos As Management.ManagementObjectCollection = objetoBusqueda.Get()
-        Dim dirMAC As String
-        For Each objetoGestion In coleccionObjetos
-            dirMAC = objetoGestion("MacAddress")
-            If (dirMAC IsNot Nothing) Then
-                Return dirMAC
-            End If
-        Next
+        Using objetoBusqueda As New Management.ManagementObjectSearcher(consultaWMI)
+            Dim objetoGestion As Management.ManagementObject
+            Using coleccionObjetos As Management.ManagementObjectCollection = objetoBusqueda.Get()
+                Dim dirMAC As String
+                For Each objetoGestion In coleccionObjetos
+                    dirMAC = objetoGestion("MacAddress")
+                    If (dirMAC IsNot Nothing) Then
+                        Return dirMAC
+                    End If
+                Next
+            End Using
+        End Using
         Return ""
     End Function
 
@@ -530,7 +534,8 @@ Public Class PedidoMateriales
         Try
 
             'Inicializando la variable Sql
-            sql = " DECLARE @CODIGO AS NUMERIC(18,0) " & _
+            sql = " SET XACT_ABORT ON " & _
+                " DECLARE @CODIGO AS NUMERIC(18,0) " & _
                 " DECLARE @CODPRODUCTO AS NUMERIC(18,0) " & _
                 " DECLARE @CODSUCURSAL AS NUMERIC(18, 0) " & _
                 " DECLARE @CANTIDAD AS NUMERIC(18,5) " & _
@@ -661,7 +666,7 @@ Public Class PedidoMateriales
     End Function
 
     ''' <summary>
-    ''' Returns every request code for the company given in codigo. Errors are ignored, so a failure
+    ''' Returns every request code for the company given in codigo. Errors are shown, and a failure
     ''' returns the table empty.
     ''' </summary>
     Public Function DsRecorrerCodigo(ByVal codigo As Long) As DataTable
@@ -694,6 +699,8 @@ Public Class PedidoMateriales
             da.Fill(dtCodigo)
 
         Catch ex As Exception
+
+            MsgBox(ex.ToString)
 
         Finally
 
@@ -845,6 +852,8 @@ Public Class PedidoMateriales
         Catch ex As Exception
 
             MsgBox(ex.ToString)
+            dr = Nothing
+            ser.Cerrar(sqlc)
 
         Finally
 

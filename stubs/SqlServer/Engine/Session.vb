@@ -327,6 +327,12 @@ Namespace Engine
                 Dim sql As String = New Traductor(_db, Me).CrearTabla(CType(st, CreateTableStatement), def)
                 Ejecutar(sql)
                 _db.AddTable(def)
+            ElseIf TypeOf st Is ExecuteStatement AndAlso EsBloqueo(CType(st, ExecuteStatement)) Then
+                ' sp_getapplock: an open transaction here holds SQLite's write lock (BEGIN IMMEDIATE)
+                ' until it ends, which keeps every other session's transaction out, so the lock is
+                ' granted at once. Outside a transaction it is refused, as the callers ask for a lock
+                ' that the transaction owns.
+                If _tranCount = 0 Then Throw New TSqlError(1223, "Cannot acquire a transaction lock outside a transaction.")
             ElseIf TypeOf st Is SetOnOffStatement OrElse TypeOf st Is PredicateSetStatement OrElse
                    TypeOf st Is SetTransactionIsolationLevelStatement OrElse TypeOf st Is SetCommandStatement OrElse
                    TypeOf st Is UseStatement OrElse TypeOf st Is PrintStatement Then
@@ -335,6 +341,12 @@ Namespace Engine
                 Throw New TSqlError(40000, "Statement not supported: " & st.GetType().Name)
             End If
         End Sub
+
+        Private Shared Function EsBloqueo(ex As ExecuteStatement) As Boolean
+            Dim p As ExecutableProcedureReference = TryCast(ex.ExecuteSpecification.ExecutableEntity, ExecutableProcedureReference)
+            Return p IsNot Nothing AndAlso p.ProcedureReference.ProcedureReference IsNot Nothing AndAlso
+                String.Equals(p.ProcedureReference.ProcedureReference.Name.BaseIdentifier.Value, "sp_getapplock", StringComparison.OrdinalIgnoreCase)
+        End Function
 
         Private Function BuscarCursor(id As CursorId) As Cursor
             Dim c As Cursor = Nothing
