@@ -42,7 +42,7 @@ Public Class Ciudad
             sql = ""
             ' The new key is MAX(CODCIUDAD)+1 over the whole table, read inside this transaction.
             ' An empty table gives ISNULL(NULL,0)+1 = 1, and a maximum of 41 gives 42.
-            sql = "DECLARE @CODIGO AS NUMERIC(18) SET @CODIGO = (SELECT ISNULL(MAX(CODCIUDAD), 0) + 1 FROM CIUDAD) INSERT INTO CIUDAD(CODCIUDAD, NUMCIUDAD, DESCIUDAD, CODDEPARTAMENTO, CODUSUARIO, CODEMPRESA, FECGRA) VALUES(@CODIGO, @NUMCIUDAD, @DESCIUDAD, " & codDepartamento & ", " & codUsuario & ", " & codEmpresa & ", GETDATE() )"
+            sql = "DECLARE @CODIGO AS NUMERIC(18) SET @CODIGO = (SELECT ISNULL(MAX(CODCIUDAD), 0) + 1 FROM CIUDAD WITH (UPDLOCK, HOLDLOCK)) INSERT INTO CIUDAD(CODCIUDAD, NUMCIUDAD, DESCIUDAD, CODDEPARTAMENTO, CODUSUARIO, CODEMPRESA, FECGRA) VALUES(@CODIGO, @NUMCIUDAD, @DESCIUDAD, " & codDepartamento & ", " & codUsuario & ", " & codEmpresa & ", GETDATE() )"
 
             cmd.CommandText = sql
             cmd.Parameters.Clear()
@@ -133,12 +133,16 @@ Public Class Ciudad
         Const qry As String = "SELECT * FROM Win32_NetworkAdapterConfiguration where IPEnabled = true"
         Dim result As String
 
-        For Each oReturn As ManagementObject In New ManagementObjectSearcher(qry).[Get]()
-            result = CStr(oReturn("MacAddress"))
-            If Not result Is Nothing Then
-                Return result
-            End If
-        Next
+        Using searcher As New ManagementObjectSearcher(qry)
+            Using coleccion As ManagementObjectCollection = searcher.[Get]()
+                For Each oReturn As ManagementObject In coleccion
+                    result = CStr(oReturn("MacAddress"))
+                    If Not result Is Nothing Then
+                        Return result
+                    End If
+                Next
+            End Using
+        End Using
 
         Return ""
     End Function
@@ -192,6 +196,7 @@ Public Class Ciudad
             da = New SqlDataAdapter(cmd)
             da.Fill(dtCodigo)
         Catch ex As Exception
+            Throw
         Finally
             ser.Cerrar(sqlc)
         End Try
@@ -210,6 +215,7 @@ Public Class Ciudad
             da = New SqlDataAdapter(cmd)
             da.Fill(dtDescripcion)
         Catch ex As Exception
+            Throw
         Finally
             ser.Cerrar(sqlc)
         End Try
@@ -231,6 +237,9 @@ Public Class Ciudad
             da = New SqlDataAdapter(cmd)
             da.Fill(dtDepartamento)
         Catch ex As Exception
+            Throw
+        Finally
+            ser.Cerrar(sqlc)
         End Try
         Return dtDepartamento
     End Function
