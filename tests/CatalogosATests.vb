@@ -223,8 +223,12 @@ Public Class CatalogosATests
                          Assert.Equal("ABC123", f.TextBox7.Text)
                          Assert.Equal("PEDRO", f.Label14.Text)
                          f.TextBox11.Text = "FH 2020"
+                         f.CheckBox1.Checked = True
                      End Sub,
-                     Sub() Assert.Equal("FH 2020", Sql("SELECT MODELO FROM VEHICULOS WHERE NUMVEHICULO = 'VH1'")))
+                     Sub()
+                         Assert.Equal("FH 2020", Sql("SELECT MODELO FROM VEHICULOS WHERE NUMVEHICULO = 'VH1'"))
+                         Assert.NotEqual(0, CInt(Sql("SELECT PROPIEDAD FROM VEHICULOS WHERE NUMVEHICULO = 'VH1'")))
+                     End Sub)
             Assert.Null(Sql("SELECT CODVEHICULO FROM VEHICULOS WHERE NUMVEHICULO = 'VH1'"))
         End Using
         Assert.Equal("100 010 001", Auditorias("Vehiculos", "VH1"))

@@ -107,7 +107,7 @@ Public Class SentVehiculos
             sql = ""
             ' CODSUCURSAL takes the value of sucursal. NUMVEHICULO is not changed, and numvehiculo
             ' only reaches the audit entry.
-            sql = "UPDATE VEHICULOS SET DESVEHICULO = @DESVEHICULO, CODTRANSPORTE = " & codtransporte & ", CODCHOFER = " & codchofer & ", CODMARCA = " & codmarca & ", OBSERVACION = @OBSERVACION, CODUSUARIO = " & codUsuario & ", CODSUCURSAL = " & sucursal & ", CHAPANRO = @CHAPANRO, CHASIS = @CHASIS, NROMOTOR = @NROMOTOR, MATRICULA = @MATRICULA, MODELO = @MODELO, FECGRA = GETDATE() WHERE CODVEHICULO = " & codigo & ""
+            sql = "UPDATE VEHICULOS SET DESVEHICULO = @DESVEHICULO, CODTRANSPORTE = " & codtransporte & ", CODCHOFER = " & codchofer & ", CODMARCA = " & codmarca & ", OBSERVACION = @OBSERVACION, CODUSUARIO = " & codUsuario & ", CODSUCURSAL = " & sucursal & ", PROPIEDAD = " & propiedad & ", CHAPANRO = @CHAPANRO, CHASIS = @CHASIS, NROMOTOR = @NROMOTOR, MATRICULA = @MATRICULA, MODELO = @MODELO, FECGRA = GETDATE() WHERE CODVEHICULO = " & codigo & ""
             cmd.CommandText = sql
             cmd.Parameters.Clear()
             cmd.Parameters.AddWithValue("@DESVEHICULO", If(desvehiculo, ""))
