@@ -39,9 +39,9 @@ Public Class Auditoria
         sql = ""
 
 
-        sql = "DECLARE @CODIGO AS NUMERIC(25) SET @CODIGO = (SELECT ISNULL(MAX(CODIGO), 0) + 1 FROM AUDITORIATABLAS) " & _
-                "INSERT INTO AUDITORIATABLAS(CODIGO, EMPRESA, TABLA, NUMCODIGO, DESCRIPCION, USUARIO, NIVEL, INSERTAR, MODIFICAR, ELIMINAR) " & _
-                "VALUES(@CODIGO, " & codEmpresa & ", @TABLA, @NUMCODIGO, @DESCRIPCION, @USUARIO, @NIVEL, " & insertar & ", " & modificar & ", " & eliminar & ")"
+        sql = "INSERT INTO AUDITORIATABLAS(CODIGO, EMPRESA, TABLA, NUMCODIGO, DESCRIPCION, USUARIO, NIVEL, INSERTAR, MODIFICAR, ELIMINAR) " & _
+                "SELECT ISNULL(MAX(CODIGO), 0) + 1, " & codEmpresa & ", @TABLA, @NUMCODIGO, @DESCRIPCION, @USUARIO, @NIVEL, " & insertar & ", " & modificar & ", " & eliminar & " " & _
+                "FROM AUDITORIATABLAS WITH (UPDLOCK, HOLDLOCK)"
         Dim cmdAuditoria As New SqlCommand(sql, cmd.Connection, cmd.Transaction)
         cmdAuditoria.CommandTimeout = cmd.CommandTimeout
         AgregarParametro(cmdAuditoria, "@TABLA", tabla)
@@ -57,6 +57,7 @@ Public Class Auditoria
 #Region "InsertarLogin"
     Public Sub InsertarLogin(ByVal codEmpresa As Long, ByVal sistemas As String, ByVal fecha As String, ByVal codUsuario As String, ByVal nivel As String, ByVal ip As String, ByVal mac As String)
         ser.Abrir(cnn)
+        Try
         usuario = funcion.Descripcion_Tabla("DESUSUARIO", "USUARIO", "CODUSUARIO", codUsuario, codEmpresa)
         Dim usu As String = funcion.Descripcion_Tabla("NIVELCUENTA", "USUARIO", "CODUSUARIO", codUsuario, codEmpresa)
         If usu = "1" Then
@@ -81,6 +82,9 @@ Public Class Auditoria
         AgregarParametro(cmd, "@IP", ip)
         AgregarParametro(cmd, "@MAC", mac)
         cmd.ExecuteNonQuery()
+        Finally
+            ser.Cerrar(cnn)
+        End Try
 
     End Sub
 #End Region
@@ -132,6 +136,7 @@ Public Class Auditoria
             cmd.CommandText = sql
             cmd.ExecuteNonQuery()
         Catch ex As Exception
+            Throw
         Finally
         End Try
     End Sub
@@ -148,6 +153,7 @@ Public Class Auditoria
             da = New System.Data.SqlClient.SqlDataAdapter(cmd)
             da.Fill(ds)
         Catch ex As Exception
+            Throw
         Finally
             ser.Cerrar(sqlc)
         End Try
@@ -255,7 +261,7 @@ Public Class Auditoria
 
 #Region "DsRecorrerDescripcionTablas"
     Public Function DsRecorrerDescripcionTablas(ByVal fecha As String, ByVal codEmpresa As Long) As DataTable
-        dtDetalle.Rows.Clear()
+        dtDetalle.Reset()
         ser.Abrir(sqlc)
         sql = ""
         sql = " SELECT A.CODIGO AS NUMEROABM, E.NOMFANTASIA AS EMPRESA, CONVERT(VARCHAR(10), A.FECHA, 108) AS HORAABM, A.TABLA AS ARCHIVO, " & _
@@ -278,6 +284,7 @@ Public Class Auditoria
             da = New SqlClient.SqlDataAdapter(cmd)
             da.Fill(dtDetalle)
         Catch ex As Exception
+            Throw
         Finally
             ser.Cerrar(sqlc)
         End Try
@@ -307,7 +314,7 @@ Public Class Auditoria
 
 #Region "DsRecorrerDescripcionMovimientos"
     Public Function DsRecorrerDescripcionMovimientos(ByVal fecha As String, ByVal codEmpresa As Long) As DataTable
-        dtDetalle.Rows.Clear()
+        dtDetalle.Reset()
         ser.Abrir(sqlc)
         sql = ""
         sql = " SELECT A.CODIGO AS NUMEROABM, E.NOMFANTASIA AS EMPRESA, A.MOVIMIENTO AS MOVIMIENTO, " & _
@@ -376,6 +383,7 @@ Public Class Auditoria
             da = New SqlClient.SqlDataAdapter(cmd)
             da.Fill(dtMonitoreo)
         Catch ex As Exception
+            Throw
         Finally
         End Try
         Return dtMonitoreo
