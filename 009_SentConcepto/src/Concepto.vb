@@ -32,7 +32,7 @@ Public Class Concepto
             sql = ""
             ' The new CODCONCEPTO is computed as MAX + 1 inside the same statement and
             ' transaction. If the highest code is 41 the row gets 42, and an empty table gives 1.
-            sql = "DECLARE @CODIGO AS NUMERIC(18) SET @CODIGO = (SELECT ISNULL(MAX(CODCONCEPTO), 0) + 1 FROM CONCEPTO) " & _
+            sql = "DECLARE @CODIGO AS NUMERIC(18) SET @CODIGO = (SELECT ISNULL(MAX(CODCONCEPTO), 0) + 1 FROM CONCEPTO WITH (UPDLOCK, HOLDLOCK)) " & _
                   "INSERT INTO CONCEPTO(CODCONCEPTO, NUMCONCEPTO, DESCONCEPTO, CODUSUARIO, CODEMPRESA, FECGRA) " & _
                   "VALUES(@CODIGO, @NUMCONCEPTO, @DESCONCEPTO, " & codUsuario & ", " & codEmpresa & ", GETDATE())"
             cmd.CommandText = sql
@@ -135,12 +135,14 @@ Public Class Concepto
         Dim qry As String = "SELECT * FROM Win32_NetworkAdapterConfiguration where IPEnabled = true"
         Dim MgtObj As Management.ManagementObject
         Dim SerialNo As String
-        For Each MgtObj In (New Management.ManagementObjectSearcher(qry)).Get()
-            SerialNo = CType(MgtObj.Item("MacAddress"), String)
-            If SerialNo IsNot Nothing Then
-                Return SerialNo
-            End If
-        Next
+        Using searcher As New Management.ManagementObjectSearcher(qry), results As Management.ManagementObjectCollection = searcher.Get()
+            For Each MgtObj In results
+                SerialNo = CType(MgtObj.Item("MacAddress"), String)
+                If SerialNo IsNot Nothing Then
+                    Return SerialNo
+                End If
+            Next
+        End Using
         Return ""
     End Function
     #End Region
@@ -225,6 +227,7 @@ Public Class Concepto
             da = New SqlDataAdapter(cmd)
             da.Fill(dtDescripcion)
         Catch ex As Exception
+            Throw
         Finally
             Call ser.Cerrar(sqlc)
         End Try
