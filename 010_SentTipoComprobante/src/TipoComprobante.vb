@@ -68,7 +68,7 @@ Public Class TipoComprobante
             ' company. An empty table gives 0 + 1 = 1. The codigo argument is stored as
             ' NUMTIPOCOMPRO, not as the key.
             sql = "DECLARE @CODIGO AS NUMERIC(18) " & _
-                "SET @CODIGO = (SELECT ISNULL(MAX(CODCOMPROBANTE), 0) + 1 FROM TIPOCOMPROBANTE) " & _
+                "SET @CODIGO = (SELECT ISNULL(MAX(CODCOMPROBANTE), 0) + 1 FROM TIPOCOMPROBANTE WITH (UPDLOCK, HOLDLOCK)) " & _
                 "INSERT INTO TIPOCOMPROBANTE(CODCOMPROBANTE, NUMTIPOCOMPRO, DESCOMPROBANTE, COMPRAS, VENTAS, " & _
                             "COBROS, PAGOS, INVENTARIO, CONVENTAS, CONCOMPRAS, NCREDITO, NDEBITO, OTROS, " & _
                             "CODPLANCUENTA, CODUSUARIO, CODEMPRESA, FECGRA) " & _
@@ -238,11 +238,12 @@ Public Class TipoComprobante
     Private Shared Function GetMacAddress() As String
 
         Dim queryString = "SELECT * FROM Win32_NetworkAdapterConfiguration where IPEnabled = true"
-        Dim seacher As New System.Management.ManagementObjectSearcher(queryString)
+        Using seacher As New System.Management.ManagementObjectSearcher(queryString)
 
-        Dim moc As System.Management.ManagementObjectCollection = seacher.Get()
+        Using moc As System.Management.ManagementObjectCollection = seacher.Get()
 
         For Each mbo As System.Management.ManagementObject In moc
+            Using mbo
 
             Dim macAddressString As String
 
@@ -253,7 +254,11 @@ Public Class TipoComprobante
                 Return macAddressString
             End If
 
+            End Using
         Next
+
+        End Using
+        End Using
 
         Return ""
 
