@@ -279,15 +279,31 @@ Public Class MovimientosTests
             f.cmdNuevo.PerformClick()
             f.TextBox2.Text = "90" : Validar(f, "TextBox2")
             f.TextBox3.Text = "90" : Validar(f, "TextBox3")
+            f.TextBox6.Text = "V99" : Validar(f, "TextBox6")
+            Assert.Equal("El codigo de VEHICULO no existe", Aviso())
+            Assert.Equal("", f.TextBox6.Text)
             f.TextBox6.Text = "V90" : Validar(f, "TextBox6")
             f.TextBox9.Text = "C90" : Validar(f, "TextBox9")
             f.TxtMoneda3.Text = "1500"
             Llamar(f, "agregarDetalle")
+            ' The line is still picked, as a click on the grid leaves it, when the transfer is saved.
+            f.GetType().GetField("Linea", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(f, 1)
+            Llamar(f, "CargarLinea")
             Contestando(DialogResult.No, Sub() f.cmdGrabar.PerformClick())
             Assert.StartsWith("Registro grabado", Aviso())
             Dim codigo As Long = CLng(f.TextBox8.Text)
             Assert.Equal(90D, CDec(Sql("SELECT SUCURSALDESTINO FROM TRANFERENCIA WHERE CODTRANSFERENCIA = @C", "@C", codigo)))
             Assert.Equal(90D, CDec(Sql("SELECT CODVEHICULO FROM TRANSFERENCIASDETALLETALLER WHERE CODTRANSFERENCIA = @C", "@C", codigo)))
+
+            ' Deleted, it takes its vehicle lines along and leaves alone the stock of the spare part
+            ' whose code is the vehicle's.
+            Sql("IF NOT EXISTS (SELECT 1 FROM PRODUCTOSUCURSAL WHERE CODPRODUCTO = 90 AND CODSUCURSAL = 1) " & _
+                "INSERT INTO PRODUCTOSUCURSAL (CODPRODUCTO, CODSUCURSAL, CANTIDAD, STOCKINICIAL) VALUES (90, 1, 0, 0)")
+            Dim antes As Decimal = Stock(90)
+            Contestando(DialogResult.Yes, Sub() f.cmdEliminar.PerformClick())
+            Assert.Equal("Registro eliminado correctamente", Aviso())
+            Assert.Equal(antes, Stock(90))
+            Assert.Equal(0, CInt(Sql("SELECT COUNT(*) FROM TRANSFERENCIASDETALLETALLER WHERE CODTRANSFERENCIA = @C", "@C", codigo)))
         End Using
     End Sub
 

@@ -214,14 +214,16 @@ Public Class Transferencias
                 cmd.Parameters.Add("@CODPRODUCTO", detalles.Rows(i).Item("CodProducto"))
 
                 sql = ""
-                ' Deleting undoes the transfer: each quantity goes back to the origin and is taken
-                ' out of the destination.
-                sql = "UPDATE PRODUCTOSUCURSAL SET CANTIDAD = CANTIDAD + @CANTIDAD WHERE CODSUCURSAL = " & sucursalorigen & " AND CODPRODUCTO = @CODPRODUCTO"
+                ' Deleting undoes the transfer: each quantity whose product line moved stock goes
+                ' back to the origin and is taken out of the destination.
+                sql = "IF EXISTS (SELECT 1 FROM TRANSFERENCIASDETALLE WHERE CODTRANSFERENCIA = " & codtransferencias & " AND CODPRODUCTO = @CODPRODUCTO) " & _
+                "UPDATE PRODUCTOSUCURSAL SET CANTIDAD = CANTIDAD + @CANTIDAD WHERE CODSUCURSAL = " & sucursalorigen & " AND CODPRODUCTO = @CODPRODUCTO"
                 cmd.CommandText = sql
                 cmd.ExecuteNonQuery()
 
                 sql = ""
-                sql = "UPDATE PRODUCTOSUCURSAL SET CANTIDAD = CANTIDAD - @CANTIDAD WHERE CODSUCURSAL = " & sucursaldestino & " AND CODPRODUCTO = @CODPRODUCTO"
+                sql = "IF EXISTS (SELECT 1 FROM TRANSFERENCIASDETALLE WHERE CODTRANSFERENCIA = " & codtransferencias & " AND CODPRODUCTO = @CODPRODUCTO) " & _
+                "UPDATE PRODUCTOSUCURSAL SET CANTIDAD = CANTIDAD - @CANTIDAD WHERE CODSUCURSAL = " & sucursaldestino & " AND CODPRODUCTO = @CODPRODUCTO"
                 cmd.CommandText = sql
                 cmd.ExecuteNonQuery()
 
@@ -233,6 +235,11 @@ Public Class Transferencias
             ' Details are deleted before the header, so no detail row is left pointing at a
             ' removed transfer.
             sql = "DELETE FROM TRANSFERENCIASDETALLE WHERE CODTRANSFERENCIA = " & codtransferencias & " "
+            cmd.CommandText = sql
+            cmd.ExecuteNonQuery()
+
+            sql = ""
+            sql = "DELETE FROM TRANSFERENCIASDETALLETALLER WHERE CODTRANSFERENCIA = " & codtransferencias & " "
             cmd.CommandText = sql
             cmd.ExecuteNonQuery()
 
