@@ -42,6 +42,14 @@ Public Class Compras
 		AsignarParametro("@NUMCOMPRA", numero_compra)
 		AsignarParametro("@FECHACOMPRA", fecha_compra)
 		AsignarParametro("@NUMRESPONSABLE", numresponsable)
+		AsignarParametro("@COTIZACION1", cotizacion1)
+		AsignarParametro("@COTIZACION2", cotizacion2)
+		AsignarParametro("@TOTALEXENTA", total_exenta)
+		AsignarParametro("@TOTALGRAVADA", total_gravada)
+		AsignarParametro("@TOTALIVA", total_iva)
+		AsignarParametro("@TOTALCOMPRA", total_compra)
+		AsignarParametro("@TOTALDESCUENTO", total_descuento)
+		AsignarParametro("@BASEIMPONIBLE", baseImponible)
 		Dim codigo As Long
 		Dim cod_cheque As Long
 		Dim f, j As Integer
@@ -53,9 +61,9 @@ Public Class Compras
 		Try
 			Me.sql = ""
 			Me.sql = "DECLARE @CODCOMPRA NUMERIC(18,5) " & _
-					"SET @CODCOMPRA = (SELECT ISNULL(MAX(CODCOMPRA),0) + 1 FROM COMPRAS )" & _
+					"SET @CODCOMPRA = (SELECT ISNULL(MAX(CODCOMPRA),0) + 1 FROM COMPRAS WITH (UPDLOCK, HOLDLOCK))" & _
 					"INSERT INTO COMPRAS(CODCOMPRA, CODMONEDA, CODUSUARIO, CODEMPRESA, CODSUCURSAL, CODPROVEEDOR, CODCOMPROBANTE, NUMCOMPRA, FECHACOMPRA, NUMRESPONSABLE, RES_CODEMPRESA, COTIZACION1, COTIZACION2, TOTALEXENTA, TOTALGRAVADA, TOTALIVA, TOTALCOMPRA,TOTALDESCUENTO, BASEIMPONIBLE, FECGRA, CODTIPOGASTODET, CODCENTRO, MODALIDADPAGO) " & _
-				" VALUES (@CODCOMPRA," & CStr(codigo_moneda) & ", " & CStr(codigo_usuario) & ", " & CStr(codigo_empresa) & ", " & CStr(codigo_sucursal) & ", " & CStr(codigo_proveedor) & ", " & CStr(codigo_comprobante) & ", @NUMCOMPRA, @FECHACOMPRA, @NUMRESPONSABLE, " & CStr(codigo_empresa) & ", " & cotizacion1 & ", " & cotizacion2 & ", " & total_exenta & ", " & total_gravada & ", " & total_iva & ", " & total_compra & ", " & total_descuento & ", " & baseImponible & ", GETDATE(), " & codigo_tipogastodet & ", " & codigo_centrocosto & ", " & modalidadPago & ") " & _
+				" VALUES (@CODCOMPRA," & CStr(codigo_moneda) & ", " & CStr(codigo_usuario) & ", " & CStr(codigo_empresa) & ", " & CStr(codigo_sucursal) & ", " & CStr(codigo_proveedor) & ", " & CStr(codigo_comprobante) & ", @NUMCOMPRA, @FECHACOMPRA, @NUMRESPONSABLE, " & CStr(codigo_empresa) & ", @COTIZACION1, @COTIZACION2, @TOTALEXENTA, @TOTALGRAVADA, @TOTALIVA, @TOTALCOMPRA, @TOTALDESCUENTO, @BASEIMPONIBLE, GETDATE(), " & codigo_tipogastodet & ", " & codigo_centrocosto & ", " & modalidadPago & ") " & _
 					"SELECT @CODCOMPRA AS CODCOMPRA "
 			Me.cmd.CommandText = sql
 			dr = cmd.ExecuteReader
@@ -142,17 +150,18 @@ Public Class Compras
 			Next
 			Me.sql = ""
 			If Not nroordenpago.Trim() = "" Then
-				Me.sql = "UPDATE ORDENPAGO SET CODCOMPRA = " & CStr(codigo) & " WHERE NROORDEN = " + nroordenpago + " AND CODEMPRESA = " + CStr(codigo_empresa) + " "
+				AsignarParametro("@NROORDEN", nroordenpago)
+				Me.sql = "UPDATE ORDENPAGO SET CODCOMPRA = " & CStr(codigo) & " WHERE NROORDEN = @NROORDEN AND CODEMPRESA = " + CStr(codigo_empresa) + " "
 				Me.cmd.CommandText = Me.sql
 				Me.cmd.ExecuteNonQuery()
 			Else
 				Me.sql = "DECLARE @NUMERO AS NUMERIC(18) " & _
-						" SET @NUMERO = (SELECT ISNULL(MAX(NROORDEN), 0) + 1 FROM ORDENPAGO " & _
+						" SET @NUMERO = (SELECT ISNULL(MAX(NROORDEN), 0) + 1 FROM ORDENPAGO WITH (UPDLOCK, HOLDLOCK) " & _
 						"WHERE CODEMPRESA = " + CStr(codigo_empresa) + " ) " & _
 						"INSERT INTO ORDENPAGO (NROORDEN, CODMONEDA, CODPROVEEDOR, CODSUCURSAL, FECORDEN, CONCEPTO, " & _
 						" IMPORTE, CODUSUARIO, CODEMPRESA, FECGRA, COTIZACION1, COTIZACION2, ESTADO, CODCOMPRA) " & _
 						" VALUES (@NUMERO, " & CStr(codigo_moneda) & ", " & codigo_proveedor & ", " & codigo_sucursal & ", " & _
-						" @FECHACOMPRA, '', " & CStr(total_compra) & ", " & CStr(codigo_usuario) & "," & CStr(codigo_empresa) & ", GETDATE(), " & cotizacion1 & ", " & cotizacion2 & ", 0, " & codigo & ") " & _
+						" @FECHACOMPRA, '', @TOTALCOMPRA, " & CStr(codigo_usuario) & "," & CStr(codigo_empresa) & ", GETDATE(), @COTIZACION1, @COTIZACION2, 0, " & codigo & ") " & _
 						"SELECT @NUMERO AS NUMERO "
 				Me.cmd.CommandText = Me.sql
 				dr = cmd.ExecuteReader
@@ -205,7 +214,7 @@ Public Class Compras
 				AsignarParametro("@BENEFICIARIO", Convert.ToString(detCheque.Rows(f).Item("BENEFICIARIO")))
 				AsignarParametro("@VENCIMIENTO", Convert.ToString(detCheque.Rows(f).Item("VENCIMIENTO")))
 				Me.sql = " DECLARE @CODIGODEBITO AS NUMERIC(25), @CONDICION INTEGER, @NUMEROCOMPROBANTE INTEGER, @NUMORDEN INTEGER, @EXISTE NUMERIC(18) " & _
-						"SET @CODIGODEBITO = (SELECT ISNULL(MAX(CODDEBITO), 0) + 1 FROM DEBITOS) " & _
+						"SET @CODIGODEBITO = (SELECT ISNULL(MAX(CODDEBITO), 0) + 1 FROM DEBITOS WITH (UPDLOCK, HOLDLOCK)) " & _
 						"SET @CONDICION = 10 " & _
 						"SET @NUMORDEN = " & detCheque.Rows(f).Item("NUMERO") & " " & _
 						"WHILE @CONDICION = 10 " & _
@@ -238,7 +247,7 @@ Public Class Compras
 				If canDebito = 1 Then
 					Me.sql = sql & "UPDATE CHEQUERA " & _
 							"SET ULTIMONUMERO =  @NUMEROCOMPROBANTE " & _
-							"WHERE CODTIPOCHEQUE = " & detCheque.Rows(f).Item("CODTIPODEBITO") & " " & _
+							"WHERE CODTIPOCHEQUE = " & detCheque.Rows(f).Item("CODTIPOCHEQUE") & " " & _
 							"AND CODEMPRESA = " & CStr(codigo_empresa) & " " & _
 							"AND NUMCUENTA = @CUENTA " & _
 							"AND CODBANCO = " & detCheque.Rows(f).Item("CODBANCO") & ""
@@ -251,11 +260,12 @@ Public Class Compras
 				Loop
 				dr.Close()
 				Me.sql = ""
+				AsignarParametro("@NROORDEN", nroordenpago)
 				Me.sql = "DECLARE @CODAFECTADA NUMERIC(18) " & _
 						"SET @CODAFECTADA = (SELECT ISNULL(MAX(CODAFECTADA),0) + 1 " & _
-						"FROM ORDENPAGOCHEQUE) " & _
+						"FROM ORDENPAGOCHEQUE WITH (UPDLOCK, HOLDLOCK)) " & _
 						"INSERT INTO ORDENPAGOCHEQUE(CODAFECTADA, CODDEBITO, NROORDEN, CODEMPRESA, CODMONEDA, COTIZACION1, COTIZACION2, " & _
-						"IMPORTE, IMPORTEPAGO) VALUES (@CODAFECTADA, " & cod_cheque & ", " & nroordenpago & ", " & CStr(codigo_empresa) & ", " & myRow("CODMONEDA") & ", " & cotizacionPago1 & ", " & cotizacionPago2 & ", " & importe & _
+						"IMPORTE, IMPORTEPAGO) VALUES (@CODAFECTADA, " & cod_cheque & ", @NROORDEN, " & CStr(codigo_empresa) & ", " & myRow("CODMONEDA") & ", " & cotizacionPago1 & ", " & cotizacionPago2 & ", " & importe & _
 						", " & importe & ")"
 				Me.cmd.CommandText = Me.sql
 				Me.cmd.ExecuteNonQuery()
@@ -392,7 +402,7 @@ Public Class Compras
 								"		AND CODPRODUCTO = @CODPRODUCTO " & _
 								"		AND CODEMPRESA = @CODEMPRESA) " & _
 								"	BEGIN " & _
-								"		UPDATE PRECIO SET PRECIOVENTA = ROUND(@PRECIOVENTA * " & cotizacion1 & " / @COTIZACION, 5) " & _
+								"		UPDATE PRECIO SET PRECIOVENTA = ROUND(@PRECIOVENTA * " & cotizacion1 & " / @COTIZACION, " & canDecimales & ") " & _
 								"		WHERE CODTIPOCLIENTE = @CODTIPOCLIENTE " & _
 								"		AND CODSUCURSAL = @CODSUCURSAL " & _
 								"		AND CODPRODUCTO = @CODPRODUCTO " & _
@@ -954,7 +964,8 @@ Public Class Compras
 		End If
 		Try
 			Me.sql = ""
-			Me.sql = "UPDATE COMPRASDETALLE SET CODTIPOGASTODET = " & CodTipoGasto & " " & vbCrLf & _
+			AsignarParametro("@CODTIPOGASTODET", CodTipoGasto)
+			Me.sql = "UPDATE COMPRASDETALLE SET CODTIPOGASTODET = NULLIF(@CODTIPOGASTODET, 'NULL') " & vbCrLf & _
 					"WHERE CODCOMPRA = " & codCompra & " AND CODPRODUCTO = " & codProducto & " "
 			Me.cmd.CommandText = Me.sql
 			Me.cmd.ExecuteNonQuery()
