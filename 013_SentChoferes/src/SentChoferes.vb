@@ -147,18 +147,20 @@ Public Class SentChoferes
         ' Declareer WMI-query
         Dim query As String = "SELECT * FROM Win32_NetworkAdapterConfiguration where IPEnabled = true"
         ' Creer WMI-Object Searcher
-        Dim searcher As New ManagementObjectSearcher(query)
-        ' Verzameler WMI-objecten in een afzonderlijke MangementObjectCollection
-        Dim adapters As ManagementObjectCollection = searcher.Get()
-        '           Loop over alle gevonden objecten
-        For Each adapter As ManagementObject In adapters
-            ' Haal eigenschap "MacAddress" uit WMI-object en cast
-            ' naar een string die gereturned wordt
-            Dim macadres As String = CStr(adapter("MacAddress"))
-            If macadres IsNot Nothing Then
-                Return macadres
-            End If
-        Next
+        Using searcher As New ManagementObjectSearcher(query)
+            ' Verzameler WMI-objecten in een afzonderlijke MangementObjectCollection
+            Using adapters As ManagementObjectCollection = searcher.Get()
+                '           Loop over alle gevonden objecten
+                For Each adapter As ManagementObject In adapters
+                    ' Haal eigenschap "MacAddress" uit WMI-object en cast
+                    ' naar een string die gereturned wordt
+                    Dim macadres As String = CStr(adapter("MacAddress"))
+                    If macadres IsNot Nothing Then
+                        Return macadres
+                    End If
+                Next
+            End Using
+        End Using
         Return ""
     End Function
 
@@ -233,6 +235,7 @@ Public Class SentChoferes
             da = New SqlDataAdapter(cmd)
             da.Fill(dtDescripcion)
         Catch ex As Exception
+            Throw
         Finally
             ser.Cerrar(sqlc)
         End Try
