@@ -357,6 +357,21 @@ Public Class MovimientosTests
         Assert.Equal(CDec(pedido), CDec(Sql("SELECT CODOTPEDIDO FROM OTDEVOLUCIONCABECERA WHERE CODOTDEVOLUCION = @C", "@C", codigo)))
         Assert.Equal(2D, CDec(Sql("SELECT CANTIDAD FROM OTDEVOLUCIONDETALLE WHERE CODOTDEVOLUCION = @C", "@C", codigo)))
         Assert.Equal(antes + 2, Stock(91))
+
+        ' Brought back (the order now dated otherwise) and saved again unchanged, the return keeps
+        ' its own date, the stock and the spare part's initial stock.
+        Sql("UPDATE OTPEDIDOCABECERA SET FECHAMOV = CAST('01/01/2020' AS DATETIME) WHERE CODOTPEDIDO = @C", "@C", pedido)
+        Dim fecha As Object = Sql("SELECT FECHAMOVIMIENTO FROM OTDEVOLUCIONCABECERA WHERE CODOTDEVOLUCION = @C", "@C", codigo)
+        Dim inicial As Object = Sql("SELECT STOCKINICIAL FROM PRODUCTOSUCURSAL WHERE CODPRODUCTO = 91 AND CODSUCURSAL = 1")
+        Using f As New DevolucionMateriales
+            f.Show()
+            f.Tag = codigo : Llamar(f, "AsignarDataBindsBuscar")
+            Contestando(DialogResult.Yes, Sub() f.cmdModificar.PerformClick())
+            Contestando(DialogResult.No, Sub() f.cmdGrabar.PerformClick())
+        End Using
+        Assert.Equal(fecha, Sql("SELECT FECHAMOVIMIENTO FROM OTDEVOLUCIONCABECERA WHERE CODOTDEVOLUCION = @C", "@C", codigo))
+        Assert.Equal(antes + 2, Stock(91))
+        Assert.Equal(inicial, Sql("SELECT STOCKINICIAL FROM PRODUCTOSUCURSAL WHERE CODPRODUCTO = 91 AND CODSUCURSAL = 1"))
     End Sub
 
     <Fact>

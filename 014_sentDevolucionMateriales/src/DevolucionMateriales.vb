@@ -46,8 +46,8 @@ Public Class DevolucionMateriales
                              ByVal codEmpresa As Long, Optional ByVal codtecnico As String = "") As Boolean
 
         ser.Abrir(sqlc)
-        ' ReadCommitted does not stop two callers from reading the same MAX and DETPC value at
-        ' once. The number-finding loop only avoids numbers already committed.
+        ' The MAX read takes update locks held until commit, so callers pass one at a time and
+        ' cannot read the same MAX and DETPC value. The number-finding loop only avoids numbers already committed.
         myTrans = sqlc.BeginTransaction(IsolationLevel.ReadCommitted, "InsertarDevolucionMateriales")
         cmd.Connection = sqlc
         cmd.Transaction = myTrans
@@ -66,7 +66,7 @@ Public Class DevolucionMateriales
                   " @NUMEROCOMPROBANTE INTEGER, " & _
                   " @NUMORDEN INTEGER, " & _
                   " @CODIGO AS NUMERIC(18) " & _
-                  " SET @CODIGO = (SELECT ISNULL(MAX(CODOTDEVOLUCION), 0) + 1 FROM OTDEVOLUCIONCABECERA) " & _
+                  " SET @CODIGO = (SELECT ISNULL(MAX(CODOTDEVOLUCION), 0) + 1 FROM OTDEVOLUCIONCABECERA WITH (UPDLOCK, HOLDLOCK)) " & _
                   " SET  @CONDICION = 10 " & _
                   " SET @NUMORDEN = (SELECT ISNULL(D.ULTIMO+1,1) AS ULTIMO FROM DETPC D " & _
                   " WHERE D.CODEMPRESA = " & codEmpresa & " " & _
@@ -281,7 +281,7 @@ Public Class DevolucionMateriales
                   " BEGIN TRAN " & _
                   " INSERT INTO PRODUCTOSUCURSAL(CODPRODUCTO, CODSUCURSAL, CANTIDAD, STOCKINICIAL, " & _
                   " ULTIMOINVENTARIO, UBICACION, FECGRA) " & _
-                  " VALUES(@CODPRODUCTO, @CODSUCURSAL, @CANTIDAD, 0, CONVERT(VARCHAR, GETDATE(), 103), " & _
+                  " VALUES(@CODPRODUCTO, @CODSUCURSAL, - @CANTIDAD, 0, CONVERT(VARCHAR, GETDATE(), 103), " & _
                   " '', GETDATE()) " & _
                   "   IF @@ERROR = 0 " & _
                   " BEGIN " & _
@@ -331,9 +331,9 @@ Public Class DevolucionMateriales
                 sql = "INSERT INTO OTDEVOLUCIONDETALLE(CODDETALLE, CODOTDEVOLUCION, CODPRODUCTO, CANTIDAD, PRECIO, COSTOULTIMO, COSTOPP, PORCENTAJEIVA, CODMONEDAPRODUCTO) VALUES(" & _
                                    (i + 1) & ", " & codigo & ", @CODPRODUCTO, @CANTIDAD, " & precio & ", @COSTOULTIMO, @COSTOPP, @PORCENTAJEIVA, @CODMONEDA)" & vbCrLf & _
                                    "IF EXISTS(SELECT CANTIDAD FROM PRODUCTOSUCURSAL WHERE CODSUCURSAL = " & codSucursal & " AND CODPRODUCTO = @CODPRODUCTO) BEGIN " & _
-                                   "UPDATE PRODUCTOSUCURSAL SET CANTIDAD = CANTIDAD + @CANTIDAD, STOCKINICIAL = 1 WHERE CODSUCURSAL = " & codSucursal & " AND CODPRODUCTO = @CODPRODUCTO END " & _
+                                   "UPDATE PRODUCTOSUCURSAL SET CANTIDAD = CANTIDAD + @CANTIDAD WHERE CODSUCURSAL = " & codSucursal & " AND CODPRODUCTO = @CODPRODUCTO END " & _
                                    "ELSE BEGIN INSERT INTO PRODUCTOSUCURSAL(CODPRODUCTO, CODSUCURSAL, CANTIDAD, STOCKINICIAL, ULTIMOINVENTARIO, UBICACION, FECGRA) " & _
-                                   "VALUES(@CODPRODUCTO, " & codSucursal & ", - @CANTIDAD, 0, CONVERT(VARCHAR, GETDATE(), 103), " & _
+                                   "VALUES(@CODPRODUCTO, " & codSucursal & ", + @CANTIDAD, 0, CONVERT(VARCHAR, GETDATE(), 103), " & _
                                    " '', GETDATE()) END " & vbCrLf
                 cmd.CommandText = sql
                 cmd.Parameters.AddWithValue("@CODPRODUCTO", detalle.Rows(i)("CODPRODUCTO"))
@@ -453,7 +453,7 @@ Public Class DevolucionMateriales
                   " BEGIN TRAN " & _
                   " INSERT INTO PRODUCTOSUCURSAL(CODPRODUCTO, CODSUCURSAL, CANTIDAD, STOCKINICIAL, " & _
                   " ULTIMOINVENTARIO, UBICACION, FECGRA) " & _
-                  " VALUES(@CODPRODUCTO, @CODSUCURSAL, @CANTIDAD, 0, CONVERT(VARCHAR, GETDATE(), 103), " & _
+                  " VALUES(@CODPRODUCTO, @CODSUCURSAL, - @CANTIDAD, 0, CONVERT(VARCHAR, GETDATE(), 103), " & _
                   " '', GETDATE()) " & _
                   "   IF @@ERROR = 0 " & _
                   " BEGIN " & _
@@ -569,13 +569,13 @@ Public Class DevolucionMateriales
               " OTPC.CODOTPEDIDO AS CODOTPEDIDO, OTPC.NUMOTPEDIDO AS NUMOTPEDIDO, " & _
               " M.CODMONEDA, RTRIM(M.NUMMONEDA) AS NUMMONEDA, RTRIM(M.DESMONEDA) AS DESMONEDA, " & _
               " OT.CODOT AS CODOT, OT.NUMOT AS NUMOT, " & _
-              " OTPC.COTIZACION1, OTPC.COTIZACION2, " & _
-              " CONVERT(VARCHAR(10), OTPC.FECHAMOV, 103) AS FECHAMOVIMIENTO " & _
+              " OTDC.COTIZACION1, OTDC.COTIZACION2, " & _
+              " CONVERT(VARCHAR(10), OTDC.FECHAMOVIMIENTO, 103) AS FECHAMOVIMIENTO " & _
               " FROM OTDEVOLUCIONCABECERA OTDC INNER JOIN SUCURSAL S ON OTDC.CODSUCURSAL = S.CODSUCURSAL " & _
               " INNER JOIN TIPOCOMPROBANTE TC ON OTDC.CODCOMPROBANTE = TC.CODCOMPROBANTE " & _
               " INNER JOIN OTPEDIDOCABECERA OTPC ON OTPC.CODOTPEDIDO = OTDC.CODOTPEDIDO " & _
               " INNER JOIN OTCABECERA OT ON OTPC.CODOT = OT.CODOT " & _
-              " INNER JOIN MONEDA M ON OTPC.CODMONEDA = M.CODMONEDA " & _
+              " INNER JOIN MONEDA M ON OTDC.CODMONEDA = M.CODMONEDA " & _
               " WHERE OTDC.CODOTDEVOLUCION = " & codigo & ""
         Try
             cmd.Connection = sqlc
