@@ -330,10 +330,18 @@ Public Class MovimientosTests
 
     <Fact>
     Public Sub PedidoDeMaterialesParaUnaOrdenGrabaYBajaElStock()
+        ' The spare part also has a price for another kind of customer, stored first.
+        Sql("IF NOT EXISTS (SELECT 1 FROM TIPOCLIENTE WHERE CODTIPOCLIENTE = 1) " & _
+            "INSERT INTO TIPOCLIENTE (CODTIPOCLIENTE, NUMTIPOCLIENTE, DESTIPOCLIENTE, CODEMPRESA) VALUES (1, '1', 'PUBLICO', 1)")
+        Sql("DELETE FROM PRECIO WHERE CODPRODUCTO = 91 " & _
+            "INSERT INTO PRECIO (CODTIPOCLIENTE, CODSUCURSAL, CODPRODUCTO, CODEMPRESA, CODMONEDA, PRECIOVENTA) VALUES (1, 1, 91, 1, 1, 99) " & _
+            "INSERT INTO PRECIO (CODTIPOCLIENTE, CODSUCURSAL, CODPRODUCTO, CODEMPRESA, CODMONEDA, PRECIOVENTA) VALUES (90, 1, 91, 1, 1, 8)")
         Dim antes As Decimal = Stock(91)
         Dim codigo As Long = Pedir("4")
         Assert.Equal(90D, CDec(Sql("SELECT CODOT FROM OTPEDIDOCABECERA WHERE CODOTPEDIDO = @C", "@C", codigo)))
         Assert.Equal(4D, CDec(Sql("SELECT CANTIDAD FROM OTPEDIDODETALLE WHERE CODOTPEDIDO = @C", "@C", codigo)))
+        ' The line is priced at the order's customer kind: 4 x 8.
+        Assert.Equal(32D, CDec(Sql("SELECT PRECIO FROM OTPEDIDODETALLE WHERE CODOTPEDIDO = @C", "@C", codigo)))
         Assert.Equal(antes - 4, Stock(91))
     End Sub
 

@@ -78,8 +78,10 @@ Public Class OrdenTrabajo
                 Me.cmd.Parameters.AddWithValue("@DESCRIPCION" & i, detalle.Rows(i).Item("DESCRIPCION") & "")
             Next
 
-            Me.cmd.CommandText = Me.sql
-            Me.cmd.ExecuteNonQuery()
+            If Me.sql <> "" Then
+                Me.cmd.CommandText = Me.sql
+                Me.cmd.ExecuteNonQuery()
+            End If
             Me.cmd.Parameters.Clear()
 
             Dim mac As String = GetMacAddress()
@@ -137,8 +139,10 @@ Public Class OrdenTrabajo
                 Me.cmd.Parameters.AddWithValue("@DESCRIPCION" & i, detalle.Rows(i).Item("DESCRIPCION") & "")
             Next
 
-            Me.cmd.CommandText = Me.sql
-            Me.cmd.ExecuteNonQuery()
+            If Me.sql <> "" Then
+                Me.cmd.CommandText = Me.sql
+                Me.cmd.ExecuteNonQuery()
+            End If
             Me.cmd.Parameters.Clear()
 
             Dim mac As String = GetMacAddress()
@@ -430,7 +434,7 @@ Public Class OrdenTrabajo
             da = New SqlClient.SqlDataAdapter(cmd)
             da.Fill(dtCodigo)
         Catch ex As Exception
-
+            MsgBox(ex.ToString)
         Finally
             ser.Cerrar(sqlc)
         End Try
@@ -710,14 +714,16 @@ Public Class OrdenTrabajo
     Private Shared Function GetMacAddress() As String
         Dim query As String = "SELECT * FROM Win32_NetworkAdapterConfiguration where IPEnabled = true"
         Dim mc As System.Management.ManagementObject
-        Dim mo As System.Management.ManagementObjectSearcher = New System.Management.ManagementObjectSearcher(query)
-        Dim moc As System.Management.ManagementObjectCollection = mo.Get
-        Dim mac As String
+        Using mo As System.Management.ManagementObjectSearcher = New System.Management.ManagementObjectSearcher(query)
+            Using moc As System.Management.ManagementObjectCollection = mo.Get
+                Dim mac As String
 
-        For Each mc In moc
-            mac = mc("MacAddress")
-            If mac IsNot Nothing Then Return mac
-        Next
+                For Each mc In moc
+                    mac = mc("MacAddress")
+                    If mac IsNot Nothing Then Return mac
+                Next
+            End Using
+        End Using
         Return ""
     End Function
 
@@ -768,13 +774,14 @@ Public Class OrdenTrabajo
         ser.Abrir(sqlc)
         sql = ""
         sql = "SELECT ISNULL(PRE.PRECIOVENTA,0) AS PRECIO FROM PRECIO PRE INNER JOIN TIPOCLIENTE TCLI ON PRE.CODTIPOCLIENTE = TCLI.CODTIPOCLIENTE " & _
-              " WHERE PRE.CODPRODUCTO = " & codproducto & " "
+              " WHERE PRE.CODPRODUCTO = " & codproducto & " AND PRE.CODTIPOCLIENTE = " & tipocliente & " "
         Try
             cmd.Connection = sqlc
             cmd.CommandText = sql
-            dr = cmd.ExecuteReader
+            dr = cmd.ExecuteReader(CommandBehavior.CloseConnection)
 
         Catch ex As Exception
+            ser.Cerrar(sqlc)
             MsgBox(ex.ToString)
         Finally
         End Try
