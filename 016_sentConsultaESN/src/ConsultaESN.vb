@@ -1,3 +1,4 @@
+Imports System.Data
 Imports System.Data.Sql
 Imports System.Data.SqlClient
 
@@ -11,6 +12,7 @@ Public Class ConsultaESN
     Private da As SqlDataAdapter
 
     Public Function drconsulta(ByVal codigo As Long, ByVal empcodigo As Long) As SqlDataReader
+        If dr IsNot Nothing AndAlso Not dr.IsClosed Then dr.Close()
         ser.Abrir(sqlc)
         sql = ""
         sql = " SELECT RTRIM(C.NUMCLIENTE) AS NUMCLIENTE, "
@@ -34,13 +36,15 @@ Public Class ConsultaESN
         Try
             cmd.Connection = sqlc
             cmd.CommandText = sql
-            dr = cmd.ExecuteReader
+            dr = cmd.ExecuteReader(CommandBehavior.CloseConnection)
 
         Catch ex As Exception
+            dr = Nothing
+            sqlc.Close()
             MsgBox(ex.ToString)
         Finally
         End Try
-        ' If the query throws, dr keeps its previous value, which is Nothing on the first call.
+        ' If the query throws, dr is Nothing.
         Return dr
     End Function
 
