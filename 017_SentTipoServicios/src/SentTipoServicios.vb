@@ -37,7 +37,7 @@ Public Class SentTipoServicios
             sql = ""
             ' The new key is worked out in the same statement as the insert, as the highest
             ' existing key plus one. An empty table gives 1, and a highest key of 41 gives 42.
-            sql = "DECLARE @CODIGO AS NUMERIC(18) SET @CODIGO = (SELECT ISNULL(MAX(CODSERVICIO), 0) + 1 FROM TIPOSERVICIOS)" & _
+            sql = "DECLARE @CODIGO AS NUMERIC(18) SET @CODIGO = (SELECT ISNULL(MAX(CODSERVICIO), 0) + 1 FROM TIPOSERVICIOS WITH (UPDLOCK, HOLDLOCK))" & _
             " INSERT INTO TIPOSERVICIOS(CODSERVICIO, NUMSERVICIO, DESSERVICIO,COSTOUNITARIO , CODUSUARIO, CODEMPRESA, FECGRA)" & _
             " VALUES(@CODIGO, @NUMSERVICIO, @DESSERVICIO, @COSTOUNITARIO, " & codUsuario & ", " & codEmpresa & ", GETDATE())"
 
@@ -233,6 +233,7 @@ Public Class SentTipoServicios
             da = New SqlDataAdapter(cmd)
             da.Fill(dtDescripcion)
         Catch ex As Exception
+            MsgBox(ex.ToString)
         Finally
             ser.Cerrar(sqlc)
         End Try
