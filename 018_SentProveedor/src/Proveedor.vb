@@ -26,6 +26,11 @@ Public Class Proveedor
                                         ByVal Direccion As String, ByVal Telefono As String, ByVal Celular As String, ByVal Fax As String, ByVal Email As String, ByVal Web As String, ByVal observacion As String, _
                                         ByVal codZona As String, ByVal codCuenta As String) As Integer
 
+        ' An account of 0 becomes the "NULL" marker, which is sent as DBNull for CODPLANCUENTA.
+        ' CDbl runs outside the Try, so a null or non-numeric codCuenta throws to the caller
+        ' instead of returning 0.
+        If CDbl(codCuenta) = 0 Then codCuenta = "NULL"
+
         cnn = New SqlClient.SqlConnection
         cnn = ser.Abrir
         ' Whatever codProveedor the caller passes is replaced here. A result of 0 becomes 1, so a
@@ -35,11 +40,6 @@ Public Class Proveedor
         'llenando la fecha con el formato
         b = Date.Parse(CStr(Now), formato)
         strFecha = CType(b, String)
-
-        ' An account of 0 becomes the "NULL" marker, which is sent as DBNull for CODPLANCUENTA.
-        ' CDbl runs outside the Try, so a null or non-numeric codCuenta throws to the caller
-        ' instead of returning 0.
-        If CDbl(codCuenta) = 0 Then codCuenta = "NULL"
 
         Try
             sql = ""
@@ -214,14 +214,14 @@ Public Class Proveedor
     Public Function Modificar(ByVal codProveedor As Integer, ByVal codUsuario As Integer, ByVal codEmpresa As String, ByVal numProveedor As String, ByVal Apellido As String, ByVal Nombre As String, ByVal NumCedula As String, ByVal Ruc As String, _
                                         ByVal Direccion As String, ByVal Telefono As String, ByVal Celular As String, ByVal Fax As String, ByVal Email As String, ByVal Web As String, ByVal observacion As String, _
                                         ByVal codZona As String, ByVal codCuenta As String) As Boolean
+        If CDbl(codCuenta) = 0 Then codCuenta = "NULL"
+
         cnn = New SqlClient.SqlConnection
         cnn = ser.Abrir
 
         'llenando la fecha con el formato
         b = Date.Parse(CStr(Now), formato)
         strFecha = CType(b, String)
-
-        If CDbl(codCuenta) = 0 Then codCuenta = "NULL"
 
         Try
 
@@ -376,7 +376,7 @@ Public Class Proveedor
         Catch ex As Exception
             MsgBox(ex.ToString)
         Finally
-            dr.Close()
+            If dr IsNot Nothing Then dr.Close()
             ser.Cerrar(cnn)
         End Try
 
