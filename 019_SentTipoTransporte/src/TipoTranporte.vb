@@ -37,7 +37,7 @@ Public Class TipoTranporte
             ' The new key is MAX(CODTRANSPORTE)+1 over the whole table, not per company, computed
             ' in the same batch and transaction as the insert. For example, if the highest code is
             ' 41, the row gets 42; an empty table gives 1.
-            sql = "DECLARE @CODIGO AS NUMERIC(18) SET @CODIGO = (SELECT ISNULL(MAX(CODTRANSPORTE), 0) + 1 FROM TIPOTRANSPORTE) INSERT INTO TIPOTRANSPORTE(CODTRANSPORTE, NUMTRANSPORTE, DESTRANSPORTE, CODUSUARIO, CODEMPRESA, FECGRA) VALUES(@CODIGO, @NUMTRANSPORTE, @DESTRANSPORTE, " & codUsuario & ", " & codEmpresa & ", GETDATE())"
+            sql = "DECLARE @CODIGO AS NUMERIC(18) SET @CODIGO = (SELECT ISNULL(MAX(CODTRANSPORTE), 0) + 1 FROM TIPOTRANSPORTE WITH (UPDLOCK, HOLDLOCK)) INSERT INTO TIPOTRANSPORTE(CODTRANSPORTE, NUMTRANSPORTE, DESTRANSPORTE, CODUSUARIO, CODEMPRESA, FECGRA) VALUES(@CODIGO, @NUMTRANSPORTE, @DESTRANSPORTE, " & codUsuario & ", " & codEmpresa & ", GETDATE())"
             cmd.CommandText = sql
             cmd.Parameters.Clear()
             cmd.Parameters.AddWithValue("@NUMTRANSPORTE", If(codigo, ""))
@@ -215,6 +215,7 @@ Public Class TipoTranporte
             da = New SqlClient.SqlDataAdapter(cmd)
             da.Fill(dtDescripcion)
         Catch ex As Exception
+            Throw
         Finally
             ser.Cerrar(sqlc)
         End Try
