@@ -35,7 +35,7 @@ Public Class Cargo
             ' The new key is computed in the same statement as the insert: the highest CODCARGO in
             ' the whole table plus one, or 1 when the table is empty. For example, a highest key
             ' of 41 gives 42.
-            sql = "DECLARE @CODIGO AS NUMERIC(18) SET @CODIGO = (SELECT ISNULL(MAX(CODCARGO), 0) + 1 FROM CARGO) " & _
+            sql = "DECLARE @CODIGO AS NUMERIC(18) SET @CODIGO = (SELECT ISNULL(MAX(CODCARGO), 0) + 1 FROM CARGO WITH (UPDLOCK, HOLDLOCK)) " & _
                   "INSERT INTO CARGO(CODCARGO, NUMCARGO, DESCARGO, CODUSUARIO, CODEMPRESA, FECGRA) " & _
                   "VALUES(@CODIGO, @NUMCARGO, @DESCARGO, " & codUsuario & ", " & codEmpresa & ", GETDATE())"
             cmd.CommandText = sql
@@ -198,7 +198,7 @@ Public Class Cargo
             da = New SqlDataAdapter(cmd)
             da.Fill(dtDescripcion)
         Catch ex As Exception
-
+            Throw
         Finally
             ser.Cerrar(sqlc)
         End Try
