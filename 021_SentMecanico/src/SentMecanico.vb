@@ -41,7 +41,7 @@ Public Class SentMecanico
             ' company, and it is 1 when the table is empty. For example, a highest key of 41
             ' gives 42. It is computed in the same batch as the INSERT.
             sql = "DECLARE @CODIGO AS NUMERIC(18) " & _
-            "SET @CODIGO = (SELECT ISNULL(MAX(CODMECANICO), 0) + 1 FROM MECANICO) " & _
+            "SET @CODIGO = (SELECT ISNULL(MAX(CODMECANICO), 0) + 1 FROM MECANICO WITH (UPDLOCK, HOLDLOCK)) " & _
             "INSERT INTO MECANICO(CODMECANICO,NUMMECANICO,CODCARGO,NOMBRE,TELEFONOS, CODUSUARIO, CODEMPRESA, FECGRA) " & _
             "VALUES(@CODIGO, @NUMMECANICO," & codcargo & ",@NOMBRE, @TELEFONOS," & codUsuario & ", " & codEmpresa & ", GETDATE())"
 
@@ -149,15 +149,17 @@ Public Class SentMecanico
     ''' </summary>
     Private Shared Function GetMacAddress() As String
         Dim q As String = "SELECT * FROM Win32_NetworkAdapterConfiguration where IPEnabled = true"
-        Dim searcher As New System.Management.ManagementObjectSearcher(q)
-        Dim moc As System.Management.ManagementObjectCollection = searcher.Get()
-        Dim mo As System.Management.ManagementObject
-        For Each mo In moc
-            Dim macAddress As String = CType(mo("MacAddress"), String)
-            If macAddress IsNot Nothing Then
-                Return macAddress
-            End If
-        Next mo
+        Using searcher As New System.Management.ManagementObjectSearcher(q)
+            Using moc As System.Management.ManagementObjectCollection = searcher.Get()
+                Dim mo As System.Management.ManagementObject
+                For Each mo In moc
+                    Dim macAddress As String = CType(mo("MacAddress"), String)
+                    If macAddress IsNot Nothing Then
+                        Return macAddress
+                    End If
+                Next mo
+            End Using
+        End Using
         Return ""
     End Function
 
@@ -248,6 +250,7 @@ Public Class SentMecanico
             da.Fill(dtDescripcion)
 
         Catch ex As Exception
+            Throw
 
         Finally
             ser.Cerrar(sqlc)
