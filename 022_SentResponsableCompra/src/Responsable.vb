@@ -198,8 +198,8 @@ Public Class Responsable
         ser.Abrir(sqlc)
         sql = ""
         sql = "SELECT RTRIM(NUMRESPONSABLE) AS NUMRESPONSABLE FROM RESPONSABLE WHERE CODEMPRESA = " & codigo_empresa & ""
-        ' Errors are ignored, and the table comes back with whatever rows were read, possibly
-        ' none.
+        ' Errors reach the caller, and the table comes back only when the read succeeds,
+        ' possibly with no rows.
         Try
             cmd.Connection = sqlc
             cmd.CommandText = sql
@@ -207,6 +207,7 @@ Public Class Responsable
             da = New SqlClient.SqlDataAdapter(cmd)
             da.Fill(dtCodigo)
         Catch ex As Exception
+            Throw
         Finally
             ser.Cerrar(sqlc)
         End Try
@@ -231,6 +232,7 @@ Public Class Responsable
             da = New SqlClient.SqlDataAdapter(cmd)
             da.Fill(dtDescripcion)
         Catch ex As Exception
+            Throw
         Finally
             ser.Cerrar(sqlc)
         End Try
