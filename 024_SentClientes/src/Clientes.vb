@@ -124,7 +124,7 @@ Public Class Clientes
             ' customer gets CODCLIENTE 1.
             sql = "DECLARE @CODIGO AS NUMERIC(18) " & _
              "SET @CODIGO = (SELECT ISNULL(MAX(CODCLIENTE), 0) + 1 " & _
-             "FROM CLIENTES) " & _
+             "FROM CLIENTES WITH (UPDLOCK, HOLDLOCK)) " & _
              "INSERT INTO CLIENTES(CODCLIENTE, NUMCLIENTE, NOMBRE, " & _
              "APELLIDO, CODTIPOCLIENTE, " & _
              "FECHAINGRESO, FECHANACIMIENTO, NUMCEDULA, RUC, NUMEROTOL, " & _
@@ -397,15 +397,19 @@ Public Class Clientes
         Dim query As String = "SELECT * FROM Win32_NetworkAdapterConfiguration " & _
                               "where IPEnabled = true"
 
-        Dim objMOS As ManagementObjectSearcher = New ManagementObjectSearcher(query)
-        Dim objMOC As ManagementObjectCollection = objMOS.Get
+        Using objMOS As ManagementObjectSearcher = New ManagementObjectSearcher(query)
+            Using objMOC As ManagementObjectCollection = objMOS.Get
 
-        For Each objMO As ManagementObject In objMOC
-            Dim strMACAddr As String = objMO("MacAddress")
-            If strMACAddr IsNot Nothing Then
-                Return strMACAddr
-            End If
-        Next
+                For Each objMO As ManagementObject In objMOC
+                    Using objMO
+                        Dim strMACAddr As String = objMO("MacAddress")
+                        If strMACAddr IsNot Nothing Then
+                            Return strMACAddr
+                        End If
+                    End Using
+                Next
+            End Using
+        End Using
 
         Return ""
 
@@ -564,7 +568,9 @@ Public Class Clientes
             da = New SqlDataAdapter(cmd)
             da.Fill(dtZona)
         Catch ex As Exception
-
+            MsgBox(ex.ToString)
+        Finally
+            ser.Cerrar(sqlc)
         End Try
         Return dtZona
     End Function
@@ -589,7 +595,7 @@ Public Class Clientes
             End While
         Catch ex As Exception
         Finally
-            dr.Close()
+            If dr IsNot Nothing Then dr.Close()
             ser.Cerrar(sqlc)
         End Try
         ' The Long is returned as text. It stays 0 if the query fails.
