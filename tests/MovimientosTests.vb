@@ -185,6 +185,14 @@ Public Class MovimientosTests
             Assert.Equal(ultimo + 1, CDec(Sql("SELECT NUMAJUSTE FROM AJUSTE WHERE CODAJUSTE = @C", "@C", codigo)))
             Assert.Equal(ultimo + 1, CDec(Sql("SELECT ULTIMO FROM DETPC WHERE CODCOMPROBANTE = 90")))
             Assert.Equal(antes + 3, Stock(90))
+
+            ' Moved to branch 90, the adjustment gives its units back to the branch it left.
+            Dim en90 As Decimal = CDec(Sql("SELECT ISNULL(SUM(CANTIDAD), 0) FROM PRODUCTOSUCURSAL WHERE CODPRODUCTO = 90 AND CODSUCURSAL = 90"))
+            Dim datos As Object = Campo(f, "sentAjustes")
+            Assert.True(datos.Modificar(codigo, f.TextBox6.Tag, Principal.UsuCodigo, Principal.EmpCodigo, 90, f.TextBox3.Tag, f.Textbox4.Text, f.Fecha1.FechaCadena,
+                                        f.TxtMoneda1.TxtMonedaBase, f.TxtMoneda2.TxtMonedaBase, f.TextBox7.Tag, 1, f.TxtMoneda12.TxtMonedaBase, Campo(f, "detAjustes")))
+            Assert.Equal(antes, Stock(90))
+            Assert.Equal(en90 + 3, StockEn90(90))
         End Using
     End Sub
 

@@ -54,7 +54,7 @@ Public Class Ajustes
             ' numbers 42 and 43 taken, the number is 44. ULTIMO is then set to 44, so the next
             ' call starts after it.
             sql = "DECLARE @EXISTE INTEGER, @CONDICION INTEGER, @NUMEROCOMPROBANTE INTEGER, @NUMORDEN INTEGER, " & _
-            "@CODIGO AS NUMERIC(18) SET @CODIGO = (SELECT ISNULL(MAX(CODAJUSTE), 0) + 1 FROM AJUSTE)" & _
+            "@CODIGO AS NUMERIC(18) SET @CODIGO = (SELECT ISNULL(MAX(CODAJUSTE), 0) + 1 FROM AJUSTE WITH (UPDLOCK, HOLDLOCK))" & _
             " SET  @CONDICION = 10 SET @NUMORDEN = (SELECT ISNULL(D.ULTIMO+1,1) AS ULTIMO FROM DETPC D" & _
             " WHERE D.CODEMPRESA = " & codigoEmpresa & " AND D.CODSUCURSAL = " & codigoSucursal & " AND D.IP = @IP AND D.CODCOMPROBANTE = " & codigoComprobante & _
             ") WHILE @CONDICION = 10 " & _
@@ -387,7 +387,7 @@ Public Class Ajustes
                 ' correctly. Old type 1 with 5 units and new type 2 with 3 units gives stock -5
                 ' then -3.
                 sql = "DECLARE @CODAJUSTE NUMERIC(18) DECLARE @CODPRODUCTO NUMERIC(18) DECLARE @CODSUCURSAL NUMERIC(18) DECLARE @CANTIDAD NUMERIC(18,5) DECLARE @TIPOAJUSTE INTEGER SET @CODSUCURSAL = " & codigo_sucursal & " SET @CODAJUSTE = " & cod_Ajuste & " " & _
-                "DECLARE CURSOR_DETALLE CURSOR FOR SELECT AD.CODPRODUCTO,AD.CANTIDADAJUSTE,A.TIPOAJUSTE FROM AJUSTEDETALLE AD, AJUSTE A WHERE AD.CODAJUSTE = @CODAJUSTE AND AD.CODAJUSTE = A.CODAJUSTE OPEN CURSOR_DETALLE FETCH NEXT FROM CURSOR_DETALLE INTO @CODPRODUCTO,@CANTIDAD,@TIPOAJUSTE WHILE @@FETCH_STATUS = 0 BEGIN " & _
+                "DECLARE CURSOR_DETALLE CURSOR FOR SELECT AD.CODPRODUCTO,AD.CANTIDADAJUSTE,A.TIPOAJUSTE,A.CODSUCURSAL FROM AJUSTEDETALLE AD, AJUSTE A WHERE AD.CODAJUSTE = @CODAJUSTE AND AD.CODAJUSTE = A.CODAJUSTE OPEN CURSOR_DETALLE FETCH NEXT FROM CURSOR_DETALLE INTO @CODPRODUCTO,@CANTIDAD,@TIPOAJUSTE,@CODSUCURSAL WHILE @@FETCH_STATUS = 0 BEGIN " & _
                 "        IF @TIPOAJUSTE = 1 " & _
                 "		BEGIN " & _
                 "			UPDATE PRODUCTOSUCURSAL SET CANTIDAD = CANTIDAD - @CANTIDAD " & _
@@ -398,7 +398,7 @@ Public Class Ajustes
                 "			UPDATE PRODUCTOSUCURSAL SET CANTIDAD = CANTIDAD + @CANTIDAD " & _
                 "			WHERE CODPRODUCTO = @CODPRODUCTO AND CODSUCURSAL = @CODSUCURSAL" & _
                 "		        END " & _
-                "	FETCH NEXT FROM CURSOR_DETALLE INTO @CODPRODUCTO,@CANTIDAD,@TIPOAJUSTE " & _
+                "	FETCH NEXT FROM CURSOR_DETALLE INTO @CODPRODUCTO,@CANTIDAD,@TIPOAJUSTE,@CODSUCURSAL " & _
                 "END " & _
                 "DEALLOCATE CURSOR_DETALLE "
 
@@ -635,7 +635,7 @@ Public Class Ajustes
         Catch ex As Exception
             Return 0
         Finally
-            dr.Close()
+            If dr IsNot Nothing Then dr.Close()
             ser.Cerrar(sqlc)
         End Try
     End Function
