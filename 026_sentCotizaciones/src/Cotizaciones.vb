@@ -136,14 +136,13 @@ Public Class Cotizaciones
 
             MsgBox(ex.ToString)
             Try
-                myTrans.Rollback("ModificarMoneda")
+                myTrans.Rollback("ModificarCotizacion")
             Catch
                 If Not myTrans.Connection Is Nothing Then
                     Return False
                 End If
             End Try
 
-            MsgBox(ex.ToString)
             Return False
         Finally
 
@@ -224,14 +223,19 @@ Public Class Cotizaciones
         Dim mc As ManagementObject
         Dim strMacAddress As String
         Dim strQuery As String = "SELECT * FROM Win32_NetworkAdapterConfiguration where IPEnabled = true"
-        moc = New ManagementObjectSearcher(strQuery).Get
-
-        For Each mc In moc
-            strMacAddress = CStr(mc.Item("MacAddress"))
-            If (Not strMacAddress Is Nothing) Then
-                Return strMacAddress
-            End If
-        Next
+        Using searcher As New ManagementObjectSearcher(strQuery)
+            moc = searcher.Get
+            Using moc
+                For Each mc In moc
+                    Using mc
+                        strMacAddress = CStr(mc.Item("MacAddress"))
+                        If (Not strMacAddress Is Nothing) Then
+                            Return strMacAddress
+                        End If
+                    End Using
+                Next
+            End Using
+        End Using
 
         Return ""
     End Function
@@ -255,6 +259,7 @@ Public Class Cotizaciones
             da = New SqlDataAdapter(cmd)
             da.Fill(dtCodigo)
         Catch ex As Exception
+            Throw
         Finally
 
             ser.Cerrar(sqlc)
@@ -288,6 +293,7 @@ Public Class Cotizaciones
             da = New SqlDataAdapter(cmd)
             da.Fill(dtDescripcion)
         Catch ex As Exception
+            Throw
         Finally
 
             ser.Cerrar(sqlc)
