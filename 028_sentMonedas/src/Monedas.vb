@@ -45,7 +45,7 @@ Public Class Monedas
             ' inside the same statement as the insert; an empty table gives 1, and a highest code
             ' of 7 gives 8.
             sql = "DECLARE @CODIGO AS NUMERIC(18) " & _
-                   "SET @CODIGO = (SELECT ISNULL(MAX(CODMONEDA), 0) + 1 FROM MONEDA) " & _
+                   "SET @CODIGO = (SELECT ISNULL(MAX(CODMONEDA), 0) + 1 FROM MONEDA WITH (UPDLOCK, HOLDLOCK)) " & _
                    "INSERT INTO MONEDA(CODMONEDA, NUMMONEDA, DESMONEDA, SIMBOLO, PRIORIDAD, DECIMALES, CODUSUARIO, CODEMPRESA, FECGRA) " & _
                    "VALUES(@CODIGO, @NUMMONEDA, @DESMONEDA, @SIMBOLO, " & prioridad & ", " & auxdecimal & ", " & codUsuario & ", " & codEmpresa & ", GETDATE())"
 
@@ -150,20 +150,26 @@ Public Class Monedas
 
     Private Shared Function GetMacAddress() As String
         Dim strQuery As String = "SELECT * FROM Win32_NetworkAdapterConfiguration where IPEnabled = true"
-        Dim mc As New ManagementObjectSearcher(strQuery)
-        Dim moc As ManagementObjectCollection = mc.Get()
-        Dim mo As ManagementObject
+        Using mc As New ManagementObjectSearcher(strQuery)
+            Using moc As ManagementObjectCollection = mc.Get()
+                Dim mo As ManagementObject
 
-        Dim MACAddress As String = ""
+                Dim MACAddress As String = ""
 
-        ' The first IP-enabled adapter with a MAC address, in WMI enumeration order, wins; an
-        ' empty string means none was found.
-        For Each mo In moc
-            MACAddress = CType(mo("MacAddress"), String)
-            If Not MACAddress Is Nothing Then
-                Return MACAddress
-            End If
-        Next
+                ' The first IP-enabled adapter with a MAC address, in WMI enumeration order, wins; an
+                ' empty string means none was found.
+                For Each mo In moc
+                    Try
+                        MACAddress = CType(mo("MacAddress"), String)
+                        If Not MACAddress Is Nothing Then
+                            Return MACAddress
+                        End If
+                    Finally
+                        mo.Dispose()
+                    End Try
+                Next
+            End Using
+        End Using
 
         Return ""
 
@@ -209,7 +215,7 @@ Public Class Monedas
     Public Function DsRecorrerCodigo(ByVal codigo As Long) As DataTable
 
         ' dtCodigo is a field, so every call returns the same DataTable; clearing it first stops
-        ' rows from earlier calls piling up, and on a failed query it comes back empty.
+        ' rows from earlier calls piling up, and a failed query passes its error to the caller.
         dtCodigo.Rows.Clear()
         ser.Abrir(sqlc)
         sql = ""
@@ -221,6 +227,7 @@ Public Class Monedas
             da = New SqlClient.SqlDataAdapter(cmd)
             da.Fill(dtCodigo)
         Catch ex As Exception
+            Throw
         Finally
             ser.Cerrar(sqlc)
         End Try
@@ -243,6 +250,7 @@ Public Class Monedas
             da = New SqlClient.SqlDataAdapter(cmd)
             da.Fill(dtDescripcion)
         Catch ex As Exception
+            Throw
         Finally
             ser.Cerrar(sqlc)
         End Try
@@ -261,6 +269,7 @@ Public Class Monedas
             da = New SqlClient.SqlDataAdapter(cmd)
             da.Fill(Ds)
         Catch ex As Exception
+            Throw
 
         Finally
         ser.Cerrar(sqlc)
