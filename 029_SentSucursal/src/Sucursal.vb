@@ -35,7 +35,7 @@ Public Class Sucursal
             ' The new key is computed in the same batch as the highest CODSUCURSAL plus one, or 1
             ' on an empty table; for example, a highest key of 7 gives 8.
             sql = "DECLARE @CODIGO AS NUMERIC(18) " _
-                & "SET @CODIGO = (SELECT ISNULL(MAX(CODSUCURSAL), 0) + 1 FROM SUCURSAL) " _
+                & "SET @CODIGO = (SELECT ISNULL(MAX(CODSUCURSAL), 0) + 1 FROM SUCURSAL WITH (UPDLOCK, HOLDLOCK)) " _
                 & "INSERT INTO SUCURSAL(CODSUCURSAL, NUMSUCURSAL, DESSUCURSAL, CODZONA, " _
                 & "DIRECCION, TELEFONO, CODUSUARIO, CODEMPRESA, FECGRA) " _
                 & "VALUES(@CODIGO, @NUMSUCURSAL, @DESSUCURSAL, " & codzona & ", " _
@@ -154,16 +154,22 @@ Public Class Sucursal
         Dim query As String = "SELECT * FROM Win32_NetworkAdapterConfiguration " _
             & "where IPEnabled = true"
 
-        Dim objMCWithQuery As New ManagementObjectSearcher(query)
-        moc = objMCWithQuery.Get
+        Using objMCWithQuery As New ManagementObjectSearcher(query)
+            moc = objMCWithQuery.Get
+            Using moc
+                For Each mo In moc
+                    Try
+                        strMacAddress = mo("MacAddress")
 
-        For Each mo In moc
-            strMacAddress = mo("MacAddress")
-
-            If Not strMacAddress Is Nothing Then
-                Return strMacAddress
-            End If
-        Next
+                        If Not strMacAddress Is Nothing Then
+                            Return strMacAddress
+                        End If
+                    Finally
+                        mo.Dispose()
+                    End Try
+                Next
+            End Using
+        End Using
 
         Return ""
     End Function
@@ -276,7 +282,7 @@ Public Class Sucursal
             da = New SqlDataAdapter(cmd)
             da.Fill(dtZona)
         Catch ex As Exception
-
+            MsgBox(ex.ToString)
         Finally
             ser.Cerrar(sqlc)
         End Try
