@@ -223,6 +223,10 @@ Partial Public Class Ajustes
             TxtMoneda2.TextoSQL(CType(TxtMoneda2, TextBox).Text)
 
         Catch
+            CType(TxtMoneda1, TextBox).DataBindings.Clear()
+            CType(TxtMoneda2, TextBox).DataBindings.Clear()
+            CType(TxtMoneda1, TextBox).Text = "0"
+            CType(TxtMoneda2, TextBox).Text = "0"
         Finally
             ' Runs even when the lookup failed and the Catch swallowed the error, so a missing
             ' rate reaches the user as this message rather than an exception. The test is on the
