@@ -431,7 +431,7 @@ Partial Public Class BuscarCuenta
         End If
         If e.KeyCode = Keys.Enter Then
             If encontrado = True Then
-                txtResultado.Text = lstDetalle2.SelectedItem
+                txtResultado.Text = lstDetalle4.SelectedItem
                 System.Windows.Forms.Form.ActiveForm.Close()
             Else
                 System.Windows.Forms.Form.ActiveForm.Close()
@@ -473,15 +473,24 @@ Partial Public Class BuscarCuenta
                 If node.Attributes.GetNamedItem("key").Value = "BuscarCuentaColor1" Then
                     ' Color.FromName does not fail on an unknown name; it yields a colour whose
                     ' ARGB is all zero.
-                    TopLeftColor.Color = Color.FromName(node.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = LeerColor(node.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If node.Attributes.GetNamedItem("key").Value = "BuscarCuentaColor2" Then
-                    BottomRightColor.Color = Color.FromName(node.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = LeerColor(node.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
             End If
         Next
     End Sub
+
+    Private Function LeerColor(ByVal valor As String) As Color
+        Dim c As Color = Color.FromName(valor)
+        Dim argb As Integer
+        If Not c.IsKnownColor AndAlso Integer.TryParse(valor, Globalization.NumberStyles.HexNumber, Globalization.CultureInfo.InvariantCulture, argb) Then
+            c = Color.FromArgb(argb)
+        End If
+        Return c
+    End Function
 
     ''' <summary>
     ''' Sets the dialog result from the last search, then writes the current order and colours back
