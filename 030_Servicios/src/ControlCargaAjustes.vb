@@ -814,8 +814,9 @@ Partial Public Class ControlCargaAjustes
             dt = funcion.Moneda_Cotizacion(EmpCodigo, TextBox19.Tag, Fecha2.FechaCadena).Tables("Table")
             TxtMoneda1.TextoSQL(dt.Rows.Item(0)("COTIZACION1VENTA"))
         Catch ex As Exception
+            TxtMoneda1.TxtMonedaBase = "0"
         Finally
-            If CDbl(TxtMoneda1.Text) = 0 Or TxtMoneda1.Text = "" Then
+            If TxtMoneda1.Text = "" OrElse CDbl(TxtMoneda1.Text) = 0 Then
                 Call Mensaje("No existe una cotización cargada para la fecha " & Fecha2.FechaCadena & " , por favor ingrese una")
             End If
         End Try
