@@ -751,7 +751,7 @@ Public Class ControlCargaDevolucionMateriales
             TxtMoneda1.TextoSQL(monedaco.Rows(0)("COTIZACION1VENTA"))
         Catch ex As Exception
         Finally
-            If CDbl(TxtMoneda1.Text) = 0 Or TxtMoneda1.Text = "" Then
+            If TxtMoneda1.Text = "" OrElse CDbl(TxtMoneda1.Text) = 0 Then
                 Principal.Mensaje("No existe una cotización cargada para la fecha " & Fecha2.FechaCadena & " , por favor ingrese una")
             End If
         End Try
