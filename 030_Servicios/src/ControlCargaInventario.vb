@@ -625,11 +625,11 @@ Partial Public Class ControlCargaInventario
     End Sub
 
     Private Sub TextBox7_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox7.Validated
-        Mensaje(funcion.descripcion_rango(TextBox7, Me.Label16, "NUMAJUSTE", "AJUSTE", "CONVERT(VARCHAR(10),FECHAAJUSTE,103)", EmpCodigo))
+        Mensaje(funcion.descripcion_rango(TextBox7, Me.Label16, "NUMINVENTARIO", "INVENTARIO", "CONVERT(VARCHAR(10),FECHAINVENTARIO,103)", EmpCodigo))
     End Sub
 
     Private Sub TextBox8_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox8.Validated
-        Mensaje(funcion.descripcion_rango(TextBox8, Me.Label15, "NUMAJUSTE", "AJUSTE", "CONVERT(VARCHAR(10),FECHAAJUSTE,103)", EmpCodigo))
+        Mensaje(funcion.descripcion_rango(TextBox8, Me.Label15, "NUMINVENTARIO", "INVENTARIO", "CONVERT(VARCHAR(10),FECHAINVENTARIO,103)", EmpCodigo))
     End Sub
 
     Private Sub TextBox9_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox9.Validated
@@ -849,6 +849,7 @@ Partial Public Class ControlCargaInventario
 
     Private Sub MonedaCotizacion()
         Try
+            Me.TxtMoneda1.TxtMonedaBase = "0"
             Dim dt As New DataTable
             ' The rate is fetched for the date in Fecha2 at this moment. Changing Fecha2
             ' afterwards does not reload it.
