@@ -411,6 +411,7 @@ Public Class ControlCargaPedidoMateriales
         If KeyAscii = 42 Then
             Mensaje(Fecha1.Mensaje, Nothing)
             KeyAscii = 0
+            e.Handled = True
         End If
     End Sub
 
@@ -422,6 +423,7 @@ Public Class ControlCargaPedidoMateriales
         If KeyAscii = 42 Then
             Mensaje(Fecha2.Mensaje, Nothing)
             KeyAscii = 0
+            e.Handled = True
         End If
     End Sub
 
@@ -819,11 +821,12 @@ Public Class ControlCargaPedidoMateriales
     Private Sub MonedaCotizacion()
         Try
             Dim Cotizacion As New DataTable
+            TxtMoneda1.TxtMonedaBase = "0"
             Cotizacion = funcion.Moneda_Cotizacion(EmpCodigo, TextBox19.Tag, Fecha2.FechaCadena).Tables("Table")
             TxtMoneda1.TextoSQL(Cotizacion.Rows(0)("COTIZACION1VENTA"))
         Catch ex As Exception
         Finally
-            If TxtMoneda1.Text = 0 Or TxtMoneda1.Text = "" Then
+            If TxtMoneda1.Text = "" OrElse TxtMoneda1.Text = 0 Then
                 ' Names Fecha2's date because that is the date the missing rate was requested for.
                 Mensaje("No existe una cotización cargada para la fecha " & Fecha2.FechaCadena & " , por favor ingrese una", Nothing)
             End If
