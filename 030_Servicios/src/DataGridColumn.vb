@@ -30,6 +30,8 @@ Public Class DataGridImagenColumn
     Protected Overrides Function Commit(ByVal dataSource As CurrencyManager, ByVal rowNum As Integer) As Boolean
         picture.Bounds = Rectangle.Empty
         ' Change tracking starts only after the first Commit; Abort detaches the handler again.
+        RemoveHandler picture.BackgroundImageChanged, _
+                       New EventHandler(AddressOf PictureBackgroundImageChanged)
         AddHandler picture.BackgroundImageChanged, _
                        New EventHandler(AddressOf PictureBackgroundImageChanged)
         ' When nothing changed, the bound value is left as it is and Commit still reports success.
@@ -85,10 +87,6 @@ Public Class DataGridImagenColumn
       ByVal rowNum As Integer, ByVal backBrush As Brush, ByVal foreBrush As Brush, _
       ByVal alignToRight As Boolean)
 
-        ' The bound value is used directly as the byte array for the stream.
-        datos = GetColumnValueAtRow(source, rowNum)
-        MemoryFile = New MemoryStream(datos)
-
         Dim pointF As Rectangle = bounds
         g.FillRectangle(backBrush, pointF)
         ' The top 2 pixels are left as a gap while the bottom edge stays put: bounds Y=10,
@@ -96,10 +94,17 @@ Public Class DataGridImagenColumn
         pointF.Offset(0, 2)
         pointF.Height -= 2
         Try
+            ' The bound value is used directly as the byte array for the stream.
+            datos = GetColumnValueAtRow(source, rowNum)
+            MemoryFile = New MemoryStream(datos)
             ' Bytes that do not decode as an image throw here, and the cell shows "NO" instead;
             ' the picture is stretched to fill the cell.
-            g.DrawImage(Image.FromStream(MemoryFile), _
-              RectangleF.FromLTRB(pointF.X, pointF.Y, pointF.Right, pointF.Bottom))
+            Using MemoryFile
+                Using imagen As Image = Image.FromStream(MemoryFile)
+                    g.DrawImage(imagen, _
+                      RectangleF.FromLTRB(pointF.X, pointF.Y, pointF.Right, pointF.Bottom))
+                End Using
+            End Using
         Catch ex As Exception
             g.DrawString("NO", Me.DataGridTableStyle.DataGrid.Font, foreBrush, RectangleF.FromLTRB(pointF.X, pointF.Y, pointF.Right, pointF.Bottom))
         End Try
@@ -158,6 +163,8 @@ Public Class DataGridTextMultiColumn
 
     Protected Overrides Function Commit(ByVal dataSource As CurrencyManager, ByVal rowNum As Integer) As Boolean
         textbox.Bounds = Rectangle.Empty
+        RemoveHandler textbox.TextChanged, _
+            New EventHandler(AddressOf TextChanged)
         AddHandler textbox.TextChanged, _
             New EventHandler(AddressOf TextChanged)
         If Not isEditing Then
@@ -213,14 +220,14 @@ Public Class DataGridTextMultiColumn
       ByVal rowNum As Integer, ByVal backBrush As Brush, ByVal foreBrush As Brush, _
       ByVal alignToRight As Boolean)
 
-        ' The TextBox text is also used to hold the value being painted.
-        textbox.Text = CStr(GetColumnValueAtRow(source, rowNum))
+        ' The value being painted is held in a local string.
+        Dim texto As String = Convert.ToString(GetColumnValueAtRow(source, rowNum))
         Dim pointF As Rectangle = bounds
         g.FillRectangle(backBrush, pointF)
         pointF.Offset(0, 2)
         pointF.Height -= 2
         Try
-            g.DrawString(CStr(textbox.Text), Me.DataGridTableStyle.DataGrid.Font, foreBrush, RectangleF.FromLTRB(pointF.X, pointF.Y, pointF.Right, pointF.Bottom))
+            g.DrawString(texto, Me.DataGridTableStyle.DataGrid.Font, foreBrush, RectangleF.FromLTRB(pointF.X, pointF.Y, pointF.Right, pointF.Bottom))
         Catch ex As Exception
         Finally
         End Try
