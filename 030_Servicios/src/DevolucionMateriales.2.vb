@@ -75,7 +75,7 @@ Partial Public Class DevolucionMateriales
         Catch ex As Exception
 
         Finally
-            If CType(TxtMoneda1, TxtMoneda.TxtMoneda).Text = 0 Or CType(TxtMoneda1, TxtMoneda.TxtMoneda).Text = "" Then
+            If CType(TxtMoneda1, TxtMoneda.TxtMoneda).Text = "" OrElse CType(TxtMoneda1, TxtMoneda.TxtMoneda).Text = 0 Then
                 Call Principal.Mensaje("No existe una cotización cargada para la fecha " & Fecha1.FechaCadena & " , por favor ingrese una")
             End If
         End Try
