@@ -298,7 +298,7 @@ Partial Public Class DevolucionMateriales
         'Extraemos Cantidad de Pedido de la Orden de Devoluciones
         CantidadOtDevolucion = Principal.funcion.Descripcion_Tabla("''),ISNULL(SUM(OTDD.CANTIDAD),0", "OTDEVOLUCIONCABECERA OTDC INNER JOIN OTDEVOLUCIONDETALLE OTDD ON OTDC.CODOTDEVOLUCION = OTDD.CODOTDEVOLUCION INNER JOIN OTPEDIDOCABECERA OTPC ON OTPC.CODOTPEDIDO = OTDC.CODOTPEDIDO", "OTDC.CODOTPEDIDO = " & TextBox4.Tag & " AND OTDD.CODPRODUCTO = " & TextBox6.Tag & " --", "", Principal.EmpCodigo)
         CantidadMaximaDevolucion = CantidadOrdenPedido - CantidadOtDevolucion
-        If (CDec(TxtMoneda3.Text) <> 0) Then
+        If (TxtMoneda3.Text <> "" AndAlso CDec(TxtMoneda3.Text) <> 0) Then
             If (cmdGrabar.Text = "&Grabar") Then
                 If (CDec(TxtMoneda3.Text) > CantidadMaximaDevolucion) Then
                     Principal.Mensaje("La cantidad devuelta excede a la pedida")
