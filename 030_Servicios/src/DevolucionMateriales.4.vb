@@ -237,9 +237,9 @@ Partial Public Class DevolucionMateriales
     Private Sub EliminarDetalle()
         If linea >= 0 Then
 
-            ' An empty product field means no line was loaded by a grid click, so only the
-            ' selection is cleared.
-            If TextBox6.Text = "" Then
+            ' An empty product field, or a form not in edit mode, means no line was loaded by a
+            ' grid click, so only the selection is cleared.
+            If TextBox6.Text = "" OrElse estadoDetalle <> 2 Then
                 Try
                     dgDetalle.UnSelect(dgDetalle.CurrentRowIndex)
                 Catch ex As Exception
