@@ -599,6 +599,13 @@ Public Class FichaArticulo
                 Return False
             End If
         End If
+        If TextBox11.Text.Trim.Length <> 0 And TextBox12.Text.Trim.Length <> 0 Then
+            If TextBox11.Text > TextBox12.Text Then
+                Mensaje("El Hasta no puede ser menor al desde. Favor Verifique....", Nothing)
+                TextBox12.Focus()
+                Return False
+            End If
+        End If
         ' Dates are compared as FechaDate values rather than text, and only when both have
         ' text.
         If Fecha1.FechaCadena <> "" And Fecha2.FechaCadena <> "" Then
