@@ -452,7 +452,7 @@ Public Class ListadoVehiculos
 			KeyAscii = 0
 		Else
 			If KeyAscii = 13 Then	'si se ha pulsado ENTER
-				TextBox10.Focus()
+				TextBox1.Focus()
 			End If
 		End If
 		If KeyAscii = 42 Then
