@@ -318,7 +318,7 @@ Partial Public Class MDIServicios
             If System.IO.File.Exists(strAyudaPath) Then
                 ' winhlp32.exe is launched from a fixed Windows path. If it is not there, Shell
                 ' throws, and the Catch below shows the generic message.
-                Shell("C:\WINDOWS\winhlp32.exe " & strAyudaPath & "", AppWinStyle.NormalFocus)
+                Shell("C:\WINDOWS\winhlp32.exe """ & strAyudaPath & """", AppWinStyle.NormalFocus)
             Else
                 MsgBox("La ayuda no está instalada", MsgBoxStyle.Information, "ElriVo®")
             End If
@@ -344,7 +344,7 @@ Partial Public Class MDIServicios
             ' same messages on failure.
             strAyudaPath = objfuncion.AppPath(False) & "\SERVICIOS.HLP"
             If System.IO.File.Exists(strAyudaPath) Then
-                Shell("C:\WINDOWS\winhlp32.exe " & strAyudaPath & "", AppWinStyle.NormalFocus)
+                Shell("C:\WINDOWS\winhlp32.exe """ & strAyudaPath & """", AppWinStyle.NormalFocus)
             Else
                 MsgBox("La ayuda no está instalada", MsgBoxStyle.Information, "ElriVo®")
             End If
