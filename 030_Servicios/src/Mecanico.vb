@@ -78,14 +78,24 @@ Public Class Mecanico
                     End If
                 End If
                 If m_XmlNodes.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    Me.TopLeftColor.Color = Color.FromName(m_XmlNodes.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = ColorDesdeNombre(m_XmlNodes.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If m_XmlNodes.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    Me.BottomRightColor.Color = Color.FromName(m_XmlNodes.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = ColorDesdeNombre(m_XmlNodes.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
     End Sub
+
+    ' Custom colours are stored by Color.Name as an ARGB hex string.
+    Private Function ColorDesdeNombre(ByVal nombre As String) As Color
+        Dim argb As Integer
+        Dim c As Color = Color.FromName(nombre)
+        If Not c.IsKnownColor AndAlso Integer.TryParse(nombre, Globalization.NumberStyles.HexNumber, Globalization.CultureInfo.InvariantCulture, argb) Then
+            c = Color.FromArgb(argb)
+        End If
+        Return c
+    End Function
 
     Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim m_Assembly As Reflection.Assembly
@@ -357,6 +367,8 @@ Public Class Mecanico
         CargarDatos = True
         If cmdGrabar.Text = "&Grabar Mod." Then
             cmdGrabar.Text = "&Grabar"
+            TextBox4.ReadOnly = False
+            AsignarDataBindsBuscar(Val(TextBox1.Tag))
         Else
             Limpiar()
             VerificarDatos()
