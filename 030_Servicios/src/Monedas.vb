@@ -26,7 +26,7 @@ Public Class Monedas
 
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         Me.Refresh()
-        ' The names are kept for _Closing and read back through Color.FromName in Configuraciones.
+        ' The names are kept for _Closing and read back through ColorDesdeNombre in Configuraciones.
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString
     End Sub
@@ -79,14 +79,22 @@ Public Class Monedas
                     End If
                 End If
                 If (node.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1") Then
-                    Me.TopLeftColor.Color = Color.FromName(node.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = ColorDesdeNombre(node.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If (node.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2") Then
-                    Me.BottomRightColor.Color = Color.FromName(node.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = ColorDesdeNombre(node.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
     End Sub
+    Private Function ColorDesdeNombre(ByVal nombre As String) As Color
+        Dim c As Color = Color.FromName(nombre)
+        Dim argb As Integer
+        If Not c.IsKnownColor AndAlso Integer.TryParse(nombre, Globalization.NumberStyles.HexNumber, Nothing, argb) Then
+            c = Color.FromArgb(argb)
+        End If
+        Return c
+    End Function
     ''' <summary>
     ''' Only existing keys are overwritten and no new entries are created. The file is saved on
     ''' every close.
@@ -342,6 +350,11 @@ Public Class Monedas
         CargarDatos = True
         If cmdGrabar.Text = "&Grabar Mod." Then
             cmdGrabar.Text = "&Grabar"
+            If Val(TextBox1.Tag) <> 0 Then
+                AsignarDataBindsBuscar(CLng(Val(TextBox1.Tag)))
+            Else
+                Limpiar()
+            End If
         Else
             Limpiar()
             VerificarDatos()
