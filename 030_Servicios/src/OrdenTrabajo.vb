@@ -323,6 +323,7 @@ Partial Public Class OrdenTrabajo
     End Sub
 
     Private Sub Modificar()
+        If Val(Me.Tag) = 0 Then Exit Sub
         ' Format 103 gives dd/mm/yyyy, and ISNULL turns a missing date into "". Any text therefore
         ' means the order is authorised, and it can no longer be modified. The same applies to the
         ' closing date below.
@@ -440,6 +441,8 @@ Partial Public Class OrdenTrabajo
         If cmdGrabar.Text = "&Grabar Mod." Then
             'Modificacion
             cmdGrabar.Text = "&Grabar"
+            linea = 0
+            estadoDetalle = 0
         Else 'Alta
             ' Order matters here. CargarDatos was set True above, so VerificarDatos reloads the
             ' list. actualizaDetalle is False during that first bind so the detail is not loaded
@@ -1315,10 +1318,10 @@ Partial Public Class OrdenTrabajo
     End Sub
 
     Private Sub EliminarDetalle()
-        ' An empty description box means no line is picked, so the grid selection is simply
-        ' dropped.
+        ' An empty description box or no clicked line means no line is picked, so the grid
+        ' selection is simply dropped.
         If linea >= 0 Then
-            If TextBox6.Text = "" Then
+            If TextBox6.Text = "" OrElse estadoDetalle <> 2 Then
                 Try
                     dgDetalle.UnSelect(dgDetalle.CurrentRowIndex)
                 Catch ex As Exception
