@@ -76,10 +76,10 @@ Partial Public Class OrdenTrabajoManoObra
                     End If
                 End If
                 If I.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then
-                    TopLeftColor.Color = Color.FromName(I.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorDesdeNombre(I.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If I.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then
-                    BottomRightColor.Color = Color.FromName(I.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorDesdeNombre(I.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
@@ -118,6 +118,19 @@ Partial Public Class OrdenTrabajoManoObra
         Next
         xmldocum.Save(fichero.FullName)
     End Sub
+
+    ''' <summary>
+    ''' Turns a stored colour name back into a colour. Colours without a known name are stored
+    ''' as their ARGB value in hexadecimal.
+    ''' </summary>
+    Private Function ColorDesdeNombre(ByVal nombre As String) As Color
+        Dim c As Color = Color.FromName(nombre)
+        Dim argb As Integer
+        If Not c.IsKnownColor AndAlso Integer.TryParse(nombre, System.Globalization.NumberStyles.HexNumber, System.Globalization.CultureInfo.InvariantCulture, argb) Then
+            Return Color.FromArgb(argb)
+        End If
+        Return c
+    End Function
 
     ''' <summary>
     ''' Escape (code 27) closes the form.
