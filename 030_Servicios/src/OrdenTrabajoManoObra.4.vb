@@ -223,10 +223,16 @@ Partial Public Class OrdenTrabajoManoObra
                 Ver = New VerInformes
 
                 reporte = New Reportes.impOrdenTrabajoManoObra
-                reporte.SetDataSource(informe.ImpOrdenTrabajoManoObra(Val(Me.Tag)))
-                reporte.PrintOptions.PrinterName = nomImpresora
-                ' One copy, not collated. A start and end page of 0 print every page.
-                reporte.PrintToPrinter(1, False, 0, 0)
+                Try
+                    reporte.SetDataSource(informe.ImpOrdenTrabajoManoObra(Val(Me.Tag)))
+                    reporte.PrintOptions.PrinterName = nomImpresora
+                    ' One copy, not collated. A start and end page of 0 print every page.
+                    reporte.PrintToPrinter(1, False, 0, 0)
+                Finally
+                    reporte.Close()
+                    reporte.Dispose()
+                    Ver.Dispose()
+                End Try
             End If
         Else
             Principal.Mensaje("Comprobante no impreso", Nothing)
