@@ -509,6 +509,7 @@ Partial Public Class OrdenTrabajoManoObra : Inherits System.Windows.Forms.Form
 
             Else
                 Me.dgDetalle.UnSelect(Me.dgDetalle.CurrentRowIndex)
+                estadoDetalle = 0
 
             End If
             frmm.Dispose()
@@ -581,7 +582,7 @@ Partial Public Class OrdenTrabajoManoObra : Inherits System.Windows.Forms.Form
 
         Dim hti As DataGrid.HitTestInfo
         Dim dg As DataGrid
-        Dim id As Integer
+        Dim id As Integer = linea
 
 
         If Me.cmdGrabar.Enabled = False Then
