@@ -210,6 +210,9 @@ Partial Public Class OrdenTrabajoSolucion
                 reporte.PrintOptions.PrinterName = nomImpresora
                 ' Prints one uncollated copy. A start and end page of 0 prints every page.
                 reporte.PrintToPrinter(1, False, 0, 0)
+                reporte.Close()
+                reporte.Dispose()
+                Ver.Dispose()
             End If
 
         Else
