@@ -575,17 +575,17 @@ Partial Public Class OrdenTrabajoTaller
                     Me.TxtMoneda2.Focus()
                     Exit Sub
             End Select
-            Select Case TxtMoneda2.Text
+            Select Case TxtMoneda1.Text
                 Case "0"
                     Mensaje = "El producto ingresado no tiene costo"
                     Principal.Mensaje(Mensaje, Nothing)
 
-                    Me.TxtMoneda2.Focus()
+                    Me.TxtMoneda1.Focus()
                     Exit Sub
                 Case ""
                     Mensaje = "El producto ingresado no tiene costo"
                     Principal.Mensaje(Mensaje, Nothing)
-                    Me.TxtMoneda2.Focus()
+                    Me.TxtMoneda1.Focus()
                     Exit Sub
             End Select
 
