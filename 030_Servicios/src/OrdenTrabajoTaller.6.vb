@@ -163,7 +163,7 @@ Partial Public Class OrdenTrabajoTaller
 
         If i = 13 Then
 
-            TxtMoneda8.Text = TxtMoneda8.Text + TxtMoneda6.Text
+            TxtMoneda8.TextoSQL(Val(TxtMoneda8.TxtMonedaBase) + Val(TxtMoneda6.TxtMonedaBase))
             TextBox5.Focus()
         End If
         If i = 0 Then
@@ -282,7 +282,7 @@ Partial Public Class OrdenTrabajoTaller
                 TextBox5.Focus()
                 e.Handled = True
             Case Keys.Down
-                TxtMoneda1.Focus()
+                TxtMoneda5.Focus()
                 e.Handled = True
         End Select
     End Sub
