@@ -5,7 +5,7 @@ Partial Public Class PedidoMateriales
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
         Me.Refresh()
         ' Colours are kept by name so that _Closing can write them and Configuraciones can rebuild
-        ' them with Color.FromName.
+        ' them with ColorDesdeNombre, which also reads the hex name of a custom colour.
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString
     End Sub
@@ -59,14 +59,22 @@ Partial Public Class PedidoMateriales
                     End If
                 End If
                 If xNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    TopLeftColor.Color = Color.FromName(xNode.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorDesdeNombre(xNode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If xNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    BottomRightColor.Color = Color.FromName(xNode.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorDesdeNombre(xNode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
     End Sub
+    Private Function ColorDesdeNombre(ByVal Nombre As String) As Color
+        Dim Resultado As Color = Color.FromName(Nombre)
+        Dim Argb As Integer
+        If Not Resultado.IsKnownColor AndAlso Integer.TryParse(Nombre, Globalization.NumberStyles.HexNumber, Nothing, Argb) Then
+            Resultado = Color.FromArgb(Argb)
+        End If
+        Return Resultado
+    End Function
     ''' <summary>
     ''' Only entries already in the file are updated; missing keys are never added. Color1 and
     ''' Color2 hold whatever ColorChanged last recorded.
