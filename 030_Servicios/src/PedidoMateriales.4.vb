@@ -81,10 +81,12 @@ Partial Public Class PedidoMateriales
             Me.TxtMoneda2.TextoSQL(dtPredeterminado.Rows(0).Item("COTIZACION2VENTA"))
 
         Catch ex As Exception
+            Me.TxtMoneda1.Text = ""
+            Me.TxtMoneda2.Text = ""
         Finally
             ' A warning is shown when the first rate came back as zero or empty. The second rate
             ' is not checked.
-            If Me.TxtMoneda1.Text = 0 Or Me.TxtMoneda1.Text = "" Then
+            If Me.TxtMoneda1.Text = "" OrElse Me.TxtMoneda1.Text = 0 Then
                 Mensaje("No existe una cotización cargada para la fecha " + Me.Fecha1.FechaCadena() + " , por favor ingrese una")
             End If
         End Try
