@@ -348,6 +348,7 @@ Partial Public Class PedidoMateriales
                 Me.agregaDetalle = False
                 Exit Sub
             Else
+                Me.agregaDetalle = True
                 If IsNumeric(Me.TxtMoneda3.Text) Then
                     ' A quantity above stock is cut to the stock, e.g. stock 3 and a request of 5
                     ' leaves 3, and focus returns to the quantity.
@@ -359,7 +360,6 @@ Partial Public Class PedidoMateriales
                     End If
 
                 End If
-                Me.agregaDetalle = True
             End If
 
         Else
