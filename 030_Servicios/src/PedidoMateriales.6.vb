@@ -12,6 +12,8 @@ Partial Public Class PedidoMateriales
 
         If dr.HasRows Then
             cargartotales()
+        Else
+            dr.Close()
         End If
         AgregarNuevoDetalle()
         ' This local i shadows the field i that MakeDatasetDetalle overwrites on every call, so
@@ -110,8 +112,6 @@ Partial Public Class PedidoMateriales
             dtDetalle.Rows(linea).Item("PORCENTAJEIVA") = TxtMoneda6.Text
             dtDetalle.Rows(linea).Item("ESTADO") = TextBox5.Tag
             dtDetalle.Rows(linea).Item("PRECIO") = TxtMoneda8.Text
-            linea = 0
-            estadoDetalle = 0
         Else
 
             ' LIN is 1-based. With 3 rows, i is 4 and the new row sits at index 3.
@@ -135,6 +135,10 @@ Partial Public Class PedidoMateriales
 
         End If
         maketotales()
+        If estadoDetalle = 2 Then
+            linea = 0
+            estadoDetalle = 0
+        End If
     End Sub
     ''' <summary>
     ''' Refuses the line that pushes the order over the approved amount. With solucion 1000,
@@ -143,31 +147,39 @@ Partial Public Class PedidoMateriales
     ''' </summary>
     Private Sub maketotales()
         Dim total As Decimal
-        If cmdGrabar.Enabled = True Then
-            Dim y As Integer
-            Dim acum, resto As Decimal
-            For y = 1 To dtDetalle.Rows.Count
-                acum = dtDetalle.Rows(y - 1).Item("PRECIO")
-                total = total + acum
-                ' With manoobra at 0 both branches give the same result, solucion - total.
-                If manoobra = 0 Then
-                    resto = solucion - total
-                ElseIf manoobra <> 0 Then
-                    resto = solucion - (manoobra + total)
-                End If
-                If resto < 0 Then
-                    Mensaje("El monto del pedido supera al propuesto en la solución")
-                    ' A row removed here is the first one at which the running sum goes over the
-                    ' limit. For a new line that sits last, it is the new line. Rows added with
-                    ' Rows.Add stay in the Added state, so Delete takes them out of Rows at once.
-                    dtDetalle.Rows(y - 1).Delete()
-                    TextBox6.Focus()
-                    Exit Sub
+        Dim y, z As Integer
+        Dim acum, resto As Decimal
+        For y = 1 To dtDetalle.Rows.Count
+            acum = dtDetalle.Rows(y - 1).Item("PRECIO")
+            total = total + acum
+            ' With manoobra at 0 both branches give the same result, solucion - total.
+            If manoobra = 0 Then
+                resto = solucion - total
+            ElseIf manoobra <> 0 Then
+                resto = solucion - (manoobra + total)
+            End If
+            If resto < 0 And cmdGrabar.Enabled = True Then
+                Mensaje("El monto del pedido supera al propuesto en la solución")
+                ' In edit mode the edited row linea is removed. Otherwise a row removed here is
+                ' the first one at which the running sum goes over the
+                ' limit. For a new line that sits last, it is the new line. Rows added with
+                ' Rows.Add stay in the Added state, so Delete takes them out of Rows at once.
+                If estadoDetalle = 2 Then
+                    dtDetalle.Rows(linea).Delete()
+                    linea = 0
+                    estadoDetalle = 0
                 Else
-                    acum = 0
+                    dtDetalle.Rows(y - 1).Delete()
                 End If
-            Next
-        End If
+                For z = 0 To dtDetalle.Rows.Count - 1
+                    dtDetalle.Rows(z).Item("LIN") = z + 1
+                Next z
+                TextBox6.Focus()
+                Exit Sub
+            Else
+                acum = 0
+            End If
+        Next
         TxtMoneda9.Text = total
         TxtMoneda9.TextoSQL(TxtMoneda9.Text)
     End Sub
@@ -249,6 +261,8 @@ Partial Public Class PedidoMateriales
 
         If dr.HasRows Then
             cargartotales()
+        Else
+            dr.Close()
         End If
         If TextBox6.Text = "" Then
             Mensaje("Ingrese un Producto")
@@ -321,9 +335,9 @@ Partial Public Class PedidoMateriales
 
         Dim f As frmMensaje
         If linea >= 0 Then
-            ' With no line loaded in the fields there is nothing to delete. Any error from
+            ' With no line loaded from the grid there is nothing to delete. Any error from
             ' UnSelect is ignored so that focus still moves on.
-            If TextBox6.Text = "" Then
+            If TextBox6.Text = "" Or estadoDetalle <> 2 Then
                 Try
                     Me.dgDetalle.UnSelect(Me.dgDetalle.CurrentRowIndex)
 
@@ -466,6 +480,7 @@ Partial Public Class PedidoMateriales
                 TxtMoneda7.Text = 0
                 Mensaje("No existe lista de precio para este cliente")
                 AgregarNuevoDetalle()
+                dr.Close()
                 Exit Sub
             End If
 
