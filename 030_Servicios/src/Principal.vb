@@ -310,7 +310,7 @@ Module Principal
             End If
 
             If CtrFrm.GetType().Name = "CheckBox" Or CtrFrm.GetType().Name = "FlatCheckBox" Then
-                CtrFrm.Font = New Font("Microsoft Sans Serif", TamanoLetra1, FontStyle.Regular, GraphicsUnit.Point, 0)
+                CtrFrm.Font = New Font("Microsoft Sans Serif", TamanoLetra4, FontStyle.Regular, GraphicsUnit.Point, 0)
                 CtrFrm.ForeColor = Color.FromArgb(Funcion.ColorRed(CONCOLOR4), Funcion.ColorGreen(CONCOLOR4), Funcion.ColorBlue(CONCOLOR4))
             End If
 
