@@ -149,6 +149,7 @@ Partial Public Class Producto
             ' released before saving. The empty catch covers the case where no picture is loaded.
             Try
                 PictureBox1.Image.Dispose()
+                PictureBox1.Image = Nothing
             Catch ex As Exception
 
             End Try
