@@ -212,7 +212,10 @@ Partial Public Class Producto
         If KeyAscii = 13 Then TextBox17.Focus()
         ' On the date field, '*' shows the control's own message instead of opening a table
         ' lookup.
-        If KeyAscii = 42 Then Mensaje(Me.Fecha1.Mensaje, Nothing)
+        If KeyAscii = 42 Then
+            Mensaje(Me.Fecha1.Mensaje, Nothing)
+            KeyAscii = 0
+        End If
         If KeyAscii = 0 Then e.Handled = True
     End Sub
 
