@@ -188,7 +188,7 @@ Partial Public Class Producto
         ' flechas arriba-abajo
         Select Case CType(e.KeyCode, Keys)
             Case Keys.Up
-                TxtConta2.Focus()
+                TxtConta4.Focus()
                 e.Handled = True
             Case Keys.Down
                 TxtConta1.Focus()
@@ -367,7 +367,7 @@ Partial Public Class Producto
 
             If TxtConta3.Tag = 0 Then
                 TxtConta3.Reset = True
-                Label39.Text = ""
+                Label40.Text = ""
                 Principal.Mensaje("Código no existe", Nothing)
             Else
                 TxtConta3.SetText(TxtConta3.Cuenta)
