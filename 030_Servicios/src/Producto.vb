@@ -12,13 +12,22 @@ Partial Public Class Producto
 
     ''' <summary>
     ''' Color1 and Color2 hold the colour names that _Closing writes back. Configuraciones rebuilds
-    ''' them with Color.FromName, so what is stored must be a name FromName accepts.
+    ''' them with ColorDesdeTexto, which accepts a known name or the hex ARGB name of a custom colour.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         Call Me.Refresh()
         Color1 = TopLeftColor.Color.Name.ToString()
         Color2 = BottomRightColor.Color.Name.ToString()
     End Sub
+
+    Private Function ColorDesdeTexto(ByVal texto As String) As Color
+        Dim c As Color = Color.FromName(texto)
+        Dim argb As Integer
+        If Not c.IsKnownColor AndAlso Integer.TryParse(texto, Globalization.NumberStyles.HexNumber, Globalization.CultureInfo.InvariantCulture, argb) Then
+            c = Color.FromArgb(argb)
+        End If
+        Return c
+    End Function
 
     ''' <summary>
     ''' The base background is never painted; the gradient replaces it. An empty client area, as
@@ -73,10 +82,10 @@ Partial Public Class Producto
                 If NodoActual.Attributes.GetNamedItem("key").Value = Me.Name.ToString() + "Color1" Then
                     ' Color.FromName does not throw on an unrecognised name. It gives a colour
                     ' whose components are all zero.
-                    TopLeftColor.Color = Color.FromName(NodoActual.Attributes.GetNamedItem("value").Value.ToString())
+                    TopLeftColor.Color = ColorDesdeTexto(NodoActual.Attributes.GetNamedItem("value").Value.ToString())
                 End If
                 If NodoActual.Attributes.GetNamedItem("key").Value = Me.Name.ToString() + "Color2" Then
-                    BottomRightColor.Color = Color.FromName(NodoActual.Attributes.GetNamedItem("value").Value.ToString())
+                    BottomRightColor.Color = ColorDesdeTexto(NodoActual.Attributes.GetNamedItem("value").Value.ToString())
                 End If
                 If NodoActual.Attributes.GetNamedItem("key").Value = Me.Name.ToString() + "Ultimo" Then
                     ' Val yields 0 for text that is not numeric, so only a numeric nonzero value
@@ -540,7 +549,11 @@ Partial Public Class Producto
                 ' The image is written to a file named after the code. direccionTemporal remembers
                 ' it so that Limpiar, VerificarDatos and _Closing can delete it. Any failure here
                 ' leaves the image unsaved without a message.
-                direccionImagen = "C:\WINDOWS\Temp\" & TextBox1.Text & ".jpg"
+                Dim nombre As String = TextBox1.Text
+                For Each c As Char In Path.GetInvalidFileNameChars()
+                    nombre = nombre.Replace(c, "_"c)
+                Next
+                direccionImagen = Path.Combine(Path.GetTempPath(), nombre & ".jpg")
                 direccionTemporal = direccionImagen
                 PictureBox1.Image.Save(direccionImagen)
 
