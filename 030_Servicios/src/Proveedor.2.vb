@@ -198,7 +198,7 @@ Partial Public Class Proveedor
     ''' </summary>
     Private Sub TextBox4_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox4.KeyDown
         Select Case e.KeyCode
-            Case Keys.Up : TextBox5.Focus() : e.Handled = True
+            Case Keys.Up : TextBox14.Focus() : e.Handled = True
             Case Keys.Down : TextBox5.Focus() : e.Handled = True
         End Select
     End Sub
