@@ -270,9 +270,10 @@ Public Class StockValorizado
             dtMoneda = funcion.Moneda_Cotizacion(EmpCodigo, TextBox19.Tag, Fecha1.FechaCadena).Tables("Table")
             TxtMoneda1.TextoSQL(dtMoneda.Rows(0).Item("COTIZACION1VENTA"))
         Catch ex As Exception
+            TxtMoneda1.TxtMonedaBase = "0"
         Finally
             ' A zero rate is reported the same way as a missing one.
-            If CDbl(TxtMoneda1.Text) = 0 Or TxtMoneda1.Text = "" Then
+            If TxtMoneda1.Text = "" OrElse CDbl(TxtMoneda1.Text) = 0 Then
                 Mensaje("No existe una cotización cargada para la fecha " & Fecha1.FechaCadena & " , por favor ingrese una", Nothing)
             End If
         End Try
