@@ -60,6 +60,15 @@ Namespace CrystalReports.Engine
             End Using
         End Sub
 
+        ''' <summary>Closes the report: it lets go of its data.</summary>
+        Public Sub Close()
+            _origen = Nothing
+        End Sub
+
+        Public Sub Dispose()
+            Close()
+        End Sub
+
         ''' <summary>The data handed to SetDataSource, as tables: a DataSet gives its tables, a
         ''' DataView its rows, and any other list one column per public property of its items.</summary>
         Friend Function Tablas() As List(Of DataTable)

@@ -7,6 +7,15 @@ Public Class Form5
     Private Sub Form5_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
     End Sub
 
+    Private Sub Form5_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        Dim rpt As ReportDocument = TryCast(CrystalReportViewer2.ReportSource, ReportDocument)
+        CrystalReportViewer2.ReportSource = Nothing
+        If rpt IsNot Nothing Then
+            rpt.Close()
+            rpt.Dispose()
+        End If
+    End Sub
+
     Private Sub Form5_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim filtro As String = Nothing
         Call AbreConexion(True)
