@@ -1096,6 +1096,13 @@ Public Class Transferencias
     Private Sub TextBox6_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox6.Validated
         If TextBox6.Text = "" Then Exit Sub
         TextBox6.Tag = funcion.Validar_Tabla("CODVEHICULO", "VEHICULOS", "NUMVEHICULO", TextBox6.Text, EmpCodigo)
+        ' A key of 0 means the vehicle number was not found.
+        If Val(TextBox6.Tag) = 0 Then
+            Mensaje("El codigo de VEHICULO no existe")
+            TextBox6.Text = ""
+            TextBox6.Focus()
+            Exit Sub
+        End If
         If Val(TextBox6.Tag) <> 0 Then
             For li As Integer = 1 To detTransferencias.Rows.Count
                 ' In line-edit mode the line being edited is skipped, so keeping its own vehicle
@@ -1155,11 +1162,13 @@ Public Class Transferencias
     End Sub
     ''' <summary>
     ''' This rebuilds detTransferencias by pushing each stored line through the entry fields and
-    ''' MakeDataSet. EstadoDetalle must be 0 here so that every line is appended rather than
+    ''' MakeDataSet. EstadoDetalle is reset to 0 here so that every line is appended rather than
     ''' overwriting one.
     ''' </summary>
     Sub CargarDetalle()
         detTransferencias.Rows.Clear()
+        EstadoDetalle = 0
+        Linea = 0
         Dim dtDetalle As DataTable
         dtDetalle = SentTransferencias.DsRecorrerDetalle(Val(TextBox8.Text))
         LimpiarDetalle()
