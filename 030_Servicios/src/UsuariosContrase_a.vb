@@ -17,6 +17,7 @@ Public Class UsuariosContraseña
     Dim dtDescripcion As DataTable
     Dim tipo As Integer
     Dim contador As Integer
+    Dim intentos As Integer = 1
 
     Public Declare Function GetKeyState Lib "user32.dll" (ByVal nVirtKey As Integer) As Integer
     Dim Color1 As String
@@ -375,6 +376,7 @@ Public Class UsuariosContraseña
         TextBox2.DataBindings.Add(New System.Windows.Forms.Binding("Text", dtDescripcion, "PASSUSUARIO"))
         TextBox3.DataBindings.Add(New System.Windows.Forms.Binding("Tag", dtDescripcion, "NIVELCUENTA"))
         LimpiarDatabinds()
+        TextBox2.Text = ""
     End Sub
 
     Private Sub AsignarDataBindsBuscar(ByVal parametro As Long)
@@ -382,6 +384,7 @@ Public Class UsuariosContraseña
         dtDescripcion.Clear()
         dtDescripcion = sentUsuarios.DsRecorrerDescripcion(parametro)
         TextBox1.DataBindings.Add(New System.Windows.Forms.Binding("Text", dtDescripcion, "DESUSUARIO"))
+        TextBox3.DataBindings.Add(New System.Windows.Forms.Binding("Tag", dtDescripcion, "NIVELCUENTA"))
         LimpiarDatabinds()
         TextBox2.PasswordChar = "*"
     End Sub
@@ -540,7 +543,6 @@ Public Class UsuariosContraseña
 
 
     Private Sub TextBox4_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox4.Validated
-        Dim intentos As Integer = 1
         Dim valida As New Funcion.Funcion
         Dim reiniciar As SqlClient.SqlDataReader
         Do While intentos < 4
@@ -551,9 +553,10 @@ Public Class UsuariosContraseña
                     reiniciar.Close()
                 End If
                 UsuCodigo = reiniciar("codigo")
+                reiniciar.Close()
+                intentos = 1
                 Exit Do
             Catch
-                MsgBox("Verifique su clave, vuelva a intentarlo", MsgBoxStyle.Information, "Error")
                 UsuCodigo = 0
                 Exit Do
             Finally
