@@ -75,7 +75,7 @@ Public Class Proveedor
             ' The new key is MAX(CODPROVEEDOR)+1 across all companies, computed in the same
             ' batch as the insert. An empty table gives 1; a highest key of 41 gives 42.
             sql = "DECLARE @CODIGO AS NUMERIC(18)" & _
-                                                  " SET @CODIGO = (SELECT ISNULL(MAX(CODPROVEEDOR), 0) + 1 FROM PROVEEDOR)" & _
+                                                  " SET @CODIGO = (SELECT ISNULL(MAX(CODPROVEEDOR), 0) + 1 FROM PROVEEDOR WITH (UPDLOCK, HOLDLOCK))" & _
                                                   " INSERT INTO PROVEEDOR(CODPROVEEDOR, NUMPROVEEDOR, NOMBRE, APELLIDO, NUMCEDULA, RUC, DIRECCION, CODZONA, CODCIUDAD, TELEFONO, CELULAR, FAX, EMAIL, WEB, CODPLANCUENTA, OBSERVACION, CODCOMPROBANTE,CODCONDICION,CODPLANCUENTACHEQUE, PLAZOENTREGA,CANTIDADDIAS, BENEFICIARIO, CODUSUARIO, CODEMPRESA, FECGRA ,NROTIMBRADO,VALIDEZ,EXENTO)" & _
                                                   " VALUES(@CODIGO, @NUMPROVEEDOR, @NOMBRE, @APELLIDO, @NUMCEDULA, @RUC, @DIRECCION, @CODZONA, @CODCIUDAD" & _
                                                   " ,  @TELEFONO, @CELULAR, @FAX, @EMAIL, @WEB, @CODPLANCUENTA, @OBSERVACION, "

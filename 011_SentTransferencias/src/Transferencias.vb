@@ -59,7 +59,7 @@ Public Class Transferencias
             ' 42 and 43 taken, the transfer gets 44.
             sql = "DECLARE @EXISTE INTEGER, @CONDICION INTEGER, @NUMEROCOMPROBANTE INTEGER, @NUMORDEN INTEGER, " & _
             "@CODIGO AS NUMERIC(18) " & _
-            "SET @CODIGO = (SELECT ISNULL(MAX(CODTRANSFERENCIA), 0) + 1 FROM TRANFERENCIA) " & _
+            "SET @CODIGO = (SELECT ISNULL(MAX(CODTRANSFERENCIA), 0) + 1 FROM TRANFERENCIA WITH (UPDLOCK, HOLDLOCK)) " & _
             "SET @CONDICION = 10 " & _
             "SET @NUMORDEN = (SELECT ISNULL(D.ULTIMO+1,1) AS ULTIMO " & _
             "FROM DETPC D WHERE D.CODEMPRESA = " & CodEmpresa & " " & _

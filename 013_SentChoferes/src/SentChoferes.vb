@@ -40,7 +40,7 @@ Public Class SentChoferes
             sql = ""
             ' The new CODCHOFER is the highest one in CHOFERES across all companies, plus 1. For
             ' example, an empty table gives 1 and a maximum of 41 gives 42.
-            sql = "DECLARE @CODIGO AS NUMERIC(18) SET @CODIGO = (SELECT ISNULL(MAX(CODCHOFER), 0) + 1 FROM CHOFERES) " & _
+            sql = "DECLARE @CODIGO AS NUMERIC(18) SET @CODIGO = (SELECT ISNULL(MAX(CODCHOFER), 0) + 1 FROM CHOFERES WITH (UPDLOCK, HOLDLOCK)) " & _
                   "INSERT INTO CHOFERES(CODCHOFER, NUMCHOFER, DESCHOFER, CODUSUARIO, CODEMPRESA, FECGRA) " & _
                   "VALUES(@CODIGO, @NUMCHOFER, @DESCHOFER, " & codUsuario & ", " & _
                   codEmpresa & ", GETDATE())"

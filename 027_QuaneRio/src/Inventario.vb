@@ -59,7 +59,7 @@ Public Class Inventario
             ' ULTIMO becomes 44. The default of 1 applies only when a matching DETPC row has a
             ' null ULTIMO.
             sql = "DECLARE @EXISTE NUMERIC(18), @CONDICION INTEGER, @NUMEROCOMPROBANTE NUMERIC(18), @NUMORDEN INTEGER, @CODIGO AS NUMERIC(18) " & _
-                  "SET @CODIGO = (SELECT ISNULL(MAX(CODINVENTARIO), 0) + 1 FROM INVENTARIO) " & _
+                  "SET @CODIGO = (SELECT ISNULL(MAX(CODINVENTARIO), 0) + 1 FROM INVENTARIO WITH (UPDLOCK, HOLDLOCK)) " & _
                   "SET  @CONDICION = 10 " & _
                   "SET @NUMORDEN = (SELECT ISNULL(D.ULTIMO+1,1) AS ULTIMO FROM DETPC D WHERE D.CODEMPRESA = " & codigoEmpresa & " AND D.CODSUCURSAL = " & codigoSucursal & " AND D.IP = @IP AND D.CODCOMPROBANTE = " & codigoComprobante & ") " & _
                   "WHILE @CONDICION = 10 " & _
@@ -432,7 +432,7 @@ Public Class Inventario
                   " WHILE @@FETCH_STATUS = 0 " & vbCrLf &
                   " BEGIN " & vbCrLf &
                   "       SET @CONTADOR = @CONTADOR + 10 " & vbCrLf &
-                  "       SET @CODIGO = (SELECT ISNULL(MAX(CODDIFERENCIA),0) + 1 FROM INVENTARIODIFERENCIA) " & vbCrLf &
+                  "       SET @CODIGO = (SELECT ISNULL(MAX(CODDIFERENCIA),0) + 1 FROM INVENTARIODIFERENCIA WITH (UPDLOCK, HOLDLOCK)) " & vbCrLf &
                   "       INSERT INTO INVENTARIODIFERENCIA(CODDIFERENCIA, CODSUCURSAL, CODPRODUCTO, FECHACIERRE, " & vbCrLf &
                   "       CANTIDADENCONTRADA, STOCKACTUAL, COSTOPPALCIERRE, TIPOINVENTARIO, CODUSUARIO, CODEMPRESA,FECGRA) " & vbCrLf &
                   "       VALUES(@CODIGO, @CODSUCURSAL, @CODPRODUCTO, @FECHACIERRE, " & vbCrLf &
@@ -624,7 +624,7 @@ Public Class Inventario
                   " WHILE @@FETCH_STATUS = 0 " & vbCrLf &
                   " BEGIN " & vbCrLf &
                   "       SET @CONTADOR = @CONTADOR + 10 " & vbCrLf &
-                  "       SET @CODIGO = (SELECT ISNULL(MAX(CODDIFERENCIA),0) + 1 FROM INVENTARIODIFERENCIA) " & vbCrLf &
+                  "       SET @CODIGO = (SELECT ISNULL(MAX(CODDIFERENCIA),0) + 1 FROM INVENTARIODIFERENCIA WITH (UPDLOCK, HOLDLOCK)) " & vbCrLf &
                   "       INSERT INTO INVENTARIODIFERENCIA(CODDIFERENCIA, CODSUCURSAL, CODPRODUCTO, FECHACIERRE, " & vbCrLf &
                   "       CANTIDADENCONTRADA, STOCKACTUAL, COSTOPPALCIERRE, TIPOINVENTARIO, CODUSUARIO, CODEMPRESA,FECGRA) " & vbCrLf &
                   "       VALUES(@CODIGO, @CODSUCURSAL, @CODPRODUCTO, @FECHACIERRE, " & vbCrLf &

@@ -38,7 +38,7 @@ Public Class Pais
 
         Try
             ' The new key is MAX(CODPAIS)+1 over the whole table, read inside this transaction.
-            sql = "DECLARE @CODIGO AS NUMERIC(18) SET @CODIGO = (SELECT ISNULL(MAX(CODPAIS), 0) + 1 FROM PAIS) INSERT INTO PAIS(CODPAIS, NUMPAIS, DESPAIS, CODUSUARIO, CODEMPRESA, FECGRA) VALUES(@CODIGO, @NUMPAIS, @DESPAIS, @CODUSUARIO, @CODEMPRESA, GETDATE())"
+            sql = "DECLARE @CODIGO AS NUMERIC(18) SET @CODIGO = (SELECT ISNULL(MAX(CODPAIS), 0) + 1 FROM PAIS WITH (UPDLOCK, HOLDLOCK)) INSERT INTO PAIS(CODPAIS, NUMPAIS, DESPAIS, CODUSUARIO, CODEMPRESA, FECGRA) VALUES(@CODIGO, @NUMPAIS, @DESPAIS, @CODUSUARIO, @CODEMPRESA, GETDATE())"
             cmd.CommandText = sql
             cmd.Parameters.Clear()
             cmd.Parameters.AddWithValue("@NUMPAIS", If(codigo, String.Empty))
