@@ -261,12 +261,16 @@ Public Class Proveedor
     Private Shared Function GetMacAddress() As String
         Dim query As String = "SELECT * FROM Win32_NetworkAdapterConfiguration where IPEnabled = true"
         Dim macAddress As String
-        For Each mo As ManagementObject In New ManagementObjectSearcher(query).Get()
-            macAddress = mo("MacAddress")
-            If Not macAddress Is Nothing Then
-                Return macAddress
-            End If
-        Next
+        Using searcher As New ManagementObjectSearcher(query)
+            Using moc As ManagementObjectCollection = searcher.Get()
+                For Each mo As ManagementObject In moc
+                    macAddress = mo("MacAddress")
+                    If Not macAddress Is Nothing Then
+                        Return macAddress
+                    End If
+                Next
+            End Using
+        End Using
         Return ""
     End Function
 

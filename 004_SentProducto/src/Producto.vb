@@ -391,11 +391,14 @@ Public Class Producto
     ''' </summary>
     Private Shared Function GetMacAddress() As String
         Dim WmiQuery As String = "SELECT * FROM Win32_NetworkAdapterConfiguration where IPEnabled = true"
-        Dim Results As ManagementObjectSearcher = New ManagementObjectSearcher(WmiQuery)
-        For Each Result As ManagementObject In Results.Get
-            Dim res As String = CStr(Result("MacAddress"))
-            If Not res Is Nothing Then Return res
-        Next
+        Using Results As ManagementObjectSearcher = New ManagementObjectSearcher(WmiQuery)
+            Using moc As ManagementObjectCollection = Results.Get
+                For Each Result As ManagementObject In moc
+                    Dim res As String = CStr(Result("MacAddress"))
+                    If Not res Is Nothing Then Return res
+                Next
+            End Using
+        End Using
         Return ""
     End Function
     ''' <summary>

@@ -151,19 +151,21 @@ Public Class SentVehiculos
     Private Shared Function GetMacAddress() As String
 
         Dim consulta As String = "SELECT * FROM Win32_NetworkAdapterConfiguration where IPEnabled = true"
-        Dim objetos As New ManagementObjectSearcher(consulta)
-        Dim hallado As ManagementObjectCollection = objetos.Get()
-        Dim res As String
+        Using objetos As New ManagementObjectSearcher(consulta)
+            Using hallado As ManagementObjectCollection = objetos.Get()
+                Dim res As String
 
-        ' The result is the MAC of the first IP-enabled adapter WMI enumerates that has one, so it
-        ' can change when adapters are added or reordered.
-        For Each wmi As ManagementObject In hallado
+                ' The result is the MAC of the first IP-enabled adapter WMI enumerates that has one, so it
+                ' can change when adapters are added or reordered.
+                For Each wmi As ManagementObject In hallado
 
-            res = CStr(wmi("MacAddress"))
+                    res = CStr(wmi("MacAddress"))
 
-            If Not res Is Nothing Then Return res
+                    If Not res Is Nothing Then Return res
 
-        Next
+                Next
+            End Using
+        End Using
 
         Return ""
 

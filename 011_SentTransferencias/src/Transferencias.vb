@@ -184,12 +184,16 @@ Public Class Transferencias
         Dim query As String = "SELECT * FROM Win32_NetworkAdapterConfiguration where IPEnabled = true"
         Dim mac As String
         Dim currentObject As ManagementObject
-        For Each currentObject In New ManagementObjectSearcher(query).Get
-            mac = currentObject("MacAddress")
-            If Not mac Is Nothing Then
-                Return mac
-            End If
-        Next
+        Using searcher As New ManagementObjectSearcher(query)
+            Using moc As ManagementObjectCollection = searcher.Get
+                For Each currentObject In moc
+                    mac = currentObject("MacAddress")
+                    If Not mac Is Nothing Then
+                        Return mac
+                    End If
+                Next
+            End Using
+        End Using
         Return ""
     End Function
 

@@ -460,14 +460,17 @@ Public Class Compras
 	End Sub
 	Private Shared Function GetMacAddress() As String
 		Dim query = "SELECT * FROM Win32_NetworkAdapterConfiguration where IPEnabled = true"
-		Dim search = New ManagementObjectSearcher(query)
-		For Each info As Object In search.Get()
-			Dim mo As ManagementObject = DirectCast(info, ManagementObject)
-			Dim mac As String = CStr(mo("MacAddress"))
-			If mac IsNot Nothing Then
-				Return mac
-			End If
-		Next
+		Using search = New ManagementObjectSearcher(query)
+			Using moc As ManagementObjectCollection = search.Get()
+				For Each info As Object In moc
+					Dim mo As ManagementObject = DirectCast(info, ManagementObject)
+					Dim mac As String = CStr(mo("MacAddress"))
+					If mac IsNot Nothing Then
+						Return mac
+					End If
+				Next
+			End Using
+		End Using
 		Return ""
 	End Function
 	Public Function Eliminar(ByVal cod_compra As Long, ByVal detdetalle As DataTable, ByVal codsucursal As Long, ByVal codempresa As Long, ByVal codigo_comprobante As Long, ByVal codigo_usuario As Long, ByVal codigo_moneda As Long, ByVal totalcompra As String, ByVal cotizacion1 As String, ByVal cotizacion2 As String, ByVal fecha_compra As String, ByVal numero As String) As Boolean

@@ -389,15 +389,18 @@ Public Class DevolucionMateriales
     ''' </summary>
     Private Shared Function GetMacAddress() As String
         Dim strSelect As String = "SELECT * FROM Win32_NetworkAdapterConfiguration where IPEnabled = true"
-        Dim objSearcher As New ManagementObjectSearcher(strSelect)
-        Dim objManagement As ManagementObject
-        Dim sMacAddress As String
-        For Each objManagement In objSearcher.Get
-            sMacAddress = objManagement.Item("MacAddress")
-            If Not sMacAddress Is Nothing Then
-                Return sMacAddress
-            End If
-        Next
+        Using objSearcher As New ManagementObjectSearcher(strSelect)
+            Dim objManagement As ManagementObject
+            Dim sMacAddress As String
+            Using moc As ManagementObjectCollection = objSearcher.Get
+                For Each objManagement In moc
+                    sMacAddress = objManagement.Item("MacAddress")
+                    If Not sMacAddress Is Nothing Then
+                        Return sMacAddress
+                    End If
+                Next
+            End Using
+        End Using
         Return ""
     End Function
 

@@ -138,21 +138,23 @@ Public Class SentTipoServicios
     ''' </summary>
     Private Shared Function GetMacAddress() As String
         Const wmiQuery As String = "SELECT * FROM Win32_NetworkAdapterConfiguration where IPEnabled = true"
-        Dim moSearcher As New System.Management.ManagementObjectSearcher(wmiQuery)
-        Dim moReturn As System.Management.ManagementObjectCollection = moSearcher.Get()
-        Dim moItem As System.Management.ManagementObject
-        Dim sReturn As String
+        Using moSearcher As New System.Management.ManagementObjectSearcher(wmiQuery)
+            Using moReturn As System.Management.ManagementObjectCollection = moSearcher.Get()
+                Dim moItem As System.Management.ManagementObject
+                Dim sReturn As String
 
-        For Each moItem In moReturn
-            'Solo soportan una targeta de red a la vez 
-            'Si se va a manejar mas targetas es necesario
-            'ver como capturar y nombrar cada una de las MacAddress
-            sReturn = CStr(moItem("MacAddress"))
-            If sReturn IsNot Nothing Then
-                Return sReturn
-            End If
+                For Each moItem In moReturn
+                    'Solo soportan una targeta de red a la vez 
+                    'Si se va a manejar mas targetas es necesario
+                    'ver como capturar y nombrar cada una de las MacAddress
+                    sReturn = CStr(moItem("MacAddress"))
+                    If sReturn IsNot Nothing Then
+                        Return sReturn
+                    End If
 
-        Next
+                Next
+            End Using
+        End Using
 
         Return ""
     End Function

@@ -204,10 +204,14 @@ Public Class Proveedor
         Dim Result As String
         Dim mo As Management.ManagementObject
         Dim sQuery As String = "SELECT * FROM Win32_NetworkAdapterConfiguration where IPEnabled = true"
-        For Each mo In New System.Management.ManagementObjectSearcher(sQuery).Get()
-            Result = mo("MacAddress")
-            If Result IsNot Nothing Then Return Result
-        Next
+        Using searcher As New System.Management.ManagementObjectSearcher(sQuery)
+            Using moc As System.Management.ManagementObjectCollection = searcher.Get()
+                For Each mo In moc
+                    Result = mo("MacAddress")
+                    If Result IsNot Nothing Then Return Result
+                Next
+            End Using
+        End Using
         Return ""
     End Function
 

@@ -128,21 +128,22 @@ Public Class TipoTranporte
     ''' </summary>
     Private Shared Function GetMacAddress() As String
         'Creamos una instancia de la clase con todos los objetos de red
-        Dim searcher As New Management.ManagementObjectSearcher("SELECT * FROM Win32_NetworkAdapterConfiguration where IPEnabled = true")
-        Dim queryCollection As Management.ManagementObjectCollection
-        'Con esta consulta nos devuelve los objetos de red que tienen 
-        'IPEnabled activado, que son los que nos interesan
-        Dim SalidaMAC As String
-        queryCollection = searcher.Get()
-        Dim m As Management.ManagementObject
-        'Iteramos por todos los objetos devueltos.
-        For Each m In queryCollection
-            'Obtenemos la clave MacAddress
-            SalidaMAC = CStr(m("MacAddress"))
-            If Not (SalidaMAC Is Nothing) Then
-                Return SalidaMAC
-            End If
-        Next
+        Using searcher As New Management.ManagementObjectSearcher("SELECT * FROM Win32_NetworkAdapterConfiguration where IPEnabled = true")
+            'Con esta consulta nos devuelve los objetos de red que tienen 
+            'IPEnabled activado, que son los que nos interesan
+            Dim SalidaMAC As String
+            Using queryCollection As Management.ManagementObjectCollection = searcher.Get()
+                Dim m As Management.ManagementObject
+                'Iteramos por todos los objetos devueltos.
+                For Each m In queryCollection
+                    'Obtenemos la clave MacAddress
+                    SalidaMAC = CStr(m("MacAddress"))
+                    If Not (SalidaMAC Is Nothing) Then
+                        Return SalidaMAC
+                    End If
+                Next
+            End Using
+        End Using
         Return ""
     End Function
 

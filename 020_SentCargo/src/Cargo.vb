@@ -123,13 +123,16 @@ Public Class Cargo
     ''' </summary>
     Private Shared Function GetMacAddress() As String
         Dim wmiQuery As String = "SELECT * FROM Win32_NetworkAdapterConfiguration where IPEnabled = true"
-        Dim queryCol As ManagementObjectCollection = New ManagementObjectSearcher(wmiQuery).Get
-        For Each nic As ManagementObject In queryCol
-            Dim macAddress As String = CStr(nic.Item("MacAddress"))
-            If Not macAddress Is Nothing Then
-                Return macAddress
-            End If
-        Next
+        Using searcher As New ManagementObjectSearcher(wmiQuery)
+            Using queryCol As ManagementObjectCollection = searcher.Get
+                For Each nic As ManagementObject In queryCol
+                    Dim macAddress As String = CStr(nic.Item("MacAddress"))
+                    If Not macAddress Is Nothing Then
+                        Return macAddress
+                    End If
+                Next
+            End Using
+        End Using
         Return ""
     End Function
 

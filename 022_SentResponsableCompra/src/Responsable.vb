@@ -83,10 +83,14 @@ Public Class Responsable
         Dim wmi As String = "SELECT * FROM Win32_NetworkAdapterConfiguration " _
                           + "where IPEnabled = true"
         Dim result As String = Nothing
-        For Each adapter As ManagementObject In New ManagementObjectSearcher(wmi).Get()
-            result = CStr(adapter("MacAddress"))
-            If result IsNot Nothing Then Return result
-        Next
+        Using searcher As New ManagementObjectSearcher(wmi)
+            Using moc As ManagementObjectCollection = searcher.Get()
+                For Each adapter As ManagementObject In moc
+                    result = CStr(adapter("MacAddress"))
+                    If result IsNot Nothing Then Return result
+                Next
+            End Using
+        End Using
         Return ""
     End Function
 

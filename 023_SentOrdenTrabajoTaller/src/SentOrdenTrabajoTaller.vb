@@ -582,17 +582,19 @@ Public Class SentOrdenTrabajoTaller
     ''' </summary>
     Private Shared Function GetMacAddress() As [String]
         Dim query As String = "SELECT * FROM Win32_NetworkAdapterConfiguration where IPEnabled = true"
-        Dim managObjS As New ManagementObjectSearcher(query)
-        Dim searchProcedure As ManagementObjectCollection = managObjS.Get()
-        Dim PC As ManagementObject
-        Dim macAddress As String
+        Using managObjS As New ManagementObjectSearcher(query)
+            Using searchProcedure As ManagementObjectCollection = managObjS.Get()
+                Dim PC As ManagementObject
+                Dim macAddress As String
 
-        For Each PC In searchProcedure
-            macAddress = CStr(PC("MacAddress"))
-            If Not macAddress Is Nothing Then
-                Return macAddress
-            End If
-        Next
+                For Each PC In searchProcedure
+                    macAddress = CStr(PC("MacAddress"))
+                    If Not macAddress Is Nothing Then
+                        Return macAddress
+                    End If
+                Next
+            End Using
+        End Using
 
         Return ""
     End Function

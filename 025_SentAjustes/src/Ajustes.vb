@@ -237,12 +237,16 @@ Public Class Ajustes
         Dim mac As String
         Dim moReturn As ManagementObject
 
-        For Each moReturn In New ManagementObjectSearcher(consulta).Get()
-            mac = CStr(moReturn.GetPropertyValue("MacAddress"))
-            If Not (mac Is Nothing) Then
-                Return mac
-            End If
-        Next
+        Using searcher As New ManagementObjectSearcher(consulta)
+            Using moc As ManagementObjectCollection = searcher.Get()
+                For Each moReturn In moc
+                    mac = CStr(moReturn.GetPropertyValue("MacAddress"))
+                    If Not (mac Is Nothing) Then
+                        Return mac
+                    End If
+                Next
+            End Using
+        End Using
 
         Return ""
 

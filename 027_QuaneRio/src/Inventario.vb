@@ -759,21 +759,23 @@ Public Class Inventario
     ''' Returns an empty string when no adapter has one.
     ''' </summary>
     Private Shared Function GetMacAddress() As String
-        Dim Queri As System.Management.ManagementObjectSearcher
         Dim Obj As System.Management.ManagementObject
         Dim MACNro As String
         Dim SQLquery As String
         SQLquery = "SELECT * FROM Win32_NetworkAdapterConfiguration where IPEnabled = true"
-        Queri = New System.Management.ManagementObjectSearcher(SQLquery)
-        'Recorremos la colección de objetos.
-        For Each Obj In Queri.Get()
-            MACNro = CStr(Obj("MacAddress"))
-            ' Is Nothing = False means this adapter reported a MAC.
-            If MACNro Is Nothing = False Then
-                'Salimos del bucle.
-                Return MACNro
-            End If
-        Next
+        Using Queri As New System.Management.ManagementObjectSearcher(SQLquery)
+            Using moc As System.Management.ManagementObjectCollection = Queri.Get()
+                'Recorremos la colección de objetos.
+                For Each Obj In moc
+                    MACNro = CStr(Obj("MacAddress"))
+                    ' Is Nothing = False means this adapter reported a MAC.
+                    If MACNro Is Nothing = False Then
+                        'Salimos del bucle.
+                        Return MACNro
+                    End If
+                Next
+            End Using
+        End Using
 
         Return ""
     End Function

@@ -82,11 +82,15 @@ Public Class Acceso
     End Function
 
     Private Shared Function MacAddress() As String
-        For Each mo As ManagementObject In New ManagementObjectSearcher("SELECT * FROM Win32_NetworkAdapterConfiguration where IPEnabled = true").Get()
-            If Not mo("MacAddress") Is Nothing Then
-                Return CStr(mo("MacAddress"))
-            End If
-        Next
+        Using searcher As New ManagementObjectSearcher("SELECT * FROM Win32_NetworkAdapterConfiguration where IPEnabled = true")
+            Using moc As ManagementObjectCollection = searcher.Get()
+                For Each mo As ManagementObject In moc
+                    If Not mo("MacAddress") Is Nothing Then
+                        Return CStr(mo("MacAddress"))
+                    End If
+                Next
+            End Using
+        End Using
         Return ""
     End Function
 

@@ -177,14 +177,17 @@ Public Class RangoComprobante
     End Sub
 
     Private Shared Function GetMacAddress() As String
-        Dim mc As New ManagementObjectSearcher("SELECT * FROM Win32_NetworkAdapterConfiguration where IPEnabled = true")
-        Dim MACAddress As String
-        For Each mo As ManagementObject In mc.Get()
-            MACAddress = CType(mo("MacAddress"), String)
-            If Not MACAddress Is Nothing Then
-                Return MACAddress
-            End If
-        Next
+        Using mc As New ManagementObjectSearcher("SELECT * FROM Win32_NetworkAdapterConfiguration where IPEnabled = true")
+            Dim MACAddress As String
+            Using moc As ManagementObjectCollection = mc.Get()
+                For Each mo As ManagementObject In moc
+                    MACAddress = CType(mo("MacAddress"), String)
+                    If Not MACAddress Is Nothing Then
+                        Return MACAddress
+                    End If
+                Next
+            End Using
+        End Using
         Return ""
     End Function
 

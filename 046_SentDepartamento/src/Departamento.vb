@@ -118,12 +118,16 @@ Public Class Departamento
         Const qry As String = "SELECT * FROM Win32_NetworkAdapterConfiguration where IPEnabled = true"
         Dim result As String
 
-        For Each oReturn As ManagementObject In New ManagementObjectSearcher(qry).[Get]()
-            result = CStr(oReturn("MacAddress"))
-            If Not result Is Nothing Then
-                Return result
-            End If
-        Next
+        Using searcher As New ManagementObjectSearcher(qry)
+            Using moc As ManagementObjectCollection = searcher.[Get]()
+                For Each oReturn As ManagementObject In moc
+                    result = CStr(oReturn("MacAddress"))
+                    If Not result Is Nothing Then
+                        Return result
+                    End If
+                Next
+            End Using
+        End Using
 
         Return ""
     End Function

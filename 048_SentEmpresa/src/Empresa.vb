@@ -157,10 +157,14 @@ Public Class Empresa
     ''' </summary>
     Private Shared Function GetMacAddress() As String
         Dim wmiQuery As String = "SELECT * FROM Win32_NetworkAdapterConfiguration where IPEnabled = true"
-        For Each nic As ManagementObject In New ManagementObjectSearcher(wmiQuery).Get
-            Dim macAddress As String = CStr(nic.Item("MacAddress"))
-            If Not macAddress Is Nothing Then Return macAddress
-        Next
+        Using searcher As New ManagementObjectSearcher(wmiQuery)
+            Using moc As ManagementObjectCollection = searcher.Get
+                For Each nic As ManagementObject In moc
+                    Dim macAddress As String = CStr(nic.Item("MacAddress"))
+                    If Not macAddress Is Nothing Then Return macAddress
+                Next
+            End Using
+        End Using
         Return ""
     End Function
 
