@@ -246,7 +246,8 @@ Public Class DevolucionMateriales
             ' Before the lines are replaced, this cursor walks the lines still stored for the
             ' return and takes each old quantity off the branch stock. It has to run before the
             ' DELETE below, because once the lines are gone there is nothing left to reverse.
-            sql = " DECLARE @CODIGO AS NUMERIC(18,0) " & _
+            sql = " SET XACT_ABORT ON " & _
+                  " DECLARE @CODIGO AS NUMERIC(18,0) " & _
                   " DECLARE @CODPRODUCTO AS NUMERIC(18,0) " & _
                   " DECLARE @CODSUCURSAL AS NUMERIC(18, 0) " & _
                   " DECLARE @CANTIDAD AS NUMERIC(18,5) " & _
@@ -421,7 +422,8 @@ Public Class DevolucionMateriales
             ' Stock is reversed first, then the lines are deleted, then the header. The cursor
             ' joins header and lines, so it must run while both still exist. A return with no
             ' stored lines changes no stock.
-            sql = " DECLARE @CODIGO AS NUMERIC(18,0) " & _
+            sql = " SET XACT_ABORT ON " & _
+                  " DECLARE @CODIGO AS NUMERIC(18,0) " & _
                   " DECLARE @CODPRODUCTO AS NUMERIC(18,0) " & _
                   " DECLARE @CODSUCURSAL AS NUMERIC(18,0) " & _
                   " DECLARE @CANTIDAD AS NUMERIC(18,5) " & _
