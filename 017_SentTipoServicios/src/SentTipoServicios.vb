@@ -215,10 +215,11 @@ Public Class SentTipoServicios
             da = New SqlDataAdapter(cmd)
             da.Fill(dtCodigo)
         Catch ex As Exception
+            MsgBox(ex.ToString)
         Finally
             ser.Cerrar(sqlc)
         End Try
-        ' If the query fails, the error is dropped and the table comes back empty.
+        ' If the query fails, the error is shown and the table comes back empty.
         Return dtCodigo
     End Function
 

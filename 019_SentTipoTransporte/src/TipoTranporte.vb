@@ -187,7 +187,7 @@ Public Class TipoTranporte
 
     Public Function DsRecorrerCodigo(ByVal codigo As Long) As DataTable
         ' The same DataTable instance is returned on every call. Clearing it also empties any
-        ' table a caller kept from an earlier call. On error, the result has no rows.
+        ' table a caller kept from an earlier call. On error, the exception reaches the caller.
         dtCodigo.Rows.Clear()
         ser.Abrir(sqlc)
         sql = ""
@@ -198,6 +198,7 @@ Public Class TipoTranporte
             da = New SqlClient.SqlDataAdapter(cmd)
             da.Fill(dtCodigo)
         Catch ex As Exception
+            Throw
         Finally
             ser.Cerrar(sqlc)
         End Try

@@ -172,7 +172,7 @@ Public Class Cargo
 
     Public Function DsRecorrerCodigo(ByVal codigo As Long) As DataTable
         ' The returned table is this instance's field, so a later call clears and refills what an
-        ' earlier caller holds. If the query fails, the table comes back as filled so far.
+        ' earlier caller holds. If the query fails, the error is passed to the caller.
         dtCodigo.Rows.Clear()
         ser.Abrir(sqlc)
         sql = ""
@@ -183,7 +183,7 @@ Public Class Cargo
             da = New SqlDataAdapter(cmd)
             da.Fill(dtCodigo)
         Catch ex As Exception
-
+            Throw
         Finally
             ser.Cerrar(sqlc)
         End Try

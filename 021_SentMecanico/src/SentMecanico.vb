@@ -206,7 +206,7 @@ Public Class SentMecanico
     Public Function DsRecorrerCodigo(ByVal codigo As Long) As DataTable
 
         ' The same DataTable instance is returned on every call and cleared first. A table
-        ' returned earlier changes with each call, and a failed query returns it empty.
+        ' returned earlier changes with each call, and a failed query throws to the caller.
         dtCodigo.Rows.Clear()
         ser.Abrir(sqlc)
 
@@ -220,6 +220,7 @@ Public Class SentMecanico
             da.Fill(dtCodigo)
 
         Catch ex As Exception
+            Throw
 
         Finally
             ser.Cerrar(sqlc)

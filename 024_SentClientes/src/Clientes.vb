@@ -468,7 +468,7 @@ Public Class Clientes
 
     ''' <summary>
     ''' The same DataTable instance is cleared and refilled on every call, so a table returned
-    ''' earlier changes too. On error the table comes back empty.
+    ''' earlier changes too. On error the message is shown and the table comes back empty.
     ''' </summary>
     Public Function DsRecorrerCodigo(ByVal codigo As Long) As DataTable
         dtCodigo.Rows.Clear()
@@ -482,6 +482,7 @@ Public Class Clientes
             da = New SqlDataAdapter(cmd)
             da.Fill(dtCodigo)
         Catch ex As Exception
+            MsgBox(ex.ToString)
         Finally
             ser.Cerrar(sqlc)
         End Try

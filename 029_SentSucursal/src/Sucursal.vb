@@ -217,8 +217,8 @@ Public Class Sucursal
 
     ''' <summary>
     ''' The same DataTable instance is cleared and refilled on each call, so a caller still holding
-    ''' an earlier result sees it change. Errors are swallowed, so a failed query cannot be told
-    ''' apart from a company with no branches.
+    ''' an earlier result sees it change. Errors are shown, and a failed query returns the table
+    ''' empty.
     ''' </summary>
     Public Function DsRecorrerCodigo(ByVal codigo As Long) As DataTable
         dtCodigo.Rows.Clear()
@@ -233,7 +233,7 @@ Public Class Sucursal
             da = New SqlDataAdapter(cmd)
             da.Fill(dtCodigo)
         Catch ex As Exception
-
+            MsgBox(ex.ToString)
         Finally
             ser.Cerrar(sqlc)
         End Try
