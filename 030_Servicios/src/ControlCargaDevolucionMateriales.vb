@@ -750,6 +750,7 @@ Public Class ControlCargaDevolucionMateriales
             monedaco = funcion.Moneda_Cotizacion(EmpCodigo, TextBox19.Tag, Fecha2.FechaCadena).Tables("Table")
             TxtMoneda1.TextoSQL(monedaco.Rows(0)("COTIZACION1VENTA"))
         Catch ex As Exception
+            TxtMoneda1.TxtMonedaBase = "0"
         Finally
             If TxtMoneda1.Text = "" OrElse CDbl(TxtMoneda1.Text) = 0 Then
                 Principal.Mensaje("No existe una cotización cargada para la fecha " & Fecha2.FechaCadena & " , por favor ingrese una")

@@ -73,6 +73,8 @@ Partial Public Class DevolucionMateriales
             TxtMoneda1.TextoSQL(dtCotizacion.Rows(0)("COTIZACION1VENTA"))
             TxtMoneda2.TextoSQL(dtCotizacion.Rows(0)("COTIZACION2VENTA"))
         Catch ex As Exception
+            TxtMoneda1.TxtMonedaBase = "0"
+            TxtMoneda2.TxtMonedaBase = "0"
 
         Finally
             If CType(TxtMoneda1, TxtMoneda.TxtMoneda).Text = "" OrElse CType(TxtMoneda1, TxtMoneda.TxtMoneda).Text = 0 Then

@@ -571,6 +571,10 @@ Partial Public Class Inventario
             TxtMoneda1.TextoSQL(TxtMoneda1.Text)
             TxtMoneda2.TextoSQL(TxtMoneda2.Text)
         Catch ex As Exception
+            TxtMoneda1.DataBindings.Clear()
+            TxtMoneda2.DataBindings.Clear()
+            TxtMoneda1.Text = "0"
+            TxtMoneda2.Text = "0"
         Finally
             If TxtMoneda1.Text = "0" Or TxtMoneda2.Text = "0" Then
                 Principal.Mensaje("No existe una cotización cargada para la fecha " & Fecha1.FechaCadena & " , por favor ingrese una")

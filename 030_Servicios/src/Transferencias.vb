@@ -583,6 +583,10 @@ Public Class Transferencias
             TxtMoneda1.TextoSQL(TxtMoneda1.Text)
             TxtMoneda2.TextoSQL(TxtMoneda2.Text)
         Catch
+            TxtMoneda1.DataBindings.Clear()
+            TxtMoneda2.DataBindings.Clear()
+            TxtMoneda1.Text = ""
+            TxtMoneda2.Text = ""
         Finally
             ' This runs even after an exception, so a missing rate for the date is always
             ' reported.
