@@ -360,6 +360,7 @@ Public Class ControlCargaDevolucionMateriales
         If KeyAscii = 42 Then
             Principal.Mensaje(Fecha1.Mensaje)
             KeyAscii = 0
+            e.Handled = True
         End If
     End Sub
 
@@ -371,6 +372,7 @@ Public Class ControlCargaDevolucionMateriales
         If KeyAscii = 42 Then
             Principal.Mensaje(Fecha2.Mensaje)
             KeyAscii = 0
+            e.Handled = True
         End If
     End Sub
 

@@ -501,7 +501,7 @@ Partial Public Class Cotizacion
     End Sub
 
     ''' <summary>
-    ''' '*' shows the date control's message without suppressing the key.
+    ''' '*' shows the date control's message and suppresses the key.
     ''' </summary>
     Private Sub Fecha1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Fecha1.KeyPress
         Dim KeyAscii As Short = CShort(Asc(e.KeyChar))
@@ -510,6 +510,7 @@ Partial Public Class Cotizacion
         End If
         If KeyAscii = 42 Then
             Principal.Mensaje(Fecha1.Mensaje)
+            e.Handled = True
         End If
 
     End Sub

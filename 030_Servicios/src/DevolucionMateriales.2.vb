@@ -363,6 +363,7 @@ Partial Public Class DevolucionMateriales
         End If
         If KeyAscii = 42 Then
             Call Principal.Mensaje(Fecha1.Mensaje)
+            e.Handled = True
         End If
 
     End Sub

@@ -795,6 +795,7 @@ Partial Public Class OrdenTrabajo
                 Fecha2.Focus()
             Case 42
                 Mensaje(Fecha1.Mensaje)
+                e.Handled = True
         End Select
     End Sub
 
@@ -804,6 +805,7 @@ Partial Public Class OrdenTrabajo
                 TextBox7.Focus()
             Case 42
                 Mensaje(Fecha2.Mensaje)
+                e.Handled = True
         End Select
     End Sub
 

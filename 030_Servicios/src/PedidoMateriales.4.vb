@@ -393,8 +393,9 @@ Partial Public Class PedidoMateriales
             Me.TextBox7.Focus()
         End If
         If IntAsci = 42 Then
-            ' Fecha1 takes any key. "*" shows the date control's own message.
+            ' Fecha1 takes any other key. "*" shows the date control's own message and is not typed.
             Mensaje(Me.Fecha1.Mensaje)
+            e.Handled = True
         End If
     End Sub
 
