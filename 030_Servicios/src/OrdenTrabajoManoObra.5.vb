@@ -463,9 +463,9 @@ Partial Public Class OrdenTrabajoManoObra : Inherits System.Windows.Forms.Form
     Private Sub EliminarDetalle()
 
         If linea >= 0 Then
-            ' An empty description means no line is loaded, so nothing is deleted. The selection
-            ' is only cleared.
-            If Me.TextBox6.Text = "" Then
+            ' An empty description, or a form not in edit mode, means no line is loaded from the
+            ' grid, so nothing is deleted. The selection is only cleared.
+            If Me.TextBox6.Text = "" OrElse estadoDetalle <> 2 Then
                 Try
                     ' Any failure to unselect is ignored so focus still moves on.
                     Me.dgDetalle.UnSelect(Me.dgDetalle.CurrentRowIndex)

@@ -364,9 +364,10 @@ Partial Public Class OrdenTrabajoSolucion
     End Sub
     Private Sub EliminarDetalle()
         If linea >= 0 Then
-            ' An empty description means no line is loaded. Only the grid selection is dropped,
-            ' and the method returns without touching the table.
-            If Me.TextBox6.Text = "" Then
+            ' An empty description, or a form not in edit mode, means no line is loaded from the
+            ' grid. Only the grid selection is dropped, and the method returns without touching the
+            ' table.
+            If Me.TextBox6.Text = "" OrElse estadoDetalle <> 2 Then
                 Try
                     ' Any failure to unselect is ignored. Focus still moves to TextBox1.
                     dgDetalle.UnSelect(dgDetalle.CurrentRowIndex)
