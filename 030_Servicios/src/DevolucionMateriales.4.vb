@@ -278,6 +278,7 @@ Partial Public Class DevolucionMateriales
                 estadoDetalle = 0
             Else
                 dgDetalle.UnSelect(dgDetalle.CurrentRowIndex)
+                estadoDetalle = 0
             End If
             frm.Dispose()
         End If

@@ -1356,6 +1356,7 @@ Partial Public Class OrdenTrabajo
                 estadoDetalle = 0
             Else
                 dgDetalle.UnSelect(dgDetalle.CurrentRowIndex)
+                estadoDetalle = 0
             End If
 
             mens.Dispose()

@@ -406,6 +406,7 @@ Partial Public Class OrdenTrabajoSolucion
 
                 Else
                     dgDetalle.UnSelect(dgDetalle.CurrentRowIndex)
+                    estadoDetalle = 0
                 End If
                 dlgMensaje.Dispose()
             End If

@@ -378,6 +378,7 @@ Partial Public Class PedidoMateriales
                 maketotales()
             Else
                 Me.dgDetalle.UnSelect(Me.dgDetalle.CurrentRowIndex)
+                estadoDetalle = 0
             End If
             f.Dispose()
         End If
