@@ -435,6 +435,8 @@ Partial Public Class OrdenTrabajoManoObra
         Me.CargarDatos = True
         If cmdGrabar.Text = "&Grabar Mod." Then
             cmdGrabar.Text = "&Grabar"
+            linea = 0
+            estadoDetalle = 0
         Else
             Me.Limpiar()
             ' actualizaDetalle is held False only while VerificarDatos reloads and is restored

@@ -394,6 +394,8 @@ Partial Public Class OrdenTrabajoSolucion
                 CargarDatos = True
                 If cmdGrabar.Text = "&Grabar Mod." Then
                     cmdGrabar.Text = "&Grabar"
+                    linea = 0
+                    estadoDetalle = 0
                 Else
                     Limpiar()
                     ' The reload runs with actualizaDetalle off, and the flag is set back on

@@ -459,6 +459,8 @@ Partial Public Class PedidoMateriales
             ' DsRecorrerCodigo returns it last.
             If cmdGrabar.Text = "&Grabar Mod." Then
                 cmdGrabar.Text = "&Grabar"
+                linea = 0
+                estadoDetalle = 0
             Else
                 Limpiar()
                 ' actualizaDetalle is False only while the list reloads after an insert.
