@@ -289,6 +289,9 @@ Partial Public Class DevolucionMateriales
                 reporte.SetDataSource(informe.ImpOrdenTrabajo(Val(Me.Tag)))
                 reporte.PrintOptions.PrinterName = nomImpresora
                 reporte.PrintToPrinter(1, False, 0, 0)
+                reporte.Close()
+                reporte.Dispose()
+                Ver.Dispose()
             End If
         Else
             Call Principal.Mensaje("Comprobante no impreso")

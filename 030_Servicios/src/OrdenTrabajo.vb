@@ -735,6 +735,9 @@ Partial Public Class OrdenTrabajo
                 reporte.PrintOptions.PrinterName = nomImpresora
                 ' Prints one copy, not collated; page range 0 to 0 means all pages.
                 reporte.PrintToPrinter(1, False, 0, 0)
+                reporte.Close()
+                reporte.Dispose()
+                Ver.Dispose()
             End If
         Else
             Mensaje("Comprobante no impreso")

@@ -320,6 +320,9 @@ Partial Public Class PedidoMateriales
 
                 ' This prints one copy, not collated. Start and end page 0 print every page.
                 reporte.PrintToPrinter(1, False, 0, 0)
+                reporte.Close()
+                reporte.Dispose()
+                Ver.Dispose()
             End If
 
         Else
