@@ -9,7 +9,7 @@ Partial Public Class Ajustes
         ' Repaints the gradient with the new colours.
         Me.Refresh()
         ' The colour name is what _Closing writes to the settings file and what Configuraciones
-        ' reads back with Color.FromName.
+        ' reads back with ColorDesdeNombre.
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString
     End Sub
@@ -57,10 +57,10 @@ Partial Public Class Ajustes
             If xmlNodo.Name = "add" Then
                 ' Keys are the form's Name followed by "Color1" or "Color2".
                 If xmlNodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    Me.TopLeftColor.Color = System.Drawing.Color.FromName(xmlNodo.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = ColorDesdeNombre(xmlNodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If xmlNodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    Me.BottomRightColor.Color = System.Drawing.Color.FromName(xmlNodo.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = ColorDesdeNombre(xmlNodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next

@@ -64,7 +64,7 @@ Public Class AutorizacionOrdenTrabajo
         documento.Load(archivo.FullName)
         ' Only existing "add" entries are read. The keys are the form Name (value "1" means
         ' maximized, any other value means normal) and Name + "Color1" / "Color2" (a colour name
-        ' for Color.FromName). Every "add" element must have both key and value attributes.
+        ' for ColorDesdeNombre). Every "add" element must have both key and value attributes.
         For Each nodo In documento("configuration")("Usuario") ' Recorremos los nodos del archivo para obtener los valores
             If nodo.Name = "add" Then
                 If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString Then
@@ -75,10 +75,10 @@ Public Class AutorizacionOrdenTrabajo
                     End If
                 End If
                 If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then
-                    Me.TopLeftColor.Color = Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = ColorDesdeNombre(nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then
-                    Me.BottomRightColor.Color = Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = ColorDesdeNombre(nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next

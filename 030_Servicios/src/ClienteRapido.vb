@@ -69,10 +69,10 @@ Public Class ClienteRapido
                     End If
                 End If
                 If unParam.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then
-                    Me.TopLeftColor.Color = Drawing.Color.FromName((unParam.Attributes.GetNamedItem("value").Value.ToString))
+                    Me.TopLeftColor.Color = ColorDesdeNombre((unParam.Attributes.GetNamedItem("value").Value.ToString))
                 End If
                 If unParam.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then
-                    Me.BottomRightColor.Color = Drawing.Color.FromName((unParam.Attributes.GetNamedItem("value").Value.ToString))
+                    Me.BottomRightColor.Color = ColorDesdeNombre((unParam.Attributes.GetNamedItem("value").Value.ToString))
                 End If
             End If
         Next unParam

@@ -27,7 +27,7 @@ Partial Public Class ControlCargaAjustes
         ' Repaints with the new colours. Color1 and Color2 are only set here, and _Closing writes
         ' them back to the file as they stand.
         Me.Refresh()
-        ' Color.Name is the text Configuraciones later hands to Color.FromName.
+        ' Color.Name is the text Configuraciones later hands to ColorDesdeNombre.
         Color1 = TopLeftColor.Color.Name.ToString()
         Color2 = BottomRightColor.Color.Name.ToString()
     End Sub
@@ -84,10 +84,10 @@ Partial Public Class ControlCargaAjustes
                     End If
                 End If
                 If xe.Attributes.GetNamedItem("key").Value = Me.Name.ToString() & "Color1" Then
-                    TopLeftColor.Color = Color.FromName(xe.Attributes.GetNamedItem("value").Value.ToString())
+                    TopLeftColor.Color = ColorDesdeNombre(xe.Attributes.GetNamedItem("value").Value.ToString())
                 End If
                 If xe.Attributes.GetNamedItem("key").Value = Me.Name.ToString() & "Color2" Then
-                    BottomRightColor.Color = Color.FromName(xe.Attributes.GetNamedItem("value").Value.ToString())
+                    BottomRightColor.Color = ColorDesdeNombre(xe.Attributes.GetNamedItem("value").Value.ToString())
                 End If
             End If
         Next

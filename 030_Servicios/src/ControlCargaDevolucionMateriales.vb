@@ -50,10 +50,10 @@ Public Class ControlCargaDevolucionMateriales
                     End If
                 End If
                 If Node.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    Me.TopLeftColor.Color = System.Drawing.Color.FromName(Node.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = ColorDesdeNombre(Node.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If Node.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    Me.BottomRightColor.Color = System.Drawing.Color.FromName(Node.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = ColorDesdeNombre(Node.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next

@@ -13,7 +13,7 @@ Public Class ControlCargaPedidoMateriales
     Dim canDecimales As Integer
 #Region "Codigo generado por el Diseñador "
     ''' <summary>
-    ''' Keeps the colour names so _Closing can store them, and Color.FromName in Configuraciones can
+    ''' Keeps the colour names so _Closing can store them, and ColorDesdeNombre in Configuraciones can
     ''' turn them back into colours.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
@@ -70,10 +70,10 @@ Public Class ControlCargaPedidoMateriales
                     End If
                 End If
                 If elemento.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    TopLeftColor.Color = Color.FromName(elemento.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorDesdeNombre(elemento.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If elemento.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    BottomRightColor.Color = Color.FromName(elemento.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorDesdeNombre(elemento.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next

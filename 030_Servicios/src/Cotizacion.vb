@@ -40,8 +40,8 @@ Partial Public Class Cotizacion
 #Region "****** FORMULARY ******"
 
     ''' <summary>
-    ''' Refresh repaints the gradient with the new colour. Only colours that have a known name
-    ''' round-trip through Color.Name and Color.FromName.
+    ''' Refresh repaints the gradient with the new colour. Colours, named or not,
+    ''' round-trip through Color.Name and ColorDesdeNombre.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As EventArgs) _
     Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
@@ -124,7 +124,7 @@ Partial Public Class Cotizacion
 
                     ' An unknown name gives a colour with all ARGB components zero.
                     Me.TopLeftColor.Color = _
-                    Color.FromName _
+                    ColorDesdeNombre _
                     (Nodo.Attributes.GetNamedItem("value").Value.ToString)
 
                 End If
@@ -132,7 +132,7 @@ Partial Public Class Cotizacion
                 Me.Name.ToString & "Color2" Then
 
                     Me.BottomRightColor.Color = _
-                    Color.FromName _
+                    ColorDesdeNombre _
                     (Nodo.Attributes.GetNamedItem("value").Value.ToString)
 
 

@@ -67,11 +67,11 @@ Partial Public Class Inventario
             If Configuracion.Name = "add" Then
 
                 If Configuracion.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then
-                    TopLeftColor.Color = System.Drawing.Color.FromName(Configuracion.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorDesdeNombre(Configuracion.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
                 If Configuracion.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then
-                    BottomRightColor.Color = System.Drawing.Color.FromName(Configuracion.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorDesdeNombre(Configuracion.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
             End If

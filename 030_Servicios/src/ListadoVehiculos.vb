@@ -20,7 +20,7 @@ Public Class ListadoVehiculos
 	Private Sub ColorChanged(ByVal sender As Object, ByVal e As EventArgs) _
 	Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
 		Refresh()
-		' Name is the text that Color.FromName reads back in Configuraciones.
+		' Name is the text that ColorDesdeNombre reads back in Configuraciones.
 		Color1 = TopLeftColor.Color.Name.ToString()
 		Color2 = BottomRightColor.Color.Name.ToString()
 	End Sub
@@ -86,10 +86,10 @@ Public Class ListadoVehiculos
 				If nodeApp.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
 					' Setting the colour raises ColorChanged, which fills Color1 and Color2 for
 					' _Closing.
-					TopLeftColor.Color = Color.FromName(nodeApp.Attributes.GetNamedItem("value").Value.ToString)
+					TopLeftColor.Color = ColorDesdeNombre(nodeApp.Attributes.GetNamedItem("value").Value.ToString)
 				End If
 				If nodeApp.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-					BottomRightColor.Color = Color.FromName(nodeApp.Attributes.GetNamedItem("value").Value.ToString)
+					BottomRightColor.Color = ColorDesdeNombre(nodeApp.Attributes.GetNamedItem("value").Value.ToString)
 				End If
 			End If
 

@@ -35,7 +35,7 @@ Partial Public Class OrdenTrabajo
         Me.Refresh()
 
         ' Colour names are kept as strings, which _Closing writes back and Configuraciones reads
-        ' with Color.FromName.
+        ' with ColorDesdeNombre.
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString
     End Sub
@@ -84,10 +84,10 @@ Partial Public Class OrdenTrabajo
                     End If
                 End If
                 If de.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    TopLeftColor.Color = System.Drawing.Color.FromName(de.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorDesdeNombre(de.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If de.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    BottomRightColor.Color = System.Drawing.Color.FromName(de.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorDesdeNombre(de.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next

@@ -71,10 +71,10 @@ Partial Public Class OrdenTrabajoTaller
                     End If
                 End If
                 If Xn.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    TopLeftColor.Color = Color.FromName(Xn.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorDesdeNombre(Xn.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If Xn.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    BottomRightColor.Color = Color.FromName(Xn.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorDesdeNombre(Xn.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next

@@ -378,6 +378,15 @@ Module Principal
 
     End Sub
 
+    Public Function ColorDesdeNombre(ByVal nombre As String) As Color
+        Dim Resultado As Color = Color.FromName(nombre)
+        Dim Argb As Integer
+        If Not Resultado.IsKnownColor AndAlso Integer.TryParse(nombre, Globalization.NumberStyles.HexNumber, Nothing, Argb) Then
+            Resultado = Color.FromArgb(Argb)
+        End If
+        Return Resultado
+    End Function
+
     ''' <summary>
     ''' Reads the IpMaquina entry from the Usuario section of the XML file beside the executable; a
     ''' later duplicate key overwrites an earlier one, and without a match IpMaquina keeps its

@@ -10,7 +10,7 @@ Public Class RangoOrdenTrabajoCerradaFecha
     Dim Color2 As String
 
     ''' <summary>
-    ''' Colours are kept by Color.Name so that Color.FromName can restore them when Configuraciones
+    ''' Colours are kept by Color.Name so that ColorDesdeNombre can restore them when Configuraciones
     ''' reads the settings file on the next load.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As EventArgs) Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
@@ -69,11 +69,11 @@ Public Class RangoOrdenTrabajoCerradaFecha
                 End If
 
                 If childnode.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    TopLeftColor.Color = System.Drawing.Color.FromName(childnode.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorDesdeNombre(childnode.Attributes.GetNamedItem("value").Value.ToString)
 
                 End If
                 If childnode.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    BottomRightColor.Color = System.Drawing.Color.FromName(childnode.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorDesdeNombre(childnode.Attributes.GetNamedItem("value").Value.ToString)
 
                 End If
             End If

@@ -87,10 +87,10 @@ Public Class StockValorizado
                     End If
                 End If
                 If root.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    TopLeftColor.Color = System.Drawing.Color.FromName(root.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorDesdeNombre(root.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If root.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    BottomRightColor.Color = System.Drawing.Color.FromName(root.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorDesdeNombre(root.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next

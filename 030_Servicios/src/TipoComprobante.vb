@@ -33,7 +33,7 @@ Public Class TipoComprobante
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As EventArgs) _
 Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         Me.Refresh()
-        ' Colours are stored by name so Configuraciones can rebuild them with Color.FromName.
+        ' Colours are stored by name so Configuraciones can rebuild them with ColorDesdeNombre.
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString
     End Sub ' ColorChanged
@@ -100,10 +100,10 @@ Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
                     End If
                 End If
                 If elemento.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    TopLeftColor.Color = Color.FromName(elemento.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorDesdeNombre(elemento.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If elemento.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    BottomRightColor.Color = Color.FromName(elemento.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorDesdeNombre(elemento.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next

@@ -74,10 +74,10 @@ Public Class TipoServicio
                     End If
                 End If
                 If NodoTipo.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then
-                    TopLeftColor.Color = Color.FromName(NodoTipo.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorDesdeNombre(NodoTipo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If NodoTipo.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then
-                    BottomRightColor.Color = Color.FromName(NodoTipo.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorDesdeNombre(NodoTipo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next

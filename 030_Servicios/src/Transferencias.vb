@@ -89,10 +89,10 @@ Public Class Transferencias
         For Each cAppSettings In refDoc("configuration")("Usuario")
             If cAppSettings.Name = "add" Then
                 If cAppSettings.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    TopLeftColor.Color = System.Drawing.Color.FromName(cAppSettings.Attributes.GetNamedItem("value").Value.ToString())
+                    TopLeftColor.Color = ColorDesdeNombre(cAppSettings.Attributes.GetNamedItem("value").Value.ToString())
                 End If
                 If cAppSettings.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    BottomRightColor.Color = System.Drawing.Color.FromName(cAppSettings.Attributes.GetNamedItem("value").Value.ToString())
+                    BottomRightColor.Color = ColorDesdeNombre(cAppSettings.Attributes.GetNamedItem("value").Value.ToString())
                 End If
             End If
         Next
