@@ -473,24 +473,15 @@ Partial Public Class BuscarCuenta
                 If node.Attributes.GetNamedItem("key").Value = "BuscarCuentaColor1" Then
                     ' Color.FromName does not fail on an unknown name; it yields a colour whose
                     ' ARGB is all zero.
-                    TopLeftColor.Color = LeerColor(node.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorDesdeNombre(node.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If node.Attributes.GetNamedItem("key").Value = "BuscarCuentaColor2" Then
-                    BottomRightColor.Color = LeerColor(node.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorDesdeNombre(node.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
             End If
         Next
     End Sub
-
-    Private Function LeerColor(ByVal valor As String) As Color
-        Dim c As Color = Color.FromName(valor)
-        Dim argb As Integer
-        If Not c.IsKnownColor AndAlso Integer.TryParse(valor, Globalization.NumberStyles.HexNumber, Globalization.CultureInfo.InvariantCulture, argb) Then
-            c = Color.FromArgb(argb)
-        End If
-        Return c
-    End Function
 
     ''' <summary>
     ''' Sets the dialog result from the last search, then writes the current order and colours back

@@ -21,18 +21,10 @@ Public Class CierreInventarioGeneral
         ' Repaints so the gradient picks up the new corner colour at once.
         Me.Refresh()
         ' Color.Name gives a colour name only for named colours. Other colours give a hex ARGB
-        ' string, which LeerColor reads back as hex when the form loads.
+        ' string, which ColorDesdeNombre reads back as hex when the form loads.
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString
     End Sub
-    Private Function LeerColor(ByVal Valor As String) As Color
-        Dim Resultado As Color = Color.FromName(Valor)
-        If Not Resultado.IsKnownColor Then
-            Dim Argb As Integer
-            If Integer.TryParse(Valor, System.Globalization.NumberStyles.HexNumber, Nothing, Argb) Then Resultado = Color.FromArgb(Argb)
-        End If
-        Return Resultado
-    End Function
     Protected Overrides Sub OnPaintBackground(ByVal e As System.Windows.Forms.PaintEventArgs)
         Dim myBrush As System.Drawing.Brush = Nothing
         Try
@@ -76,10 +68,10 @@ Public Class CierreInventarioGeneral
                     End If
                 End If
                 If NodoHijo.Attributes.GetNamedItem("key").Value = Name.ToString + "Color1" Then
-                    TopLeftColor.Color = LeerColor(NodoHijo.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorDesdeNombre(NodoHijo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If NodoHijo.Attributes.GetNamedItem("key").Value = Name.ToString + "Color2" Then
-                    BottomRightColor.Color = LeerColor(NodoHijo.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorDesdeNombre(NodoHijo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next

@@ -59,21 +59,11 @@ Partial Public Class DevolucionMateriales
                         Me.WindowState = FormWindowState.Normal
                     End If
                 End If
-                If Xlis.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then Me.TopLeftColor.Color = ColorDesdeTexto(Xlis.Attributes.GetNamedItem("value").Value.ToString)
-                If Xlis.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then Me.BottomRightColor.Color = ColorDesdeTexto(Xlis.Attributes.GetNamedItem("value").Value.ToString)
+                If Xlis.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then Me.TopLeftColor.Color = ColorDesdeNombre(Xlis.Attributes.GetNamedItem("value").Value.ToString)
+                If Xlis.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then Me.BottomRightColor.Color = ColorDesdeNombre(Xlis.Attributes.GetNamedItem("value").Value.ToString)
             End If
         Next
     End Sub
-    ' A colour that has no name is stored as its hexadecimal ARGB text.
-    Private Function ColorDesdeTexto(ByVal texto As String) As Color
-        Dim c As Color = Color.FromName(texto)
-        If c.IsKnownColor Then Return c
-        Try
-            Return Color.FromArgb(Convert.ToInt32(texto, 16))
-        Catch
-            Return c
-        End Try
-    End Function
     ''' <summary>
     ''' Only entries already in the file are updated. A missing key is not added, so that setting is
     ''' simply not saved.

@@ -87,31 +87,18 @@ Public Class ListaPrecios
                 End If
 
                 If node.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then
-                    ' The value is read with LeerColor to match the Color.Name text that
+                    ' The value is read with ColorDesdeNombre to match the Color.Name text that
                     ' _Closing saves. Both ends must keep using the name form.
-                    Me.TopLeftColor.Color = LeerColor(node.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = ColorDesdeNombre(node.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
                 If node.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then
-                    Me.BottomRightColor.Color = LeerColor(node.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = ColorDesdeNombre(node.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
             End If
         Next
     End Sub
-
-    ''' <summary>
-    ''' Reads a colour saved as Color.Name: a known colour name, or the ARGB hex text that Name
-    ''' gives for colours without a name.
-    ''' </summary>
-    Private Function LeerColor(ByVal valor As String) As System.Drawing.Color
-        Dim c As System.Drawing.Color = System.Drawing.Color.FromName(valor)
-        Dim argb As Integer
-        If Not c.IsKnownColor AndAlso Integer.TryParse(valor, System.Globalization.NumberStyles.HexNumber, Nothing, argb) Then
-            c = System.Drawing.Color.FromArgb(argb)
-        End If
-        Return c
-    End Function
 
     ''' <summary>
     ''' Writes the window state and colours back into the same file on every close. Only keys that

@@ -87,16 +87,6 @@ Public Class Mecanico
         Next
     End Sub
 
-    ' Custom colours are stored by Color.Name as an ARGB hex string.
-    Private Function ColorDesdeNombre(ByVal nombre As String) As Color
-        Dim argb As Integer
-        Dim c As Color = Color.FromName(nombre)
-        If Not c.IsKnownColor AndAlso Integer.TryParse(nombre, Globalization.NumberStyles.HexNumber, Globalization.CultureInfo.InvariantCulture, argb) Then
-            c = Color.FromArgb(argb)
-        End If
-        Return c
-    End Function
-
     Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim m_Assembly As Reflection.Assembly
         m_Assembly = Reflection.Assembly.GetExecutingAssembly()

@@ -87,14 +87,6 @@ Public Class Monedas
             End If
         Next
     End Sub
-    Private Function ColorDesdeNombre(ByVal nombre As String) As Color
-        Dim c As Color = Color.FromName(nombre)
-        Dim argb As Integer
-        If Not c.IsKnownColor AndAlso Integer.TryParse(nombre, Globalization.NumberStyles.HexNumber, Nothing, argb) Then
-            c = Color.FromArgb(argb)
-        End If
-        Return c
-    End Function
     ''' <summary>
     ''' Only existing keys are overwritten and no new entries are created. The file is saved on
     ''' every close.

@@ -120,19 +120,6 @@ Partial Public Class OrdenTrabajoManoObra
     End Sub
 
     ''' <summary>
-    ''' Turns a stored colour name back into a colour. Colours without a known name are stored
-    ''' as their ARGB value in hexadecimal.
-    ''' </summary>
-    Private Function ColorDesdeNombre(ByVal nombre As String) As Color
-        Dim c As Color = Color.FromName(nombre)
-        Dim argb As Integer
-        If Not c.IsKnownColor AndAlso Integer.TryParse(nombre, System.Globalization.NumberStyles.HexNumber, System.Globalization.CultureInfo.InvariantCulture, argb) Then
-            Return Color.FromArgb(argb)
-        End If
-        Return c
-    End Function
-
-    ''' <summary>
     ''' Escape (code 27) closes the form.
     ''' </summary>
     Private Sub Salir(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)

@@ -66,23 +66,15 @@ Partial Public Class OrdenTrabajoSolucion
                 If Nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
                     ' Colours are stored by Color.Name and read back with Color.FromName, or as
                     ' a hex ARGB value when the colour has no known name.
-                    TopLeftColor.Color = LeerColor(Nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorDesdeNombre(Nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If Nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    BottomRightColor.Color = LeerColor(Nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorDesdeNombre(Nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
 
     End Sub
-
-    Private Function LeerColor(ByVal valor As String) As Color
-        Dim c As Color = Color.FromName(valor)
-        If c.IsKnownColor Then Return c
-        Dim argb As Integer
-        If Integer.TryParse(valor, System.Globalization.NumberStyles.HexNumber, Nothing, argb) Then Return Color.FromArgb(argb)
-        Return c
-    End Function
 
     Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         Dim myPath As String = Me.GetType().Assembly().Location

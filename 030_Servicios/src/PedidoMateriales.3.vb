@@ -67,14 +67,6 @@ Partial Public Class PedidoMateriales
             End If
         Next
     End Sub
-    Private Function ColorDesdeNombre(ByVal Nombre As String) As Color
-        Dim Resultado As Color = Color.FromName(Nombre)
-        Dim Argb As Integer
-        If Not Resultado.IsKnownColor AndAlso Integer.TryParse(Nombre, Globalization.NumberStyles.HexNumber, Nothing, Argb) Then
-            Resultado = Color.FromArgb(Argb)
-        End If
-        Return Resultado
-    End Function
     ''' <summary>
     ''' Only entries already in the file are updated; missing keys are never added. Color1 and
     ''' Color2 hold whatever ColorChanged last recorded.

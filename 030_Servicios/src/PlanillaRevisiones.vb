@@ -32,7 +32,7 @@ Public Class PlanillaRevisiones
 
     Private Sub ColorChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         ' Refresh repaints the gradient with the new picker colours. Color1 and Color2 keep the
-        ' colour names that _Closing writes back and Configuraciones reads with LeerColor.
+        ' colour names that _Closing writes back and Configuraciones reads with ColorDesdeNombre.
         Me.Refresh()
         Color1 = TopLeftColor.Color.Name.ToString()
         Color2 = BottomRightColor.Color.Name.ToString()
@@ -87,23 +87,14 @@ Public Class PlanillaRevisiones
                     End If
                 End If
                 If elemento.Attributes.GetNamedItem("key").Value = Me.Name.ToString() + "Color1" Then
-                    Me.TopLeftColor.Color = LeerColor(elemento.Attributes.GetNamedItem("value").Value.ToString())
+                    Me.TopLeftColor.Color = ColorDesdeNombre(elemento.Attributes.GetNamedItem("value").Value.ToString())
                 End If
                 If elemento.Attributes.GetNamedItem("key").Value = Me.Name.ToString() + "Color2" Then
-                    Me.BottomRightColor.Color = LeerColor(elemento.Attributes.GetNamedItem("value").Value.ToString())
+                    Me.BottomRightColor.Color = ColorDesdeNombre(elemento.Attributes.GetNamedItem("value").Value.ToString())
                 End If
             End If
         Next
     End Sub
-
-    ' A colour without a name is stored by Color.Name as its ARGB value in hexadecimal.
-    Private Function LeerColor(ByVal valor As String) As Color
-        Dim c As Color = Color.FromName(valor)
-        If c.IsKnownColor Then Return c
-        Dim argb As Integer
-        If Integer.TryParse(valor, System.Globalization.NumberStyles.HexNumber, Nothing, argb) Then Return Color.FromArgb(argb)
-        Return c
-    End Function
 
     ''' <summary>
     ''' Writes the same keys back into ElriVo.xml. Only add elements already present are updated;

@@ -12,22 +12,13 @@ Partial Public Class Producto
 
     ''' <summary>
     ''' Color1 and Color2 hold the colour names that _Closing writes back. Configuraciones rebuilds
-    ''' them with ColorDesdeTexto, which accepts a known name or the hex ARGB name of a custom colour.
+    ''' them with ColorDesdeNombre, which accepts a known name or the hex ARGB name of a custom colour.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         Call Me.Refresh()
         Color1 = TopLeftColor.Color.Name.ToString()
         Color2 = BottomRightColor.Color.Name.ToString()
     End Sub
-
-    Private Function ColorDesdeTexto(ByVal texto As String) As Color
-        Dim c As Color = Color.FromName(texto)
-        Dim argb As Integer
-        If Not c.IsKnownColor AndAlso Integer.TryParse(texto, Globalization.NumberStyles.HexNumber, Globalization.CultureInfo.InvariantCulture, argb) Then
-            c = Color.FromArgb(argb)
-        End If
-        Return c
-    End Function
 
     ''' <summary>
     ''' The base background is never painted; the gradient replaces it. An empty client area, as
@@ -82,10 +73,10 @@ Partial Public Class Producto
                 If NodoActual.Attributes.GetNamedItem("key").Value = Me.Name.ToString() + "Color1" Then
                     ' Color.FromName does not throw on an unrecognised name. It gives a colour
                     ' whose components are all zero.
-                    TopLeftColor.Color = ColorDesdeTexto(NodoActual.Attributes.GetNamedItem("value").Value.ToString())
+                    TopLeftColor.Color = ColorDesdeNombre(NodoActual.Attributes.GetNamedItem("value").Value.ToString())
                 End If
                 If NodoActual.Attributes.GetNamedItem("key").Value = Me.Name.ToString() + "Color2" Then
-                    BottomRightColor.Color = ColorDesdeTexto(NodoActual.Attributes.GetNamedItem("value").Value.ToString())
+                    BottomRightColor.Color = ColorDesdeNombre(NodoActual.Attributes.GetNamedItem("value").Value.ToString())
                 End If
                 If NodoActual.Attributes.GetNamedItem("key").Value = Me.Name.ToString() + "Ultimo" Then
                     ' Val yields 0 for text that is not numeric, so only a numeric nonzero value

@@ -121,16 +121,6 @@ Partial Public Class RangoMonedaCotizacion
 
     End Sub
 
-    Private Function ColorDesdeNombre(ByVal nombre As String) As System.Drawing.Color
-        Dim c As System.Drawing.Color = System.Drawing.Color.FromName(nombre)
-        If c.IsKnownColor Then Return c
-        Dim argb As Integer
-        If Integer.TryParse(nombre, System.Globalization.NumberStyles.HexNumber, System.Globalization.CultureInfo.InvariantCulture, argb) Then
-            Return System.Drawing.Color.FromArgb(argb)
-        End If
-        Return c
-    End Function
-
     Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim conf As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
 

@@ -85,29 +85,14 @@ Public Class RangoOrdenTrabajoCliente
                 If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then
                     ' Setting the picker colour raises ColorChanged, which updates Color1 and
                     ' Color2 for the save on close.
-                    TopLeftColor.Color = LeerColor(nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorDesdeNombre(nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then
-                    BottomRightColor.Color = LeerColor(nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorDesdeNombre(nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
     End Sub
-
-    ''' <summary>
-    ''' Turns a stored Color.Name back into a colour: a known colour name, or a hex ARGB value
-    ''' for a custom colour.
-    ''' </summary>
-    Private Function LeerColor(ByVal valor As String) As System.Drawing.Color
-        Dim c As System.Drawing.Color = System.Drawing.Color.FromName(valor)
-        If Not c.IsKnownColor Then
-            Try
-                c = System.Drawing.Color.FromArgb(Convert.ToInt32(valor, 16))
-            Catch
-            End Try
-        End If
-        Return c
-    End Function
     ''' <summary>
     ''' Writes the window state and colours back into the same file on every close. Only keys
     ''' already in the file are updated; a missing key is not added, so that setting is never
