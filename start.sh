@@ -7,13 +7,13 @@ set -euo pipefail
 cd "$(dirname "$0")"
 dotnet build Servicios.sln -nologo -v quiet
 export LANG=${LANG_SERVICIOS:-es_ES.UTF-8} MONO_IOMAP=all
-exe=030_Servicios/src/bin/Debug/Servicios.exe
+exe=Servicios/src/bin/Debug/Servicios.exe
 puerto=${SERVICIOS_PUERTO:-14330}
 db=${SERVICIOS_DB:-$HOME/.servicios/Servicios.db}
 mkdir -p "$(dirname "$db")"
 sed -i "s/127.0.0.1,[0-9]*;/127.0.0.1,$puerto;/" "$(dirname "$exe")/ElriVo.xml"
 fecha=$(date -r "$exe" '+%Y-%m-%d %H:%M:%S')
-dotnet stubs/SqlServer/bin/Debug/SqlServer.dll "$puerto" "$db" 030_Servicios/db/Servicios.sql \
+dotnet stubs/SqlServer/bin/Debug/SqlServer.dll "$puerto" "$db" Servicios/db/Servicios.sql \
   "UPDATE SISTEMAS SET FECHAACTUALIZACION = '$fecha' WHERE DESSISTEMAS = 'TALLER'" &
 servidor=$!
 trap 'kill $servidor' EXIT

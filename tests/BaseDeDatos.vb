@@ -1,5 +1,5 @@
 ' Starts the SQL Server stand-in (stubs/SqlServer, built beforehand) on a free port with a fresh
-' database from 030_Servicios/db/Servicios.sql, and writes ElriVo.xml beside the tests so that
+' database from Servicios/db/Servicios.sql, and writes ElriVo.xml beside the tests so that
 ' BD.ABD connects to it. Stops it on Dispose.
 Public Class BaseDeDatos
     Implements IDisposable
@@ -25,7 +25,7 @@ Public Class BaseDeDatos
 
         archivo = IO.Path.Combine(IO.Path.GetTempPath(), "servicios-" & Guid.NewGuid().ToString("N") & ".db")
         Dim servidor = IO.Path.Combine(raiz, "stubs", "SqlServer", "bin", "Debug", "SqlServer.dll")
-        Dim esquema = IO.Path.Combine(raiz, "030_Servicios", "db", "Servicios.sql")
+        Dim esquema = IO.Path.Combine(raiz, "Servicios", "db", "Servicios.sql")
         Dim inicio As New System.Diagnostics.ProcessStartInfo("dotnet", """" & servidor & """ " & Puerto & " """ & archivo & """ """ & esquema & """")
         inicio.UseShellExecute = False
         inicio.RedirectStandardOutput = True
