@@ -1,6 +1,6 @@
 Imports Servicios
 
-' The catalog screens of issue 7 part A driven through their buttons, over the database stand-in:
+' The catalog screens of part A driven through their buttons, over the database stand-in:
 ' a record is created, found with the search window, changed and deleted (confirming the
 ' question), and the audit rows its data class writes are counted. Modal windows (search,
 ' confirmation) are answered by a timer while they are open.
