@@ -37,6 +37,10 @@ Public Class MovimientosTests
                 "INSERT INTO PRODUCTOS (CODPRODUCTO, CODIGOBARRA, DESPRODUCTO, CODMONEDA, CODIVA, ULTIMOCOSTO, COSTOPP, PRODUCTOACTIVO, CONTROLASTOCK, CODEMPRESA) " & _
                 "VALUES (@P, 'P' + CAST(@P AS VARCHAR(10)), 'CORREA', 1, 0, 10, 10, 1, 1, 1)", "@P", p)
         Next
+        ' A spare part priced in dollars.
+        Sql("IF NOT EXISTS (SELECT 1 FROM PRODUCTOS WHERE CODPRODUCTO = 94) " & _
+            "INSERT INTO PRODUCTOS (CODPRODUCTO, CODIGOBARRA, DESPRODUCTO, CODMONEDA, CODIVA, ULTIMOCOSTO, COSTOPP, PRODUCTOACTIVO, CONTROLASTOCK, CODEMPRESA) " & _
+            "VALUES (94, 'P94', 'BATERIA', 2, 0, 3, 3, 1, 1, 1)")
         Sql("IF NOT EXISTS (SELECT 1 FROM IVA WHERE CODIVA = 90) " & _
             "INSERT INTO IVA (CODIVA, NUMIVA, DESIVA, PORCENTAJEIVA, CODEMPRESA) VALUES (90, '90', 'IVA 10', 10, 1)")
         Sql("IF NOT EXISTS (SELECT 1 FROM PRODUCTOS WHERE CODPRODUCTO = 91) " & _
@@ -176,6 +180,12 @@ Public Class MovimientosTests
             f.cmdNuevo.PerformClick()
             f.TextBox3.Text = "90" : Validar(f, "TextBox3")
             f.TextBox7.Text = "90" : Validar(f, "TextBox7")
+            ' With no rate for the day, a part priced in another currency keeps its own cost.
+            Dim cotizacion As String = f.TxtMoneda1.Text
+            f.TxtMoneda1.Text = "0"
+            f.TextBox9.Text = "P94" : Validar(f, "TextBox9")
+            Assert.Equal(3D, CDec(f.TxtMoneda4.Text))
+            f.TxtMoneda1.Text = cotizacion
             f.TextBox9.Text = "P90" : Validar(f, "TextBox9")
             f.TxtMoneda3.Text = "3" : Validar(f, "TxtMoneda3")
             Llamar(f, "agregarDetalle")
@@ -210,12 +220,27 @@ Public Class MovimientosTests
             f.TextBox9.Text = "P90" : Validar(f, "TextBox9")
             f.TxtMoneda3.Text = "7" : Validar(f, "TxtMoneda3")
             Llamar(f, "agregarDetalle")
+            ' Picked in the grid and given another spare part, the line takes that part's data.
+            Picar(f, 1)
+            f.TextBox9.Text = "P91" : Validar(f, "TextBox9")
+            Assert.Equal("BUJIA", f.TextBox10.Text)
+            Assert.Equal(5D, CDec(f.TxtMoneda4.Text))
+            Llamar(f, "agregarDetalle")
+            ' Saved with the line still picked.
+            Picar(f, 1)
             Contestando(DialogResult.No, Sub() f.cmdGrabar.PerformClick())
             Assert.Equal("Registro grabado correctamente", Aviso())
             Dim codigo As Long = CLng(f.TextBox1.Text)
             Assert.Equal(ultimo + 1, CDec(Sql("SELECT NUMINVENTARIO FROM INVENTARIO WHERE CODINVENTARIO = @C", "@C", codigo)))
             Assert.Equal(7D, CDec(Sql("SELECT CANTIDAD FROM INVENTARIODETALLE WHERE CODINVENTARIO = @C", "@C", codigo)))
+            Assert.Equal(91D, CDec(Sql("SELECT CODPRODUCTO FROM INVENTARIODETALLE WHERE CODINVENTARIO = @C", "@C", codigo)))
         End Using
+    End Sub
+
+    ' Loads line linea of the inventory's grid into the entry boxes, as a click on it does.
+    Private Shared Sub Picar(ByVal f As Inventario, ByVal linea As Integer)
+        f.GetType().GetField("Linea", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(f, linea)
+        Llamar(f, "CargarLinea")
     End Sub
 
     ' Counts cantidad of producto in branch 90 in a new general or partial inventory.
@@ -240,6 +265,10 @@ Public Class MovimientosTests
 
     <Fact>
     Public Sub CierreDeInventarioGeneralDejaElStockContado()
+        ' The part also has stock in branch 1, which the closing of branch 90 leaves out.
+        Sql("IF NOT EXISTS (SELECT 1 FROM PRODUCTOSUCURSAL WHERE CODPRODUCTO = 92 AND CODSUCURSAL = 1) " & _
+            "INSERT INTO PRODUCTOSUCURSAL (CODPRODUCTO, CODSUCURSAL, CANTIDAD, STOCKINICIAL) VALUES (92, 1, 50, 0)")
+        Dim antes As Object = Sql("SELECT ISNULL(SUM(CANTIDAD), 0) FROM PRODUCTOSUCURSAL WHERE CODPRODUCTO = 92 AND CODSUCURSAL = 90")
         Inventariar("P92", "11", True)
         Using f As New CierreInventarioGeneral
             f.Show()
@@ -249,6 +278,8 @@ Public Class MovimientosTests
             Assert.Equal("Inventario General cerrado correctamente", Aviso())
         End Using
         Assert.Equal(11D, StockEn90(92))
+        Assert.Equal(11D, CDec(Sql("SELECT CANTIDADENCONTRADA FROM INVENTARIODIFERENCIA WHERE CODPRODUCTO = 92 AND CODSUCURSAL = 90")))
+        Assert.Equal(CDec(antes), CDec(Sql("SELECT STOCKACTUAL FROM INVENTARIODIFERENCIA WHERE CODPRODUCTO = 92 AND CODSUCURSAL = 90")))
         ' The counted line carries no last cost: the product keeps its own.
         Assert.Equal(10D, CDec(Sql("SELECT ULTIMOCOSTO FROM PRODUCTOS WHERE CODPRODUCTO = 92")))
         Assert.Equal(0, CInt(Sql("SELECT COUNT(*) FROM INVENTARIO WHERE CODSUCURSAL = 90 AND TIPOINVENTARIO = 1 AND ESTADO = 0")))
@@ -256,6 +287,9 @@ Public Class MovimientosTests
 
     <Fact>
     Public Sub CierreDeInventarioParcialDejaElStockContado()
+        Sql("IF NOT EXISTS (SELECT 1 FROM PRODUCTOSUCURSAL WHERE CODPRODUCTO = 93 AND CODSUCURSAL = 1) " & _
+            "INSERT INTO PRODUCTOSUCURSAL (CODPRODUCTO, CODSUCURSAL, CANTIDAD, STOCKINICIAL) VALUES (93, 1, 50, 0)")
+        Dim antes As Object = Sql("SELECT ISNULL(SUM(CANTIDAD), 0) FROM PRODUCTOSUCURSAL WHERE CODPRODUCTO = 93 AND CODSUCURSAL = 90")
         Inventariar("P93", "6", False)
         Using f As New CierreInventarioParcial
             f.Show()
@@ -265,6 +299,8 @@ Public Class MovimientosTests
             Assert.Equal("Inventario Parcial cerrado correctamente", Aviso())
         End Using
         Assert.Equal(6D, StockEn90(93))
+        Assert.Equal(6D, CDec(Sql("SELECT CANTIDADENCONTRADA FROM INVENTARIODIFERENCIA WHERE CODPRODUCTO = 93 AND CODSUCURSAL = 90")))
+        Assert.Equal(CDec(antes), CDec(Sql("SELECT STOCKACTUAL FROM INVENTARIODIFERENCIA WHERE CODPRODUCTO = 93 AND CODSUCURSAL = 90")))
         Assert.Equal(10D, CDec(Sql("SELECT ULTIMOCOSTO FROM PRODUCTOS WHERE CODPRODUCTO = 93")))
     End Sub
 
@@ -273,6 +309,10 @@ Public Class MovimientosTests
         Using f As New Inventario
             f.Show()
             f.cmdNuevo.PerformClick()
+            ' With no rate for the day, a part priced in another currency keeps its own cost.
+            f.TxtMoneda1.Text = "0"
+            f.TextBox9.Text = "P94" : Validar(f, "TextBox9")
+            Assert.Equal(3D, CDec(f.TxtMoneda4.Text))
             Dim antes As Object = Sql("SELECT COUNT(*) FROM INVENTARIO")
             f.cmdGrabar.PerformClick()
             Assert.Equal("Ingrese un comprobante", Aviso())
@@ -336,6 +376,14 @@ Public Class MovimientosTests
         Return CLng(Sql("SELECT MAX(CODOTPEDIDO) FROM OTPEDIDOCABECERA"))
     End Function
 
+    ' Brings back the document of code codigo in the screen f and saves it again unchanged.
+    Private Shared Sub Regrabar(ByVal f As Form, ByVal modificar As Button, ByVal grabar As Button, ByVal codigo As Long)
+        f.Show()
+        f.Tag = codigo : Llamar(f, "AsignarDataBindsBuscar")
+        Contestando(DialogResult.Yes, Sub() modificar.PerformClick())
+        Contestando(DialogResult.No, Sub() grabar.PerformClick())
+    End Sub
+
     <Fact>
     Public Sub PedidoDeMaterialesParaUnaOrdenGrabaYBajaElStock()
         ' The spare part also has a price for another kind of customer, stored first.
@@ -351,6 +399,12 @@ Public Class MovimientosTests
         ' The line is priced at the order's customer kind: 4 x 8.
         Assert.Equal(32D, CDec(Sql("SELECT PRECIO FROM OTPEDIDODETALLE WHERE CODOTPEDIDO = @C", "@C", codigo)))
         Assert.Equal(antes - 4, Stock(91))
+
+        ' Brought back and saved again unchanged, the line keeps its price.
+        Using f As New PedidoMateriales
+            Regrabar(f, f.cmdModificar, f.cmdGrabar, codigo)
+        End Using
+        Assert.Equal(32D, CDec(Sql("SELECT PRECIO FROM OTPEDIDODETALLE WHERE CODOTPEDIDO = @C", "@C", codigo)))
     End Sub
 
     <Fact>
@@ -380,10 +434,7 @@ Public Class MovimientosTests
         Dim fecha As Object = Sql("SELECT FECHAMOVIMIENTO FROM OTDEVOLUCIONCABECERA WHERE CODOTDEVOLUCION = @C", "@C", codigo)
         Dim inicial As Object = Sql("SELECT STOCKINICIAL FROM PRODUCTOSUCURSAL WHERE CODPRODUCTO = 91 AND CODSUCURSAL = 1")
         Using f As New DevolucionMateriales
-            f.Show()
-            f.Tag = codigo : Llamar(f, "AsignarDataBindsBuscar")
-            Contestando(DialogResult.Yes, Sub() f.cmdModificar.PerformClick())
-            Contestando(DialogResult.No, Sub() f.cmdGrabar.PerformClick())
+            Regrabar(f, f.cmdModificar, f.cmdGrabar, codigo)
         End Using
         Assert.Equal(fecha, Sql("SELECT FECHAMOVIMIENTO FROM OTDEVOLUCIONCABECERA WHERE CODOTDEVOLUCION = @C", "@C", codigo))
         Assert.Equal(antes + 2, Stock(91))
@@ -462,15 +513,25 @@ Public Class MovimientosTests
         Sql("DECLARE @C NUMERIC(18) SET @C = (SELECT ISNULL(MAX(CODORDENTALLER), 0) + 1 FROM ORDENTRABAJOTALLER) " & _
             "INSERT INTO ORDENTRABAJOTALLER (CODORDENTALLER, NUMORDENTALLER, CODVEHICULO, KILOMETRAJEACTUAL, FECHAENTRADA, FECHASALIDA, OBSERVACION, TOTAL, ORDEN_M, CODSUCURSAL, CODSUCURSALORIGEN, CODEMPRESA) " & _
             "VALUES (@C, 'OT-910', 90, 8000, GETDATE(), GETDATE(), 'FRENOS', 20, 0, 1, 1, 1) " & _
-            "INSERT INTO ORDENTALLERPRODUCTO (CODORDENTALLER, CODPRODUCTO, COSTOUNITARIO, TOTAL) VALUES (@C, 90, 10, 2)")
+            "INSERT INTO ORDENTALLERPRODUCTO (CODORDENTALLER, CODPRODUCTO, COSTOUNITARIO, TOTAL) VALUES (@C, 90, 10, 2) " & _
+            "INSERT INTO ORDENTALLERPRODUCTO (CODORDENTALLER, CODPRODUCTO, COSTOUNITARIO, TOTAL) VALUES (@C, 94, 3, 2)")
+        Sql("DELETE FROM PRODUCTOSUCURSAL WHERE CODPRODUCTO = 94")
         Using f As New OrdenTrabajoTaller
             f.Show()
             f.cmdUltimo.PerformClick()
             Assert.Equal("OT-910", f.TextBox1.Text)
             Assert.Equal("FRENOS", f.TextBox20.Text)
             f.cmdModificar.PerformClick()
+            ' For maintenance, with no next service mileage.
+            f.CheckBox1.Checked = True
+            f.TextBox10.Text = ""
             f.cmdGrabar.PerformClick()
             Assert.Equal("Registro Modificado", Aviso())
+            ' The part with no stock row in the branch gets one with the units taken out.
+            Assert.Equal(-2D, CDec(Sql("SELECT CANTIDAD FROM PRODUCTOSUCURSAL WHERE CODPRODUCTO = 94")))
+            Dim numero As String = f.TextBox1.Text
+            Contestando(DialogResult.Yes, Sub() f.cmdEliminar.PerformClick())
+            Assert.Equal(1, CInt(Sql("SELECT COUNT(*) FROM AUDITORIAMOVIMIENTOS WHERE NUMERO = @N AND ELIMINAR = 1 AND INSERTAR = 0", "@N", numero)))
             f.cmdNuevo.PerformClick()
             Dim validando As New System.ComponentModel.CancelEventArgs
             Llamar(f.TextBox15, "OnValidating", validando)
@@ -538,11 +599,24 @@ Public Class MovimientosTests
             Assert.Equal("DOLAR", f.Label2.Text)
             f.Fecha1.Text = "02/01/2020"
             f.TxtMoneda1.Text = "42" : f.TxtMoneda2.Text = "43"
+            Dim fecha As String = f.Fecha1.FechaCadena
             Llamar(f, "AgregarCotizacion")
             Assert.Equal("Registro guardado correctamente", Aviso())
+
+            ' Picked in the grid, the rate shows its buy and sell factors; a new sell factor is
+            ' saved over it.
+            Dim filas As DataTable = Campo(f, "dtCotizacion")
+            f.GetType().GetField("linea", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(f, filas.Rows.IndexOf(filas.Select("FECHAMOVIMIENTO = '" & fecha & "'")(0)))
+            f.GetType().GetField("estadoDetalle", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(f, 2)
+            Llamar(f, "CargarLineaCotizacion")
+            Assert.Equal(42D, CDec(f.TxtMoneda1.Text))
+            Assert.Equal(43D, CDec(f.TxtMoneda2.Text))
+            f.TxtMoneda2.Text = "44"
+            Llamar(f, "AgregarCotizacion")
+            Assert.Equal("Registro Modificado", Aviso())
         End Using
         Assert.Equal(42D, CDec(Sql("SELECT FACTORCOBRO FROM COTIZACION WHERE CODMONEDA = 2 AND FECHAMOVIMIENTO = CAST('20200102' AS DATETIME)")))
-        Assert.Equal(43D, CDec(Sql("SELECT FACTORVENTA FROM COTIZACION WHERE CODMONEDA = 2 AND FECHAMOVIMIENTO = CAST('20200102' AS DATETIME)")))
+        Assert.Equal(44D, CDec(Sql("SELECT FACTORVENTA FROM COTIZACION WHERE CODMONEDA = 2 AND FECHAMOVIMIENTO = CAST('20200102' AS DATETIME)")))
     End Sub
 
     <Fact>
@@ -592,6 +666,14 @@ Public Class MovimientosTests
             f.TxtMoneda1.Text = "300"
             f.TextBox6.Text = "DESARME Y LIMPIEZA"
             Llamar(f, "TextBox6_KeyPress", f.TextBox6, New KeyPressEventArgs(ChrW(13)))
+            ' A second line that takes the labour past the solution's 1000 is the only one refused.
+            f.Fecha3.Text = Today.ToString("dd/MM/yyyy")
+            f.TxtMoneda2.Text = "1"
+            f.TxtMoneda1.Text = "800"
+            f.TextBox6.Text = "PINTURA"
+            Llamar(f, "TextBox6_KeyPress", f.TextBox6, New KeyPressEventArgs(ChrW(13)))
+            Assert.Equal("La mano de obra supera a la solucion propuesta", Aviso())
+            Assert.Equal(1, CType(Campo(f, "dtDetalleManoObra"), DataTable).Rows.Count)
             Contestando(DialogResult.No, Sub() f.cmdGrabar.PerformClick())
             Assert.Equal("Comprobante no impreso", Aviso())
         End Using

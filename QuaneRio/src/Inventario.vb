@@ -421,7 +421,7 @@ Public Class Inventario
                   "       ELSE MAX(P.COSTOPP) END  AS COSTOPPALCIERRE " & vbCrLf &
                   "       FROM INVENTARIO I INNER JOIN INVENTARIODETALLE INVD ON I.CODINVENTARIO = INVD.CODINVENTARIO " & vbCrLf &
                   "       INNER JOIN PRODUCTOS P ON INVD.CODPRODUCTO = P.CODPRODUCTO " & vbCrLf &
-                  "       LEFT OUTER JOIN PRODUCTOSUCURSAL PS ON P.CODPRODUCTO = PS.CODPRODUCTO " & vbCrLf &
+                  "       LEFT OUTER JOIN PRODUCTOSUCURSAL PS ON P.CODPRODUCTO = PS.CODPRODUCTO AND PS.CODSUCURSAL = I.CODSUCURSAL " & vbCrLf &
                   "       WHERE I.ESTADO <> 1 " & vbCrLf &
                   "       AND I.TIPOINVENTARIO = @TIPOINVENTARIO " & vbCrLf &
                   "       AND I.CODSUCURSAL = @CODSUCURSAL " & vbCrLf &
@@ -613,7 +613,7 @@ Public Class Inventario
                   "       ELSE MAX(P.COSTOPP) END  AS COSTOPPALCIERRE " & vbCrLf &
                   "       FROM INVENTARIO I INNER JOIN INVENTARIODETALLE INVD ON I.CODINVENTARIO = INVD.CODINVENTARIO " & vbCrLf &
                   "       INNER JOIN PRODUCTOS P ON INVD.CODPRODUCTO = P.CODPRODUCTO " & vbCrLf &
-                  "       LEFT OUTER JOIN PRODUCTOSUCURSAL PS ON P.CODPRODUCTO = PS.CODPRODUCTO " & vbCrLf &
+                  "       LEFT OUTER JOIN PRODUCTOSUCURSAL PS ON P.CODPRODUCTO = PS.CODPRODUCTO AND PS.CODSUCURSAL = I.CODSUCURSAL " & vbCrLf &
                   "       WHERE I.ESTADO <> 1 " & vbCrLf &
                   "       AND I.TIPOINVENTARIO = @TIPOINVENTARIO " & vbCrLf &
                   "       AND I.CODSUCURSAL = @CODSUCURSAL " & vbCrLf &

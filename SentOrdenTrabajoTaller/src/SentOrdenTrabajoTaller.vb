@@ -221,7 +221,7 @@ Public Class SentOrdenTrabajoTaller
                     ' Stock moves only for products with CONTROLASTOCK = 1; an unknown product
                     ' reads as 0 through the outer ISNULL and is skipped. An existing branch row
                     ' is reduced by the quantity. Otherwise a branch row is created with that
-                    ' quantity and the entry date as ULTIMOINVENTARIO.
+                    ' quantity taken out (a negative stock) and the entry date as ULTIMOINVENTARIO.
                     sql = sql & _
                         " SET @CODPRODUCTO = @PRODUCTO_" & i & _
                         " SET @CONTROLASTOCK =  ISNULL((SELECT ISNULL(CONTROLASTOCK,0) FROM PRODUCTOS WHERE CODPRODUCTO = @PRODUCTO_" & i & "),0) " & _
@@ -238,7 +238,7 @@ Public Class SentOrdenTrabajoTaller
          " BEGIN           " & _
          "INSERT INTO PRODUCTOSUCURSAL(CODPRODUCTO,CODSUCURSAL,CANTIDAD,STOCKINICIAL, " & _
          "           ULTIMOINVENTARIO,UBICACION,FECGRA,COSTOPPALCIERRE,CANTIDADLIMITE) " & vbTab & _
-         "        VALUES(@CODPRODUCTO,@CODSUCURSAL,@CANTIDAD,0,@FECHA,NULL,GETDATE(),0,NULL)  " & _
+         "        VALUES(@CODPRODUCTO,@CODSUCURSAL,-@CANTIDAD,0,@FECHA,NULL,GETDATE(),0,NULL)  " & _
          " END END " & vbNewLine
                 Next
             
@@ -366,7 +366,7 @@ Public Class SentOrdenTrabajoTaller
             Me.cmd.ExecuteNonQuery()
 
             ' An empty next-kilometre value becomes "NULL" here so ValorSql sends DBNull for the
-            ' header update.
+            ' header update and the schedule row.
             If kmproximo = "" Then
                 kmproximo = "NULL"
             End If
@@ -441,7 +441,7 @@ Public Class SentOrdenTrabajoTaller
                 Me.cmd.CommandText = sql
                 Me.cmd.Parameters.Clear()
                 Me.cmd.Parameters.AddWithValue("@KILOMETRAJEACTUAL", If(kilometrajeactual, ""))
-                Me.cmd.Parameters.AddWithValue("@KMPROXIMO", If(kmproximo, ""))
+                Me.cmd.Parameters.AddWithValue("@KMPROXIMO", ValorSql(kmproximo))
                 Me.cmd.ExecuteNonQuery()
                 Me.cmd.Parameters.Clear()
 
@@ -493,7 +493,7 @@ Public Class SentOrdenTrabajoTaller
                                 " END  ELSE  BEGIN " & vbTab & _
                                 "        INSERT INTO PRODUCTOSUCURSAL(CODPRODUCTO,CODSUCURSAL,CANTIDAD,STOCKINICIAL, " & _
                                 "           ULTIMOINVENTARIO,UBICACION,FECGRA,COSTOPPALCIERRE,CANTIDADLIMITE) " & vbTab & _
-                                "        VALUES(@CODPRODUCTO,@CODSUCURSAL,@CANTIDAD,0,@FECHA,NULL,GETDATE(),0,NULL) " & _
+                                "        VALUES(@CODPRODUCTO,@CODSUCURSAL,-@CANTIDAD,0,@FECHA,NULL,GETDATE(),0,NULL) " & _
                                 "   END END "
                     sql = sql & "INSERT INTO ORDENTALLERPRODUCTO(CODORDENTALLER, CODPRODUCTO, COSTOUNITARIO,TOTAL) " & _
                             "VALUES(" & codigo & ", " & _
@@ -720,7 +720,7 @@ Public Class SentOrdenTrabajoTaller
             Me.cmd.Parameters.Clear()
             ' total is the class field here. It holds the last converted quantity, or, when
             ' detalle is empty, whatever an earlier call on this instance left in it.
-            auditoria.InsertarMovimiento("Orden de TrabajoTaller", "", "", numero, "", "", "", fechaentrada, "", observacion, total, CStr(detalle.Rows.Count), 1, 0, 0, Hostname1, macAddr, codUsuario, codEmpresa, cmd)
+            auditoria.InsertarMovimiento("Orden de TrabajoTaller", "", "", numero, "", "", "", fechaentrada, "", observacion, total, CStr(detalle.Rows.Count), 0, 0, 1, Hostname1, macAddr, codUsuario, codEmpresa, cmd)
 
             myTrans.Commit()
             Return True

@@ -383,9 +383,9 @@ Public Class PedidoMateriales
                 cantidad = detalle.Rows(i).Item("CANTIDAD")
                 cantidad = cantidad.Replace(".", "")
                 cantidad = cantidad.Replace(",", ".")
-                ' In an edit the PRECIO column of the incoming table is not read. Every rewritten
-                ' line stores a price of 0.
-                precio = 0
+                precio = detalle.Rows(i).Item("PRECIO")
+                precio = precio.Replace(".", "")
+                precio = precio.Replace(",", ".")
                 costoUltimo = detalle.Rows(i).Item("COSTOULTIMO")
                 costoUltimo = costoUltimo.Replace(".", "")
                 costoUltimo = costoUltimo.Replace(",", ".")

@@ -761,9 +761,9 @@ Partial Public Class Cotizacion
         End If
 
         ' A currency may hold only one rate per date. The condition is built as "CODMONEDA = <tag>
-        ' AND FECHAMOVIMIENTO" and compared with the entered date. This check runs before both the
-        ' insert and the modify path.
-        If Principal.funcion.Validar_Tabla("CODMONEDA", "COTIZACION", "CODMONEDA = " & Val(TextBox1.Tag) & " AND FECHAMOVIMIENTO", Fecha1.FechaCadena, Principal.EmpCodigo) > 0 Then
+        ' AND FECHAMOVIMIENTO" and compared with the entered date. This check guards the insert;
+        ' a modify (estadoDetalle 2) rewrites the stored rate of its own date.
+        If estadoDetalle <> 2 AndAlso Principal.funcion.Validar_Tabla("CODMONEDA", "COTIZACION", "CODMONEDA = " & Val(TextBox1.Tag) & " AND FECHAMOVIMIENTO", Fecha1.FechaCadena, Principal.EmpCodigo) > 0 Then
             Principal.Mensaje("Ya existe una cotización en esta fecha")
             Fecha1.Focus()
             Exit Sub

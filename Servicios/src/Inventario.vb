@@ -904,7 +904,7 @@ Partial Public Class Inventario
                     End If
                 Next
 
-                If EstadoDetalle = 0 Then
+                If EstadoDetalle = 0 OrElse TextBox9.Text <> CStr(detInventario.Rows(Linea - 1)("Codigo")) Then
                     dtDatos = sentInventario.ProductoDatos(TextBox9.Tag)
                     TextBox10.Text = CType(dtDatos.Rows(0).Item("DESPRODUCTO"), String)
                     TextBox10.Tag = dtDatos.Rows(0).Item("CODMONEDA")
@@ -916,7 +916,7 @@ Partial Public Class Inventario
                     TxtMoneda18.Text = CType(dtDatos.Rows(0).Item("COSTOPP"), Decimal)
                     TxtMoneda4.TextoSQL(TxtMoneda4.Text)
                     TxtMoneda18.TextoSQL(TxtMoneda18.Text)
-                    If TextBox10.Tag <> TextBox6.Tag Then
+                    If TextBox10.Tag <> TextBox6.Tag AndAlso CDec(TxtMoneda1.Text) <> 0 Then
                         costo = CType(TxtMoneda4.Text, Decimal)
                         cotiproducto = CType(TxtMoneda15.Text, Decimal)
                         cotizacion = CType(TxtMoneda1.Text, Decimal)
@@ -1028,6 +1028,7 @@ Partial Public Class Inventario
 
     Public Sub CargarDetalle()
         detInventario.Rows.Clear()
+        EstadoDetalle = 0
         Dim dtDetalle As DataTable = sentInventario.DsRecorrerDetalle(Val(TextBox1.Text))
         Dim I As Integer
         limpiarDetalle()

@@ -232,8 +232,6 @@ Partial Public Class OrdenTrabajoManoObra : Inherits System.Windows.Forms.Form
                 dtDetalleManoObra.Rows(linea)("ESTADO") = "No"
             End If
 
-            linea = 0
-            estadoDetalle = 0
         Else
             ' LIN is Count + 1, and the row is written through index i - 1. This holds only while
             ' LIN matches the row position, which the renumbering in EliminarDetalle keeps true.
@@ -259,6 +257,8 @@ Partial Public Class OrdenTrabajoManoObra : Inherits System.Windows.Forms.Form
 
         End If
         maketotales()
+        linea = 0
+        estadoDetalle = 0
     End Sub
     ''' <summary>
     ''' The labour total is the sum of IMPORTE and the solution total is the sum of PRECIO. Both
@@ -305,10 +305,14 @@ Partial Public Class OrdenTrabajoManoObra : Inherits System.Windows.Forms.Form
             ' does not.
             If tot > totprecio Then
                 Mensaje("La mano de obra supera a la solucion propuesta")
-                ' This clears every labour row, not only the one just added, and only while
-                ' cmdGrabar is enabled.
-                Me.dtDetalleManoObra.Rows.Clear()
-                Me.TxtMoneda3.Text = ""
+                ' Only the line just written goes, the one edited (estadoDetalle 2, at linea) or
+                ' the last one added, and only while cmdGrabar is enabled; the rest are renumbered
+                ' and totalled again.
+                Me.dtDetalleManoObra.Rows.RemoveAt(If(estadoDetalle = 2, linea, Me.dtDetalleManoObra.Rows.Count - 1))
+                For i = 1 To Me.dtDetalleManoObra.Rows.Count
+                    Me.dtDetalleManoObra.Rows(i - 1)("LIN") = i
+                Next
+                maketotales()
                 Me.Fecha3.Focus()
 
             End If
