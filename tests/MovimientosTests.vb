@@ -180,7 +180,13 @@ Public Class MovimientosTests
             f.cmdNuevo.PerformClick()
             f.TextBox3.Text = "90" : Validar(f, "TextBox3")
             f.TextBox7.Text = "90" : Validar(f, "TextBox7")
-            ' With no rate for the day, a part priced in another currency keeps its own cost.
+            ' On a day with no rate for its currency, or none for the day, a part priced in
+            ' another currency keeps its own cost.
+            Dim fecha As String = f.Fecha1.Text
+            f.Fecha1.Text = "01/01/2001"
+            f.TextBox9.Text = "P94" : Validar(f, "TextBox9")
+            Assert.Equal(3D, CDec(f.TxtMoneda4.Text))
+            f.Fecha1.Text = fecha
             Dim cotizacion As String = f.TxtMoneda1.Text
             f.TxtMoneda1.Text = "0"
             f.TextBox9.Text = "P94" : Validar(f, "TextBox9")
@@ -309,7 +315,12 @@ Public Class MovimientosTests
         Using f As New Inventario
             f.Show()
             f.cmdNuevo.PerformClick()
-            ' With no rate for the day, a part priced in another currency keeps its own cost.
+            ' On a day with no rate for its currency, or none for the day, a part priced in
+            ' another currency keeps its own cost.
+            f.Fecha1.Text = "01/01/2001"
+            f.TextBox9.Text = "P94" : Validar(f, "TextBox9")
+            Assert.Equal(3D, CDec(f.TxtMoneda4.Text))
+            f.Fecha1.Text = Today.ToString("dd/MM/yyyy")
             f.TxtMoneda1.Text = "0"
             f.TextBox9.Text = "P94" : Validar(f, "TextBox9")
             Assert.Equal(3D, CDec(f.TxtMoneda4.Text))

@@ -119,7 +119,7 @@ Partial Public Class Ajustes
             TxtMoneda19.Text = CDec(dtDatos.Rows(0).Item("COSTOPP"))
             TxtMoneda18.TextoSQL(TxtMoneda18.Text)
             TxtMoneda19.TextoSQL(TxtMoneda19.Text)
-            If TextBox10.Tag <> TextBox6.Tag AndAlso CDec(TxtMoneda1.Text) <> 0 Then
+            If TextBox10.Tag <> TextBox6.Tag AndAlso CDec(TxtMoneda1.Text) <> 0 AndAlso TxtMoneda15.Text <> "" Then
                 costo = CDec(TxtMoneda18.Text)
                 cotiproducto = CDec(TxtMoneda15.Text)
                 cotizacion = CDec(TxtMoneda1.Text)

@@ -916,7 +916,7 @@ Partial Public Class Inventario
                     TxtMoneda18.Text = CType(dtDatos.Rows(0).Item("COSTOPP"), Decimal)
                     TxtMoneda4.TextoSQL(TxtMoneda4.Text)
                     TxtMoneda18.TextoSQL(TxtMoneda18.Text)
-                    If TextBox10.Tag <> TextBox6.Tag AndAlso CDec(TxtMoneda1.Text) <> 0 Then
+                    If TextBox10.Tag <> TextBox6.Tag AndAlso CDec(TxtMoneda1.Text) <> 0 AndAlso TxtMoneda15.Text <> "" Then
                         costo = CType(TxtMoneda4.Text, Decimal)
                         cotiproducto = CType(TxtMoneda15.Text, Decimal)
                         cotizacion = CType(TxtMoneda1.Text, Decimal)
